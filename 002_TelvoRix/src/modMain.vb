@@ -1,0 +1,5 @@
+Module modMain
+
+    Public Property fichierInterface As String = String.Empty
+
+End Module

@@ -1,0 +1,29 @@
+using Optimum_EmuSign.Classe_Utilitaire;
+using System.Drawing.Imaging;
+using System.IO;
+
+namespace Optimum_EmuSign.Classe_Utilitaire
+{
+    public abstract class GestionEncode
+    {
+        /// <summary>
+        /// Returns the first GDI+ encoder whose MIME type is "image/" plus the argument, or null if
+        /// there is none.
+        /// </summary>
+        public static ImageCodecInfo TouverEncodageImage(string typeEncode)
+        {
+            string dispAvailable = "image/" + typeEncode;
+            foreach (ImageCodecInfo dispActual in ImageCodecInfo.GetImageEncoders())
+            {
+                if (dispActual.MimeType == dispAvailable)
+                    return dispActual;
+            }
+            // This relative path depends on the current directory, while the other log writes use
+            // the startup folder.
+            StreamWriter SW = File.AppendText(@".\fichierLOG");
+            SW.WriteLine("Obtention du codec de l'image + renvoie de celui-ci si possible...");
+            SW.Close();
+            return null;
+        }
+    }
+}

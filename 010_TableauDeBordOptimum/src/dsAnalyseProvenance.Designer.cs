@@ -1,0 +1,15 @@
+namespace TableauDeBordOptimum
+{
+
+    internal class dsAnalyseProvenance
+    {
+
+        public dsAnalyseProvenance()
+        {
+        }
+
+        private class ProvenanceDataTable
+        {
+        }
+    }
+}

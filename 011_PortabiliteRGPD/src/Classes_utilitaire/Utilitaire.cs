@@ -1,0 +1,162 @@
+using System;
+using System.Collections.ObjectModel;
+using System.Data.OleDb;
+using PortabiliteRGPD.Classes_objets;
+
+namespace PortabiliteRGPD.Classes_utilitaire
+{
+    public abstract class Utilitaire
+    {
+        /// <summary>
+        /// Reads the shop's parameters row. If there are several rows, the last one wins; if there
+        /// are none, the result is null. Building each Magasin also loads the customer.
+        /// </summary>
+        public static Magasin RecuperationDonneesMag()
+        {
+            var accessConnection = GestionDb.getConnection("WorkingDb");
+            Magasin monMag = null;
+            OleDbCommand accessCommand = new OleDbCommand("select RaisonSociale, [Adresse ligne 1] as adr1, [Adresse ligne 2] as adr2, Téléphone, Fax,Adresse_Email ,SIRET FROM paramètres;", accessConnection);
+            try
+            {
+                accessConnection.Open();
+            }
+            catch
+            {
+                // Keeps code 21 if the configuration XML itself failed to load, because that is
+                // the root cause of the missing path.
+                if (Program.codeErreur != 21)
+                {
+                    Program.codeErreur = 31;
+                }
+            }
+
+            // Runs even when Open failed. The resulting exception reaches Main's catch with
+            // codeErreur already set.
+            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+
+            while (nwindReader.Read())
+            {
+                monMag = new Magasin(nwindReader["RaisonSociale"].ToString(),
+                                       nwindReader["adr1"].ToString(), nwindReader["adr2"].ToString(),
+                                       nwindReader["Téléphone"].ToString(), nwindReader["Fax"].ToString(),
+                                       nwindReader["Adresse_Email"].ToString(), nwindReader["SIRET"].ToString());
+            }
+
+            nwindReader.Close();
+            accessConnection.Close();
+            return monMag;
+        }
+
+        /// <summary>
+        /// Reads the customer staged in T_Cli_Port. The last row wins, and an empty table gives
+        /// null.
+        /// </summary>
+        public static Client RecuperationDonneesCli()
+        {
+            Client monClient = null;
+            var accessConnection = GestionDb.getConnection("TemporaryDb");
+            try
+            {
+                accessConnection.Open();
+            }
+            catch
+            {
+                Program.codeErreur = 32;
+            }
+            OleDbCommand accessCommand = new OleDbCommand("SELECT * FROM T_Cli_Port;", accessConnection);
+
+
+            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+            
+            while (nwindReader.Read())
+            {
+                monClient = new Client(nwindReader["Civilite"].ToString(),
+                    nwindReader["Nom_Client"].ToString(), nwindReader["Prenom_Client"].ToString(),
+                    nwindReader["Adresse_1"].ToString(), nwindReader["Adresse_2"].ToString(),
+                    nwindReader["Code_Postal"].ToString(), nwindReader["Ville"].ToString(),
+                    RemoveTemps(nwindReader["Date_Naissance"].ToString()),
+                    nwindReader["Nir"].ToString(), nwindReader["Caisse_Ro"].ToString(),
+                    nwindReader["Numero_Mobile"].ToString(), nwindReader["Numero_Domicile"].ToString(),
+                    nwindReader["Numero_Professionnel"].ToString(), nwindReader["Email"].ToString(),
+                    nwindReader["Caisse_RC_1"].ToString(), nwindReader["Adherent_RC_1"].ToString(),
+                    nwindReader["Contrat_RC_1"].ToString(),
+                    nwindReader["Caisse_RC_2"].ToString(), nwindReader["Adherent_RC_2"].ToString(),
+                    nwindReader["Contrat_RC_2"].ToString());
+            }
+
+            nwindReader.Close();
+            accessConnection.Close();
+            return monClient;
+        }
+
+        /// <summary>
+        /// Visits come newest first because of the ORDER BY on Date_Visite. This order is kept in
+        /// the JSON and drives the TALNEVEX lookup.
+        /// </summary>
+        public static Collection<Visite> RecuperationDonneesVis()
+        {
+            Collection<Visite> visites = new Collection<Visite>();
+
+            
+            var accessConnection = GestionDb.getConnection("TemporaryDb");
+            // Unlike the other readers, a failure to open here is not mapped to a code, so Main
+            // reports 666.
+            accessConnection.Open();
+
+            OleDbCommand accessCommand = new OleDbCommand("SELECT * FROM T_Visites_Port ORDER BY Date_Visite DESC;", accessConnection);
+
+
+            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+
+            while (nwindReader.Read())
+            {
+                Visite visiteCourante = new Visite(nwindReader["Id_Visite"].ToString(),
+                    RemoveTemps(nwindReader["Date_Visite"].ToString()),
+                    nwindReader["Typ_Visite"].ToString(),
+                    nwindReader["Id_Visite_Dossier"].ToString(), nwindReader["No_Facture"].ToString(),
+                    RemoveTemps(nwindReader["Date_Facture"].ToString()), nwindReader["No_Devis"].ToString(),
+                    nwindReader["Conseiller"].ToString(),
+                    RemoveTemps(nwindReader["Date_Ordonnance"].ToString()),
+                    nwindReader["Prescripteur"].ToString(), nwindReader["Acompte"].ToString(),
+                    nwindReader["Total_TTC"].ToString(), nwindReader["Total_TP_RO"].ToString(),
+                    nwindReader["Total_TP_RC"].ToString(),
+                    RemoveTemps(nwindReader["Date_Livraison"].ToString()),
+                    RemoveTemps(nwindReader["Date_Encaissement"].ToString()), nwindReader["Forfait_RC1"].ToString(),
+                    nwindReader["Forfait_RC2"].ToString());
+                try{visites.Add(visiteCourante);}
+                catch {}
+
+            }
+            nwindReader.Close();
+            accessConnection.Close();
+            return visites;
+        }
+
+        /// <summary>
+        /// Keeps the first 10 characters, which is the date part: "25/12/2019 00:00:00" becomes
+        /// "25/12/2019". A string shorter than 8 characters, such as the empty text of DBNull,
+        /// gives "".
+        /// </summary>
+        public static string RemoveTemps(string date)
+        {
+            string resultat = "";
+            if (date.Length >= 8)
+            {
+                resultat = date.Remove(10);
+            }
+
+            return resultat;
+        }
+
+        /// <summary>
+        /// Returns the segment after the last backslash: "C:\a\b.pdf" gives "b.pdf". A path with no
+        /// backslash is returned whole.
+        /// </summary>
+        public static string getNomFichier(string originPath)
+        {
+            string[] nomComplet = originPath.Split('\\');
+            int indexLastInTab = nomComplet.Length - 1;
+            return nomComplet[indexLastInTab];
+        }
+    }
+}
