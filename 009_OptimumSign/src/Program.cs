@@ -7,7 +7,7 @@ namespace Optimum_Sign
     {
         static void Main(string[] args)
         {
-             string url = "ws://203.0.113.10:45000/ID_LOGICIEL";
+             string url = System.Configuration.ConfigurationManager.AppSettings["UrlServeurSignature"];
             Ressource Res = new Ressource();
 
              // Constructing the signature sends the request immediately.
