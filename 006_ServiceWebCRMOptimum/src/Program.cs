@@ -112,9 +112,9 @@ namespace ServiceWebCRMOptimum
         private static bool EstConnecte()
         {
             System.Net.NetworkInformation.Ping myPing = new System.Net.NetworkInformation.Ping();
-            // A single ping to a public DNS address is the only test of connectivity; a blocked
+            // A single ping to the AdressePing setting (a public DNS address) is the only test of connectivity; a blocked
             // ping counts as offline.
-            System.Net.NetworkInformation.PingReply reply = myPing.Send("8.8.8.8");
+            System.Net.NetworkInformation.PingReply reply = myPing.Send(System.Configuration.ConfigurationManager.AppSettings["AdressePing"]);
             return reply.Status == System.Net.NetworkInformation.IPStatus.Success;
         }
 

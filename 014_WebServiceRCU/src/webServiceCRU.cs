@@ -8,6 +8,7 @@ using System.Text;
 using System.Linq;
 using Newtonsoft.Json;
 using System.IO.Compression;
+using FTP_Manager;
 
 namespace WebServiceRCU
 {
@@ -387,7 +388,6 @@ namespace WebServiceRCU
                     erreur.codeErreur = "-1";
                 }
                 erreur.libelleErreur = exce.Message;
-                WriteAchat();
                 generateXMLResponse();
                 fsRetour.Close();
                 fsEnvoi.Close();

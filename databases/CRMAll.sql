@@ -1,0 +1,15 @@
+-- CRM export database ("CRMAll", element CRMAll of LORRONIX_Api_CRMALL.xml): SQLite DDL for the Access engine stand-in.
+-- One table per record kind pushed to the RCU web service by 014_WebServiceRCU; each row is sent with its columns as they stand.
+-- INDIV: the customers (wsTABLE INDIV).
+CREATE TABLE INDIV (
+  CODEINDIV TEXT, CIVILITE TEXT, NOM TEXT, PRENOM TEXT, DATENAISSANCE DATETIME, ADRESSE1 TEXT, ADRESSE2 TEXT,
+  CODEPOSTAL TEXT, VILLE TEXT, EMAIL TEXT, TELMOBILE TEXT
+);
+-- ACH: the purchases (wsTABLE ACH).
+CREATE TABLE ACH (
+  CODEINDIV TEXT, NUMACH TEXT, DATEACH DATETIME, TYPEACH TEXT, CODEPRODUIT TEXT, LIBELLE TEXT, QUANTITE INT, MONTANTTTC DOUBLE
+);
+-- LETTRAGE: the payments matched to purchases, sent after the purchases in the same ACH request.
+CREATE TABLE LETTRAGE (
+  CODEINDIV TEXT, NUMACH TEXT, DATEACH DATETIME, TYPEACH TEXT, CODEPRODUIT TEXT, LIBELLE TEXT, QUANTITE INT, MONTANTTTC DOUBLE
+);
