@@ -44,8 +44,7 @@ namespace Optimum_EmuSign.Classe_Utilitaire
 
         public static void GenererRetour(ViewSign win, string message, int codeErr, string reponse)
         {
-            // This overload writes LORRONIX_R_Api_AtoutVue.xml, while the three-argument one
-            // writes LORRONIX_R_Api_EmuSign.xml.
+            // Both overloads write LORRONIX_R_Api_AtoutVue.xml.
             var toWrite = new StreamWriter(System.Windows.Forms.Application.StartupPath + @"\LORRONIX_R_Api_AtoutVue.xml");
             // The values are concatenated without XML escaping, so a message containing '<' or '&'
             // produces malformed output. The methode is empty if the request was never read.
@@ -60,7 +59,7 @@ namespace Optimum_EmuSign.Classe_Utilitaire
 
         public static void GenererRetour(ViewSign win, string message, int codeErr)
         {
-            var toWrite = new StreamWriter(System.Windows.Forms.Application.StartupPath + @"\LORRONIX_R_Api_EmuSign.xml");
+            var toWrite = new StreamWriter(System.Windows.Forms.Application.StartupPath + @"\LORRONIX_R_Api_AtoutVue.xml");
             toWrite.WriteLine("<Classic_II methode=\"" + GestionXml.method + "\"><title>" + GestionXml.method + "</title><resultat><libelleErreur>" + message + "</libelleErreur><codeErreur>" + codeErr.ToString() + "</codeErreur></resultat><donnees><reponse></reponse></donnees></Classic_II>");
             toWrite.Close();
             win.Close();
