@@ -2228,7 +2228,7 @@ internal sealed class AssistantSession : IDisposable
                 {
                     this.ReportError(ResourceStrings.BusinessThreadProcess(), "Error Logon IPC Menu");
                 }
-                if (!this.serviceSession.OpenScreenWithTarget(IpcPageKind.Order, this.orderSession.GetPortalOrderId()))
+                if (!this.serviceSession.OpenScreenWithTarget(IpcPageKind.ORDER, this.orderSession.GetPortalOrderId()))
                 {
                     this.ReportError(ResourceStrings.BusinessThreadProcess(), "Error Logon IPC Open:" + this.orderSession.GetPortalOrderId());
 
@@ -2328,7 +2328,7 @@ internal sealed class AssistantSession : IDisposable
         if (this.debug)
         {
             string[] array = source.Split(new char[] { '.' });
-            ErrorReporter.ait(array[0], array.Length.Equals(2) ? array[1].ToString() : string.Empty, message, this.debugInFile);
+            ErrorReporter.LogFatalWithSourceFlag(array[0], array.Length.Equals(2) ? array[1].ToString() : string.Empty, message, this.debugInFile);
         }
     }
 

@@ -14,12 +14,12 @@ internal sealed class PdfEntry
         {
             throw new System.ApplicationException("Dictionary key must start with /");
         }
-        this.Key = key;
+        this.Name = key;
         this.Value = val;
     }
 
     /// <summary>Nodes of the tree key in a string type such as /Javascript /EmbededFiles etc.</summary>
-    internal string Key;
+    internal string Name;
 
     /// <summary>Reference node type string as "93 0 R"</summary>
     internal string Value;

@@ -3,7 +3,7 @@ using System.CodeDom.Compiler;
 using System.Diagnostics;
 using System.Xml.Serialization;
 
-namespace DRAVOVIA.Icom.Data {
+namespace DRAVOVIA.Logon.Data {
     [GeneratedCodeAttribute("xsd", "4.0.30319.1")]
     [SerializableAttribute()]
     [DebuggerStepThroughAttribute()]

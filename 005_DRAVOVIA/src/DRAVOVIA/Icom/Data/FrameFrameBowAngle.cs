@@ -4,7 +4,7 @@ using System.ComponentModel;
 using System.Diagnostics;
 using System.Xml.Serialization;
 
-namespace DRAVOVIA.Icom.Data {
+namespace DRAVOVIA.Logon.Data {
     
     [GeneratedCodeAttribute("xsd", "4.0.30319.1")]
     [SerializableAttribute()]
