@@ -15,7 +15,7 @@ CREATE TABLE Paramètres (
   nu INT,
   Dern_Marketing DATETIME,
   Date_Rac0 DATETIME,
-  ModeAvance BIT,
+  ModeAvance BIT DEFAULT 0,
   [PlafondSécu] DOUBLE
 );
 CREATE TABLE Fichiers_attaches (
@@ -35,7 +35,11 @@ CREATE TABLE [Saisie des Clients] (
   PasEnvoiMailing BIT,
   Adresse1 TEXT,
   Adresse2 TEXT,
-  CodePostal TEXT
+  CodePostal TEXT,
+  Ville TEXT,
+  [Date Première Visite] DATETIME,
+  [Date Dernière Visite Optique] DATETIME,
+  [Date Dernière Visite Lentille] DATETIME
 );
 CREATE TABLE [Fiche Technique Optique] (
   Lien INT,
@@ -52,7 +56,7 @@ CREATE TABLE [Fiche Technique Optique] (
   MutForfait DOUBLE,
   [Date Livraison] DATETIME,
   dateValidDevis DATETIME,
-  TiersPayant BIT,
+  TiersPayant BIT DEFAULT 0,
   [Nom du Verre VLOD] TEXT,
   [Nom du Verre VLOG] TEXT
 );
@@ -71,7 +75,7 @@ CREATE TABLE [Fiche Technique Lentille] (
   MutForfait DOUBLE,
   [Date Livraison] DATETIME,
   dateValidDevis DATETIME,
-  TiersPayant BIT
+  TiersPayant BIT DEFAULT 0
 );
 -- E_Mail: exactly 12 columns in this order (004_Geocoder inserts without a column list: Lien first, Yes/No 6-8 and 10,
 -- latitude 11th, longitude 12th); add no column to it.
@@ -96,14 +100,14 @@ CREATE TABLE [Bordereau Mutuelle] (
   NumFacture TEXT,
   Paiement_RC DOUBLE,
   Paiement_RO DOUBLE,
-  Pointage BIT,
+  Pointage BIT DEFAULT 0,
   Solde DOUBLE,
   TotalCPAM DOUBLE,
   TotalMutuelle DOUBLE,
   TotalTmoCPAM DOUBLE
 );
 CREATE TABLE [Contrat Mutuelles] (
-  Contrat_Cmu BIT,
+  Contrat_Cmu BIT DEFAULT 0,
   Lien INT,
   N INT
 );
@@ -136,22 +140,22 @@ CREATE TABLE Prescripteurs (
   typePrescripteur TEXT
 );
 CREATE TABLE Sesam_Vitale (
-  ALD BIT,
+  ALD BIT DEFAULT 0,
   ALDQP TEXT,
   A_date_DateLue TEXT,
-  Accident_Vie_Privee BIT,
+  Accident_Vie_Privee BIT DEFAULT 0,
   Date_Accident DATETIME,
   [Date_Maternité] DATETIME,
-  Force_MAT BIT,
+  Force_MAT BIT DEFAULT 0,
   JustificationExo TEXT,
   JustificationExoneration TEXT,
   Lien INT,
-  Migrant BIT,
+  Migrant BIT DEFAULT 0,
   Montant_APIAS DOUBLE,
   Montant_SMG DOUBLE,
   Nom_OrganismeGestAT TEXT,
   Numero_Accident TEXT,
-  OrgaAT_HorsCV BIT,
+  OrgaAT_HorsCV BIT DEFAULT 0,
   Support_AT TEXT,
   Support_Txt TEXT,
   Type_Dossier TEXT,
@@ -165,14 +169,14 @@ CREATE TABLE Sesam_Vitale (
   datedebSrvAMOCarte TEXT,
   datefinSrvAMOCarte TEXT,
   dateledate TEXT,
-  droitsOuvertsAMC BIT,
-  droitsOuvertsAMO BIT,
+  droitsOuvertsAMC BIT DEFAULT 0,
+  droitsOuvertsAMO BIT DEFAULT 0,
   feuilletAT TEXT,
   modeSecur TEXT,
   natureAssurance TEXT,
   pieceJustifAMC TEXT,
   pieceJustifAMO TEXT,
-  topAlsaceMoselle BIT
+  topAlsaceMoselle BIT DEFAULT 0
 );
 CREATE TABLE T_Cor_LPP (
   New_Code TEXT,
@@ -192,3 +196,48 @@ CREATE TABLE T_Nomenclature (
 CREATE TABLE T_NumFacture (
   NumeroFacture INT
 );
+CREATE TABLE Caisse (
+  [N° Journalier] INT,
+  [Date Vente] DATETIME,
+  [Code Vendeur] TEXT,
+  Code_conseiller TEXT,
+  [Nom Client] TEXT,
+  [Numéro_Client] INT,
+  Provenance INT,
+  Type_Dossier TEXT,
+  Flag_Supprime BIT DEFAULT 0
+);
+CREATE TABLE Operations (
+  [CléCommune] INT,
+  CodePDT TEXT,
+  CodeBarre TEXT,
+  [Prix TTC] DOUBLE,
+  RemiseC DOUBLE,
+  txTVA DOUBLE,
+  Quantite INT,
+  Px_Vente DOUBLE
+);
+CREATE TABLE [Saisie des Vendeurs] (
+  [Code Vendeur] TEXT,
+  Vendeur TEXT
+);
+CREATE TABLE [Codes de Répartition] (
+  [CodeRépartition] TEXT,
+  [LibelléRépartition] TEXT
+);
+CREATE TABLE Provenances (
+  Num_Provenance INT,
+  [Libellé] TEXT
+);
+CREATE TABLE [Civilité] (
+  [CodeCivilité] INT,
+  [AppelationComplète] TEXT
+);
+-- Articles in stock (frames, sun glasses...) with their brand and supplier; qryStocksUnion is the shop's saved
+-- query over them, read by the dashboard as a table.
+CREATE TABLE Stocks (
+  id TEXT,
+  Marque TEXT,
+  Fournisseur TEXT
+);
+CREATE VIEW qryStocksUnion AS SELECT id, Marque, Fournisseur FROM Stocks;

@@ -14,7 +14,7 @@ CREATE TABLE T_InfosTalnevex (
   InfosTalneVex_LibelError TEXT,
   InfosTalneVex_Mode TEXT,
   InfosTalneVex_NUMFAC TEXT,
-  Pointage BIT,
+  Pointage BIT DEFAULT 0,
   dateHeureEtatDossier TEXT,
   diagnostic TEXT,
   idPJ TEXT,
@@ -23,12 +23,13 @@ CREATE TABLE T_InfosTalnevex (
 CREATE TABLE T_InfosActes (
   InfosActe_ID INTEGER PRIMARY KEY AUTOINCREMENT, Id_Dossier INT, nuLigne INT, TypeDossier TEXT, CodeLPP TEXT, CodeActe TEXT,
   TypePrestation TEXT, TauxExo DOUBLE, BaseRo DOUBLE, PartRo DOUBLE, Coefficient DOUBLE, QualificatifDepense TEXT,
-  JustificationExoneration TEXT, ALD BIT, Forcage BIT, IdExecutant INT, groupeFonctionnelGeneral INT, groupeFonctionnelDetaille INT,
-  typeNomenclature TEXT, ForcageEP BIT, ForcageEX BIT, accordEP INT, dateEP DATETIME, identEP TEXT, ForcageJU BIT,
+  JustificationExoneration TEXT, ALD BIT DEFAULT 0, Forcage BIT DEFAULT 0, IdExecutant INT, groupeFonctionnelGeneral INT, groupeFonctionnelDetaille INT,
+  typeNomenclature TEXT, ForcageEP BIT DEFAULT 0, ForcageEX BIT DEFAULT 0, accordEP INT, dateEP DATETIME, identEP TEXT, ForcageJU BIT DEFAULT 0,
   typePrestaLPP TEXT, datedebutLocation DATETIME, datefinLocation DATETIME, idFormuleAMC TEXT, idParam INT, valeur DOUBLE
 );
 CREATE TABLE T_AttestationAMC (
   ID INTEGER PRIMARY KEY AUTOINCREMENT,
+  dateUpdate DATETIME,
   ETC_ID_FK INT,
   aiguillageSTS TEXT,
   codeRoutage TEXT,
@@ -46,8 +47,8 @@ CREATE TABLE T_AttestationAMC (
   numAdherent TEXT,
   numEDI TEXT,
   pieceJustifAMC TEXT,
-  refusAMO BIT,
-  topGestionSeparee BIT,
+  refusAMO BIT DEFAULT 0,
+  topGestionSeparee BIT DEFAULT 0,
   typeAttestationParticuliere TEXT,
   typeContrat INT,
   typeConv TEXT
@@ -63,7 +64,7 @@ CREATE TABLE T_InfoParam (
   DPI_FSE_TALNEVEX INT,
   DPI_ORD_TALNEVEX INT,
   Info_Param_ID INT,
-  InterdireEnvoiPJabs BIT,
+  InterdireEnvoiPJabs BIT DEFAULT 0,
   LUM_AUT_TALNEVEX INT,
   LUM_FSE_TALNEVEX INT,
   LUM_ORD_TALNEVEX INT,
@@ -71,10 +72,10 @@ CREATE TABLE T_InfoParam (
   QUA_AUT_TALNEVEX INT,
   QUA_FSE_TALNEVEX INT,
   QUA_ORD_TALNEVEX INT,
-  TALNEVEXActif BIT,
+  TALNEVEXActif BIT DEFAULT 0,
   dernMajLots TEXT,
   dernMajRSP TEXT,
-  modepcsc BIT,
+  modepcsc BIT DEFAULT 0,
   numAgrement TEXT,
   numIdentFact TEXT,
   zoneMsg TEXT
@@ -322,7 +323,7 @@ CREATE TABLE T_InfosLots (
   numIdentSignataire TEXT,
   numOrgaDest TEXT,
   refLot TEXT,
-  topDRE BIT,
+  topDRE BIT DEFAULT 0,
   traitAnomalie TEXT
 );
 CREATE TABLE T_InfosSituation_CPS (
@@ -347,7 +348,7 @@ CREATE TABLE T_InfosSituation_CPS (
   InfoSituation_NUM_IDFACPS TEXT,
   InfoSituation_RAIS_STR TEXT,
   Info_CPS_ID_FK INT,
-  SituationActif BIT
+  SituationActif BIT DEFAULT 0
 );
 CREATE TABLE T_rspActes (
   Id_InfosFact INT,

@@ -25,7 +25,7 @@ CREATE TABLE [Caisse_Securité_Sociale] (
   Code_Regime TEXT,
   [Libellé] TEXT,
   Nom_Regime TEXT,
-  [Select] BIT
+  [Select] BIT DEFAULT 0
 );
 CREATE TABLE Controle_Cat (
   Code_Fournisseur TEXT,
@@ -72,7 +72,7 @@ CREATE TABLE T_Etat_Civil (
   [Prénom] TEXT,
   RangNaissance TEXT,
   [Sécurité sociale] TEXT,
-  [TPGénéralisé] BIT,
+  [TPGénéralisé] BIT DEFAULT 0,
   Ville TEXT
 );
 CREATE TABLE T_Lentilles (
@@ -87,7 +87,7 @@ CREATE TABLE T_Lentilles (
   MutForfait DOUBLE,
   [Date Livraison] DATETIME,
   dateValidDevis DATETIME,
-  TiersPayant BIT,
+  TiersPayant BIT DEFAULT 0,
   Prescripteur TEXT,
   [NUMERO FACTURE] TEXT,
   [Facture Editée le] DATETIME
@@ -104,7 +104,7 @@ CREATE TABLE T_Lunettes (
   MutForfait DOUBLE,
   [Date Livraison] DATETIME,
   dateValidDevis DATETIME,
-  TiersPayant BIT,
+  TiersPayant BIT DEFAULT 0,
   Prescripteur TEXT,
   [NUMERO FACTURE] TEXT,
   [Facture Editée le] DATETIME,

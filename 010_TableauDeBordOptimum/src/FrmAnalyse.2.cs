@@ -30,7 +30,7 @@ namespace TableauDeBordOptimum
 
                     //requetes caisse
 
-                    connWorkingDb = ToD.GestionDb.ConnectionDb(connWorkingDb, workingDb);
+                    connWorkingDb = GestionDb.ConnectionDb(connWorkingDb, workingDb);
 
                     // The objective is last year's net revenue over debutAnt..finAnt multiplied by
                     // the factor from ObtenirObjectif. It needs the open connection, which is why
@@ -215,7 +215,7 @@ namespace TableauDeBordOptimum
 
                     //requetes caisse
 
-                    connWorkingDb = ToD.GestionDb.ConnectionDb(connWorkingDb, workingDb);
+                    connWorkingDb = GestionDb.ConnectionDb(connWorkingDb, workingDb);
 
                     // The connection must be open before ObtenirObjectif is called while this
                     // string is built.
@@ -254,7 +254,7 @@ namespace TableauDeBordOptimum
 
                     //top des marques 
 
-                    connWorkingDb = ToD.GestionDb.ConnectionDb(connWorkingDb, workingDb);
+                    connWorkingDb = GestionDb.ConnectionDb(connWorkingDb, workingDb);
 
                     requeteAPMa = "SELECT DISTINCTROW TOP " + topMarque + " qryStocksUnion.Marque AS Marque, round(Sum([Prix TTC]-RemiseC), 2) AS TotalTTC,  Round(Sum(([Prix TTC]-[remiseC])/(1+[txTVA]/100))) AS CA_HT, SUM(Operations.Quantite) AS Quantité FROM Caisse INNER JOIN (Operations INNER JOIN qryStocksUnion ON Operations.CodeBarre = qryStocksUnion.id ) ON Caisse.[N° Journalier] = Operations.CléCommune WHERE (((Caisse.[Date Vente])>=#" + debut + "# And (Caisse.[Date Vente])<=#" + fin + " 23:59:59#))AND Flag_Supprime = 0 AND (CodePDT LIKE 'MON' OR CodePDT LIKE 'SOL') group by Marque Order by Sum(Px_Vente) DESC;";
 
@@ -271,7 +271,7 @@ namespace TableauDeBordOptimum
 
                     // top mutuelles
 
-                    connWorkingDb = ToD.GestionDb.ConnectionDb(connWorkingDb, workingDb);
+                    connWorkingDb = GestionDb.ConnectionDb(connWorkingDb, workingDb);
 
                     requeteAPMu = "SELECT DISTINCTROW TOP " + topMut + " Caisse.[Nom Client] AS Mutuelle,  Round(Sum([Prix TTC]-RemiseC),2) AS PrixTTC,  Round(Sum(([Prix TTC]-[remiseC])/(1+[txTVA]/100))) AS CA_HT, SUM(Operations.Quantite) AS Quantité FROM Operations INNER JOIN Caisse ON Operations.[CléCommune] = Caisse.[N° Journalier] WHERE(((Caisse.[Date Vente]) >=#" + debut + "# And (Caisse.[Date Vente])<=#" + fin + " 23:59:59#) AND ((Operations.CodePDT)='DEC' Or (Operations.CodePDT)='MUT') AND ((Caisse.[Flag_Supprime])=False)) GROUP BY Caisse.[Nom Client] ORDER BY Sum(Operations.[Prix TTC]) DESC; ";
 

@@ -190,9 +190,8 @@ namespace TableauDeBordOptimum
             }
 
 
-            // Converted with the current culture, so the decimal separator follows the machine
-            // settings.
-            return realObjectif.ToString();
+            // Pasted into SQL, so written with a dot whatever the machine culture.
+            return realObjectif.ToString(CultureInfo.InvariantCulture);
         }
 
         private void ChargementObjectif()

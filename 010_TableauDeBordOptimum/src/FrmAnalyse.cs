@@ -319,7 +319,7 @@ namespace TableauDeBordOptimum
 
             //ChiffreDAffaire
             ChiffreDaffaire.FaireLesGraph(pbChargementReports, connWorkingDb, crvCAGlobal, crvCAVendeur, crvCaVendeurProduit,
-                crvCaConseillerProduit, crvCaProduit, crvCaConseiller, crvCaLl, crvCaProvenance, requeteCaG,
+                crvCaConseillerProduit, crvCaProduit, crvCaConseiller, crvCaProvenance, crvCaLl, requeteCaG,
                 requeteCaV, requeteCaC, requeteCaVP, requeteMap, requeteMag, requeteCaCP, requeteCaProd, requeteCaProv, requeteCaLL, requetePeriode,
                 requeteNomSociete, requeteAdresse1, requeteAdresse2, requeteCodePostal);
             

@@ -30,6 +30,11 @@ namespace AccessEngine
             IsNullCalls(t);
             Conversions(t);
             DateParts(t);
+            SubquerySemicolons(t);
+            NullComparisons(t);
+            SelectAliases(t);
+            UnionMembers(t);
+            Division(t);
             return Join(t);
         }
 
@@ -126,6 +131,7 @@ namespace AccessEngine
                     case Kind.Text: sb.Append('\'').Append(t.Text.Replace("'", "''")).Append('\''); break;
                     case Kind.Name: sb.Append('"').Append(t.Text.Replace("\"", "\"\"")).Append('"'); break;
                     case Kind.Word:
+                        if (prev != null && (prev.Kind == Kind.Word || prev.Kind == Kind.Number)) sb.Append(' ');
                         // N°, and a column after "table." (it may be an SQLite keyword), are quoted.
                         if (t.Text.IndexOf('°') >= 0 || t.Text.IndexOf('$') >= 0 || (prev != null && prev.Kind == Kind.Symbol && prev.Text == "."))
                             sb.Append('"').Append(t.Text).Append('"');
@@ -339,6 +345,106 @@ namespace AccessEngine
                     default: return null;
                 }
             });
+        }
+
+        /// <summary>A subquery written with its own ";" before its closing parenthesis: the ";" is dropped.</summary>
+        static void SubquerySemicolons(List<Token> t)
+        {
+            for (int i = t.Count - 1; i >= 0; i--)
+            {
+                int n = Next(t, i);
+                if (t[i].Is(";") && n >= 0 && t[n].Is(")")) t.RemoveAt(i);
+            }
+        }
+
+        /// <summary>x &lt;&gt; Null: x IS NOT NULL.</summary>
+        static void NullComparisons(List<Token> t)
+        {
+            for (int i = 0; i < t.Count; i++)
+            {
+                int n = Next(t, i);
+                if (t[i].Is("<>") && n >= 0 && t[n].Is("Null")) Replace(t, i, n, Raw("IS NOT NULL"));
+            }
+        }
+
+        /// <summary>A result column using the alias of another column of the same SELECT (Access allows it): the alias
+        /// is replaced by that column's expression. Subqueries are handled as SELECTs of their own.</summary>
+        static void SelectAliases(List<Token> t)
+        {
+            for (int s = t.Count - 1; s >= 0; s--)
+            {
+                if (!t[s].Is("SELECT")) continue;
+                var columns = new List<List<Token>> { new List<Token>() };
+                int depth = 0, end = s + 1;
+                for (; end < t.Count; end++)
+                {
+                    if (t[end].Is("(")) depth++;
+                    else if (t[end].Is(")") && --depth < 0) break;
+                    if (depth == 0 && (t[end].Is("FROM") || t[end].Is(";") || t[end].Is("UNION") || t[end].Is("WHERE"))) break;
+                    if (depth == 0 && t[end].Is(",")) { columns.Add(new List<Token>()); continue; }
+                    columns[columns.Count - 1].Add(t[end]);
+                }
+                var aliases = new Dictionary<string, List<Token>>(StringComparer.OrdinalIgnoreCase);
+                var owner = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase);
+                for (int c = 0; c < columns.Count; c++)
+                {
+                    var col = columns[c];
+                    int name = Prev(col, col.Count), kw = name > 0 ? Prev(col, name) : -1;
+                    if (kw < 0 || !col[kw].Is("AS") || (col[name].Kind != Kind.Word && col[name].Kind != Kind.Name)) continue;
+                    aliases[col[name].Text] = col.GetRange(0, kw);
+                    owner[col[name].Text] = c;
+                }
+                if (aliases.Count < 2) continue;
+                var result = new List<Token>();
+                for (int c = 0; c < columns.Count; c++)
+                {
+                    if (c > 0) result.Add(Raw(","));
+                    var col = columns[c];
+                    for (int i = 0, sub = 0; i < col.Count; i++)
+                    {
+                        if (col[i].Is("(") && (sub > 0 || (Next(col, i) >= 0 && col[Next(col, i)].Is("SELECT")))) sub++;
+                        else if (col[i].Is(")") && sub > 0) sub--;
+                        int n = Next(col, i);
+                        if (sub == 0 && (col[i].Kind == Kind.Word || col[i].Kind == Kind.Name) && aliases.ContainsKey(col[i].Text)
+                            && owner[col[i].Text] != c && !IsMember(col, i) && !(n >= 0 && (col[n].Is(".") || col[n].Is("(")))
+                            && !(Prev(col, i) >= 0 && col[Prev(col, i)].Is("AS")))
+                            result.AddRange(Build("(", aliases[col[i].Text], ")"));
+                        else result.Add(col[i]);
+                    }
+                }
+                t.RemoveRange(s + 1, end - s - 1);
+                t.InsertRange(s + 1, result);
+            }
+        }
+
+        /// <summary>(SELECT ...) UNION (SELECT ...): each parenthesised member becomes SELECT * FROM (SELECT ...).</summary>
+        static void UnionMembers(List<Token> t)
+        {
+            bool union = false;
+            for (int i = 0, depth = 0; i < t.Count; i++)
+            {
+                if (t[i].Is("(")) depth++;
+                else if (t[i].Is(")")) depth--;
+                else if (depth == 0 && t[i].Is("UNION")) union = true;
+            }
+            if (!union) return;
+            for (int i = t.Count - 1, depth = 0; i >= 0; i--)
+            {
+                if (t[i].Is(")")) depth++;
+                else if (t[i].Is("(") && --depth == 0)
+                {
+                    int n = Next(t, i), p = Prev(t, i);
+                    if (n >= 0 && t[n].Is("SELECT") && (p < 0 || t[p].Is("UNION") || t[p].Is("ALL")))
+                        t.Insert(i, Raw("SELECT * FROM "));
+                }
+            }
+        }
+
+        /// <summary>a / b divides as decimals, as in Access (SQLite divides two integers as integers).</summary>
+        static void Division(List<Token> t)
+        {
+            for (int i = 0; i < t.Count; i++)
+                if (t[i].Kind == Kind.Symbol && t[i].Text == "/") t[i] = Raw("*1.0/");
         }
 
         // ---------- token helpers ----------
