@@ -109,7 +109,7 @@ CREATE TABLE [Bordereau Mutuelle] (
 CREATE TABLE [Contrat Mutuelles] (
   Contrat_Cmu BIT DEFAULT 0,
   Lien INT,
-  N INT
+  [N°] INT
 );
 CREATE TABLE [Fichier des Mutuelles] (
   Compteur INT,
@@ -147,7 +147,7 @@ CREATE TABLE Sesam_Vitale (
   Date_Accident DATETIME,
   [Date_Maternité] DATETIME,
   Force_MAT BIT DEFAULT 0,
-  JustificationExo TEXT,
+  JustificationExo INT,
   JustificationExoneration TEXT,
   Lien INT,
   Migrant BIT DEFAULT 0,
@@ -159,19 +159,19 @@ CREATE TABLE Sesam_Vitale (
   Support_AT TEXT,
   Support_Txt TEXT,
   Type_Dossier TEXT,
-  codeALD TEXT,
+  codeALD INT,
   codeSrvAMOBenef TEXT,
   codeSrvAMOBenefCarte TEXT,
-  dateDebutDroitAMO TEXT,
-  dateFinDroitAMO TEXT,
-  dateFinMForcee TEXT,
-  dateFinMTheo TEXT,
+  dateDebutDroitAMO DATETIME,
+  dateFinDroitAMO DATETIME,
+  dateFinMForcee DATETIME,
+  dateFinMTheo DATETIME,
   datedebSrvAMOCarte TEXT,
   datefinSrvAMOCarte TEXT,
   dateledate TEXT,
   droitsOuvertsAMC BIT DEFAULT 0,
   droitsOuvertsAMO BIT DEFAULT 0,
-  feuilletAT TEXT,
+  feuilletAT BIT DEFAULT 0,
   modeSecur TEXT,
   natureAssurance TEXT,
   pieceJustifAMC TEXT,

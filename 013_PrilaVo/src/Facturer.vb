@@ -642,7 +642,7 @@ Public Class Facturer
 
     'Appeler chaque fois lors du changement de date de droits ou de la modif de l'exo
 
-    Private Sub Chb_Migrant_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Chb_Migrant_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chb_Migrant.CheckedChanged
         Hide_unHide_Exonerations()
     End Sub
 
@@ -758,7 +758,7 @@ Public Class Facturer
 
     End Function
 
-    Private Sub Cb_modeSecur_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Cb_modeSecur_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cb_modeSecur.SelectedValueChanged
         Dim modeSec As Byte
 
         Hide_unHide_Exonerations()
@@ -775,7 +775,7 @@ Public Class Facturer
     ''' <summary>
     ''' The rights label reads "DROITS OUVERTS" in every branch.
     ''' </summary>
-    Private Sub Chb_DroitsAMOOuverts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Chb_DroitsAMOOuverts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chb_DroitsAMOOuverts.CheckedChanged
         If Chb_DroitsAMOOuverts.Checked = True Then
             Select Case Chb_Migrant.Checked
                 Case True
@@ -794,7 +794,7 @@ Public Class Facturer
         End If
     End Sub
 
-    Private Sub Cb_AttestationAMO_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cb_AttestationAMO_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cb_AttestationAMO.SelectedValueChanged
         Hide_unhide_listeExo()
     End Sub
 
@@ -802,7 +802,7 @@ Public Class Facturer
         Sv_Facturation.update_retourFacturation()
     End Sub
 
-    Private Sub Cb_modeSecur_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cb_modeSecur_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cb_modeSecur.SelectedIndexChanged
         Hide_unhide_listeExo()
     End Sub
 

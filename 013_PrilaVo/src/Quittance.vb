@@ -25,7 +25,7 @@ Public Class Quittance
         Dim dateDateNuagePaper As Date, scNuFact As String = "", origineVersement As String = ""
         Dim mtRegle As Double = 0.0, dateReglement As Date, estVenteActive As Boolean = False, dateVente As Date
 
-        retour = tmp_Database.Search_infos_Dossiers(noFacture, dateFacture, tpAmo, tpAmc, mtFacture, dateTransmission, nuBatch, dateDateNuagePaper, scNuFact, origineVersement, mtRegle, dateReglement, estVenteActive, dateVente)
+        retour = tmp_Database.Search_infos_Dossiers(noFacture, dateFacture, tpAmc, tpAmo, mtFacture, dateTransmission, nuBatch, dateDateNuagePaper, scNuFact, origineVersement, mtRegle, dateReglement, estVenteActive, dateVente)
         ' CStr formats dates and amounts with the current culture, so the receipt text follows the
         ' machine's regional settings.
         Rv_Quittance.LocalReport.SetParameters(New Microsoft.Reporting.WinForms.ReportParameter("dateFacture", CStr(dateFacture)))

@@ -411,6 +411,7 @@ Partial Module Sv_Database
                 "'" & Dtfn & "' AS dateFin, '' AS idConvention, Date() as DateUpdate;"
         Tools.logs_prilavo("Insert_Infos_AMC_Manuelle - " & Query)
 
+        Connection.ConnectionString = "provider=Microsoft.ACE.OLEDB.12.0 ; data source = " & Accueil.ZtSvDb.Text & ";"
         cnt = Connection.CreateCommand()
         cnt.CommandText = Query
         Try

@@ -88,7 +88,6 @@ Partial Module Sv_Database
         Connection.ConnectionString = "provider=Microsoft.ACE.OLEDB.12.0 ; data source = " + Accueil.ZtSvDb.Text + ";"
         Dim sql As String = ""
         Dim dateexecution As Object = DBNull.Value
-        Dim datedette As String = ""
         If dateDette = Nothing Then
             dateexecution = DBNull.Value
         Else

@@ -582,7 +582,7 @@ Partial Module Sv_Facturation
         Dim init_Situation_Immatriculation As String = ""
         ' This call fills idcallFact, the key for the active situation lookup below, so it must
         ' run before get_SituationActive.
-        Sv_Database.Get_noFacturation_Error(idcallFact, RO_cleservice, i_Resultat_PartialRedo, RO_Va_date_de_partial_tp, RO_Va_date_de_final_tp, init_Situation_Immatriculation)
+        Sv_Database.Get_noFacturation(idcallFact, RO_cleservice, i_Resultat_PartialRedo, RO_Va_date_de_partial_tp, RO_Va_date_de_final_tp, init_Situation_Immatriculation)
         MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("numIdentFact"))
         MMarge_Omega.InnerText = idcallFact
 

@@ -321,7 +321,6 @@ Partial Module Sv_Facturation
 
             Dim reponsedata = sr.ReadToEnd.ToString
 
-            responseStream = HTTPRequest.GetRequestStream()
 
             responseStream = response.GetResponseStream()
 

@@ -60,14 +60,14 @@ Module Tools
         ReadXMLFromFile = True
     End Function
 
-    Public Function nzdbnull(ByRef m_v As Object, ByRef ch_Retour As Object) As String
+    Public Function nzdbnull(ByRef m_v As Object, Optional ByRef ch_Retour As Object = Nothing) As String
         If IsDBNull(m_v) Then
             nzdbnull = ch_Retour
         Else
             nzdbnull = m_v
         End If
     End Function
-    Public Function nz(ByRef m_v As Object, ByRef ch_Retour As Object) As String
+    Public Function nz(ByRef m_v As Object, Optional ByRef ch_Retour As Object = Nothing) As String
         If IsNothing(m_v) Then
             nz = ch_Retour
         Else

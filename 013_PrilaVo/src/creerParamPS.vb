@@ -97,7 +97,7 @@ Public Class creerParamPS
         g_emetteur()
 
     End Sub
-    Private Sub Lb_ListSituations_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Lb_ListSituations_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Lb_ListSituations.Click
         g_emetteur()
     End Sub
     Sub g_emetteur()

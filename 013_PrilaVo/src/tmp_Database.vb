@@ -322,6 +322,7 @@ Module tmp_Database
                 numContrat = Val(nzdbnull(reader("Mutuelle"), "0"))
                 Adresse1 = nzdbnull(reader("Adresse1"), "")
                 Adresse2 = nzdbnull(reader("Adresse2"), "")
+                CodePostal = nzdbnull(reader("Code Postal"), "")
                 Ville = nzdbnull(reader("Ville"), "")
                 Adherent = nzdbnull(reader("NumAdhérent"), "")
                 LienFamilial = nzdbnull(reader("LienFamilial"), "0")

@@ -1,0 +1,250 @@
+''' <summary>Invoicing-side jobs (receipt, unlocking, batches), run through PrilaVo.exe with the AREAFSE stand-in.</summary>
+Public Class FacturationTests
+
+    Private Shared ReadOnly Situation As XElement() = {New XElement("noFacturation", "123456789"), New XElement("noSituation", "1")}
+
+    Private Shared Function ShopWithService() As Shop
+        Dim shop As New Shop()
+        Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+        Call <extractFactures><facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture></facture></extractFactures>.Save(Path.Combine(shop.Cards, "factures.xml"))
+        shop.StartAreaFse()
+        Return shop
+    End Function
+
+    ' The receipt shows the practitioner, the invoice amounts (AMO and AMC each in its own place) and the beneficiary.
+    <Fact>
+    Public Sub ImprimeQuittanceShowsTheReceipt()
+        Using shop As New Shop()
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosCPS (Info_CPS_ID, Info_CPS_NUM_IDN, Info_CPS_CLE_IDN, Info_CPS_NOM_PRAT, Info_CPS_PNOM_PRAT) VALUES (1, '10001234567', '8', 'MARTIN', 'PAUL');")
+            shop.Exec(shop.Temporaire, "INSERT INTO T_Lunettes ([N°], CPAMTP, MutuelleTP, PXTOTALTTC, [NUMERO FACTURE], [Facture Editée le]) VALUES (5, 60, 90, 350, 'F000000123', '2024-03-05 00:00:00');" &
+                           "INSERT INTO T_Etat_Civil (Nom, [Prénom], [Sécurité sociale], Affiliation) VALUES ('DURAND', 'JEAN', '1800175123456', '017510001');" &
+                           "INSERT INTO Caisse_Securité_Sociale (Cle_Unique, [Libellé]) VALUES ('017510001', 'CPAM PARIS');")
+            shop.Run("imprimeQuittance", Situation.Concat({New XElement("option1", "5"), New XElement("option2", "O")}).ToArray(), Sub(p) Shop.Window("^Quittance$", 635, 476, "click 317 465"))
+            Dim shown = File.ReadAllLines(Path.Combine(shop.Dir, "report.txt"))
+            Assert.Contains("nuEmetteur=100012345678", shown)
+            Assert.Contains("tpAmo=60", shown)
+            Assert.Contains("tpAmc=90", shown)
+            Assert.Contains("mtFacture=350", shown)
+            Assert.Contains("noFacture=000000123", shown)
+            Assert.Contains("identificationAmo=CPAM PARIS (017510001)", shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeverouillerFactureGives350WithoutSituation()
+        Using shop As New Shop()
+            Dim response = shop.Run("deverouillerFacture", {New XElement("option1", "42"), New XElement("noFacturation", "123456789"), New XElement("noSituation", "0")},
+                                    Sub(p) Shop.Window("^Situation$", 200, 80, "key Return"))
+            Assert.Equal("350", Shop.Field(response, "codeErreur"))
+        End Using
+    End Sub
+
+    ' An invoice the service still holds unbatched is found (the code leaves the result as the session gave it); another gives 360.
+    <Fact>
+    Public Sub DeverouillerFactureFindsTheInvoiceOrGives360()
+        Using shop = ShopWithService()
+            Assert.Equal("0", Shop.Field(shop.Run("deverouillerFacture", Situation.Concat({New XElement("option1", "42")}).ToArray()), "codeErreur"))
+            Dim response = shop.Run("deverouillerFacture", Situation.Concat({New XElement("option1", "43")}).ToArray())
+            Assert.Equal("360", Shop.Field(response, "codeErreur"))
+            Assert.Equal("Facture non trouvée", Shop.Field(response, "libelleErreur"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TraiterLotAReconstituerAndCreerDreAnnulationGiveTheServiceCodes()
+        Using shop = ShopWithService()
+            Assert.Equal("0", Shop.Field(shop.Run("traiterLotAReconstituer", Situation.Concat({New XElement("option1", "LOT7"), New XElement("option2", "20240305"), New XElement("option3", "1")}).ToArray()), "codeErreur"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("traiterLotAReconstituer?") AndAlso c.EndsWith("&refLot=LOT7&dateLot=20240305&topRefaireLot=1"))
+            Assert.Equal("-40", Shop.Field(shop.Run("traiterLotAReconstituer", Situation), "codeErreur"))
+            Dim response = shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "42"), New XElement("option2", "20240305")}).ToArray(),
+                                    Sub(p) Shop.Window("^Annulation DRE$", 300, 80, "key Return"))
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Equal("-30", Shop.Field(shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "99"), New XElement("option2", "20240305")}).ToArray()), "codeErreur"))
+        End Using
+    End Sub
+
+    ' Of the invoices the service holds unbatched, one of the shop's is listed in Controle_Cat and the unknown one is deleted on the service.
+    <Fact>
+    Public Sub ListerFacturesListsTheShopInvoicesAndDeletesTheOthers()
+        Using shop As New Shop()
+            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+            Call <extractFactures>
+                     <facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture></facture>
+                     <facture><numFacture>000000077</numFacture><dateFacture>20240306</dateFacture></facture>
+                 </extractFactures>.Save(Path.Combine(shop.Cards, "factures.xml"))
+            shop.StartAreaFse()
+            shop.Exec(shop.Donnees, "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
+                      "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+            shop.Run("listerFactures", Situation)
+            Assert.Equal("DURAND|JEAN|42|20240305", String.Join("|", From c In {"Description", "Nom_Fournisseur", "Nb_enregistrements", "Nom_fichier"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM Controle_Cat")))
+            Assert.Equal(1L, shop.Scalar(shop.Temporaire, "SELECT COUNT(*) FROM Controle_Cat"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("supprimerFacture?") AndAlso c.Contains("numFacture=000000077&dateFacture=20240306"))
+            Assert.DoesNotContain(shop.Calls(), Function(c) c.Contains("numFacture=000000042"))
+        End Using
+    End Sub
+
+    ' A desynchronised invoice of the shop is listed in the Securiser window, whose button secures it on the service.
+    <Fact>
+    Public Sub SynchroniserSecuresTheDesynchronisedInvoices()
+        Using shop = ShopWithService()
+            shop.Exec(shop.Donnees, "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
+                      "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_TYPECERTIF, Info_Facture_TPAMO) VALUES ('42', 'Désynchro', 60);")
+            shop.Run("Synchroniser", Situation, Sub(p) Shop.Window("^Factures .*curiser$", 584, 317, "click 431 293"))
+            Assert.Equal("DURAND|42|20240305", String.Join("|", From c In {"Description", "Nb_enregistrements", "Nom_fichier"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM Controle_Cat")))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("securiserFacture?") AndAlso c.Contains("&numFacture=000000042&dateFacture=20240305&numSituation=1"))
+        End Using
+    End Sub
+
+    ' After a listing, the shop invoice sent in degraded mode has its prescription but not its care sheet: the missing one is reported.
+    <Fact>
+    Public Sub ControlePjReportsTheMissingDocuments()
+        Using shop = ShopWithService()
+            shop.Exec(shop.Donnees, "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
+                      "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_TYPECERTIF, Info_Facture_TPAMO) VALUES ('42', 'Dégrade', 60);" &
+                      "INSERT INTO T_InfosTalnevex (InfosTalneVex_NUMFAC, idDossier, typeDossier, InfosTalnevex_Nature) VALUES ('42', '501', 'O', 'ORDN');")
+            shop.Run("listerFactures", Situation)
+            shop.Run("controlePJ", Situation)
+            Assert.Equal("1|42|FSNC|DURAND JEAN", String.Join("|", From c In {"id_PJ", "numeroFacture", "Nature_PJ", "Reference_Client"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM TALNEVEX_Erreurs")))
+            Assert.Equal(1L, shop.Scalar(shop.Temporaire, "SELECT COUNT(*) FROM TALNEVEX_Erreurs"))
+        End Using
+    End Sub
+
+    ' The network's batch list: the batch, its invoice's slip and batch number, and the extraction time are stored.
+    <Fact>
+    Public Sub ExtraireLotsStoresTheBatches()
+        Using shop = ShopWithService()
+            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
+                     <extractLots><dateHeureGeneration>20240310120000</dateHeureGeneration>
+                         <lot><refLot>123</refLot><dateLot>20240306</dateLot><topDRE>0</topDRE><numIdentFact>123456789</numIdentFact>
+                             <numIdentSignataire>10001234567</numIdentSignataire><numOrgaDest>017510001</numOrgaDest><etatLot>TRANSMIS</etatLot>
+                             <dateHeureEtatLot>20240306180000</dateHeureEtatLot><diagAnomalie></diagAnomalie><traitAnomalie></traitAnomalie>
+                             <facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture><etatFacture>ACCEPTEE</etatFacture>
+                                 <dateHeureEtatFacture>20240307090000</dateHeureEtatFacture></facture>
+                         </lot>
+                     </extractLots></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireLots.xml"))
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_CODREG, Info_Facture_CODCAI, Info_Facture_CODCEN, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', '01', '751', '0001', 60, 350);")
+            shop.Run("extraireLots", Situation)
+            Assert.Equal("123|TRANSMIS", shop.Scalar(shop.Sv, "SELECT refLot || '|' || etatLot FROM T_InfosLots"))
+            Assert.Equal("123", CStr(shop.Scalar(shop.Sv, "SELECT Info_Facture_Nlot FROM T_InfosFacture")))
+            Assert.Equal("42|ACCEPTEE", shop.Scalar(shop.Sv, "SELECT Info_Bordereau_numFacture || '|' || etatFacture FROM T_InfosBordereaux"))
+            Assert.Equal("20240310120000", shop.Scalar(shop.Sv, "SELECT dernMajLots FROM T_InfoParam"))
+        End Using
+    End Sub
+
+    ' A payment return (dates as DDMMYY) rejecting invoice 42: the payment, its rejection and the extraction time are stored.
+    <Fact>
+    Public Sub ExtraireRspsStoresARejectedInvoice()
+        Using shop = ShopWithService()
+            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
+                     <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
+                         <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><typeDestFic>PS</typeDestFic><nomFic>RSP0001</nomFic>
+                             <dateFic>190324</dateFic><norme>580</norme><numMandat>1</numMandat><numDestRegl>123456789</numDestRegl><topRSPDRE>0</topRSPDRE>
+                             <RSP><dateComptable>190324</dateComptable><refLot>123</refLot><dateLot>060324</dateLot><numFacture>000000042</numFacture>
+                                 <dateFacture>050324</dateFacture><numSecu>1800175123456</numSecu><dateNaissBenef>150180</dateNaissBenef><rangNaiss>1</rangNaiss>
+                                 <nomBenef>DURAND</nomBenef><prenomBenef>JEAN</prenomBenef><typeRetour>02</typeRetour><risque>10</risque><numOC></numOC>
+                                 <lienArchiv></lienArchiv><libVirement1></libVirement1><libVirement2></libVirement2><opReglementAMC></opReglementAMC>
+                                 <traitementPartAMC></traitementPartAMC><totalPaiement>0</totalPaiement><totalAMO>0</totalAMO><totalAMC>0</totalAMC>
+                                 <totalMFI>0</totalMFI><totalAutrePaiement>0</totalAutrePaiement><premierRejet>A23</premierRejet><topRejet>1</topRejet><topDiffere>0</topDiffere>
+                                 <rejet><code>A23</code><libelle>Assuré inconnu</libelle><niveau>F</niveau><partConcernee>AMO</partConcernee><naturePresta>PAD</naturePresta>
+                                     <dateExec>050324</dateExec><numExec>10001234567</numExec><numLigne>1</numLigne><rangRejet>1</rangRejet><infoCompl></infoCompl></rejet>
+                             </RSP>
+                         </fichierRSP>
+                     </extractRSPs></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireRSPs.xml"))
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350);")
+            shop.Run("extraireRsps", Situation)
+            Assert.Equal("A23|Assuré inconnu|AMO", shop.Scalar(shop.Sv, "SELECT code || '|' || libelle || '|' || partConcernee FROM T_rsprejet"))
+            Assert.Equal(CLng(shop.Scalar(shop.Sv, "SELECT ID FROM T_rspPaiements WHERE numFacture = '42'")), CLng(shop.Scalar(shop.Sv, "SELECT Id_Rsp FROM T_rsprejet")))
+            Assert.Equal("20240320100000", shop.Scalar(shop.Sv, "SELECT dernMajRSP FROM T_InfoParam"))
+        End Using
+    End Sub
+
+    ' The record 12 (beneficiary, rights, prescription, one forced act of the dossier) after a card read:
+    ' Simuler only answers the priced invoice; Facturer posts it with the next number and stores it against the act.
+    <Fact>
+    Public Sub FacturerPostsTheInvoiceAndStoresItsTotals()
+        Using shop As New Shop()
+            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+            VitaleCard.Cv().Save(Path.Combine(shop.Cards, "cv.xml"))
+            shop.StartAreaFse()
+            shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil ([N°], Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation, Mutuelle) VALUES (12, 'DURAND', 'JEAN', '1800175123456', '1980-01-15 00:00:00', '1', '017510001', '0');" &
+                           "INSERT INTO T_Lunettes ([N°], Prescripteur, [Date Ordonnance], [Facture Editée le], [NUMERO FACTURE], PXTOTALTTC, CPAMTP, MutuelleTP, TiersPayant) VALUES (12, 'DR HOUSE', '2024-02-01 00:00:00', '2024-03-05 00:00:00', 'F000000042', 150, 7.22, 0, -1);")
+            shop.Exec(shop.Donnees, "INSERT INTO T_NumFacture (NumeroFacture) VALUES (41);" &
+                      "INSERT INTO Paramètres (nu, RaisonSociale, [PlafondSécu], ModeAvance) VALUES (1, 'OPTIQUE MARTIN', 3864, -1);" &
+                      "INSERT INTO Prescripteurs ([N°], Prescripteur, Genre, [Numéro], Numero_RPPS, codeSpecialite) VALUES (1, 'DR HOUSE', 3, '751234567', '10001112223', '15');" &
+                      "INSERT INTO Sesam_Vitale (Type_Dossier, Lien, modeSecur, natureAssurance, dateDebutDroitAMO, dateFinDroitAMO, pieceJustifAMO, pieceJustifAMC) VALUES ('O', 12, '1', '10', '2024-01-01 00:00:00', '2024-12-31 00:00:00', '4', '0');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage) VALUES (12, 1, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1);")
+            Call <OptimumClassicII><donneesActe><Acte><refLiaison>1</refLiaison><codeActe>VRT</codeActe><codeLPP>2203240</codeLPP><qualificatifDepense></qualificatifDepense>
+                                                       <montantNet>150</montantNet><MontantAMC>0</MontantAMC><nombreUnite>1</nombreUnite></Acte></donneesActe>
+                     <donneesTP><numeroMutuelle></numeroMutuelle><TPtotalAMC>0</TPtotalAMC></donneesTP></OptimumClassicII>.Save(Path.Combine(shop.Dir, "LORRONIX_facturer.XML"))
+            shop.Run("lireCV", Situation.Concat({New XElement("option1", "20240305")}).ToArray())
+            shop.Run("MettreAJourIdEtc", Situation.Concat({New XElement("option1", "12")}).ToArray())
+            Dim opts = Situation.Concat({New XElement("option1", "12"), New XElement("option2", "O"), New XElement("option3", "1"), New XElement("option5", "1"), New XElement("modeSecur", "1")}).ToArray()
+
+            shop.Run("Simuler", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("facturer?") AndAlso c.Contains("&topSimulation=1"))
+            Assert.Equal(0L, shop.Scalar(shop.Sv, "SELECT COUNT(*) FROM T_InfosFacture"))
+
+            Dim response = shop.Run("Facturer", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("facturer?") AndAlso c.Contains("&topSimulation=0"))
+            ' AMO part: LPP tariff 12.04 at 60 %.
+            Assert.Equal("42|150.0|7.22|0.0", shop.Scalar(shop.Sv, "SELECT Info_Facture_NUMFAC || '|' || Info_Facture_TOTALFAC || '|' || Info_Facture_TPAMO || '|' || Info_Facture_TPAMC FROM T_InfosFacture"))
+            Assert.Equal("2203240|7.22|150.0", shop.Scalar(shop.Sv, "SELECT Info_Facture_CODLPP || '|' || Info_DetailFacture_MtAMO || '|' || Info_DetailFacture_prixUnitaire FROM T_InfosDetailFacture"))
+
+            ' STS: the same invoice is sent to the AMC assistance instead.
+            shop.Run("STS", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
+            Assert.StartsWith("assistanceSTS?", shop.Calls().Last())
+        End Using
+    End Sub
+
+    ' Without the advanced mode the one button batches, files and transmits; with it (ModeAvance) each step has its
+    ' button and Télétransmettre only empties the mailbox.
+    <Fact>
+    Public Sub EmettreLotsBatchesFilesAndTransmits()
+        Using shop = ShopWithService()
+            shop.Exec(shop.Donnees, "INSERT INTO Paramètres (nu, ModeAvance) VALUES (1, 0);")
+            Dim response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 170"))
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre")))
+            shop.Exec(shop.Donnees, "UPDATE Paramètres SET ModeAvance = -1;")
+            File.Delete(Path.Combine(shop.Cards, "requests.log"))
+            response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 81", "click 794 125", "click 794 170"))
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre")))
+        End Using
+    End Sub
+
+    ' The attachments' states come from the service's TALNEVEX extraction; deletePJ removes an attachment only
+    ' when its state allows it (a new one), not an archived one.
+    <Fact>
+    Public Sub ExtraireTalnevexUpdatesTheStatesAndDeletePjFollowsThem()
+        Using shop = ShopWithService()
+            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
+                     <extractTALNEVEX>
+                         <dossier><codeAction>AUCUNE</codeAction><etatDossier>ARCHIVE</etatDossier><dateHeureEtatDossier>20240310120000</dateHeureEtatDossier>
+                             <diagnostic>OK</diagnostic><PJ><idPJ>77</idPJ></PJ></dossier>
+                         <dossier><codeAction>EN_COURS</codeAction><etatDossier>NEW</etatDossier><dateHeureEtatDossier>20240311120000</dateHeureEtatDossier>
+                             <diagnostic></diagnostic><PJ><idPJ>78</idPJ></PJ></dossier>
+                     </extractTALNEVEX></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireTALNEVEX.xml"))
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosTalnevex (InfosTalneVex_ID, idPJ, idDossier, InfosTalnevex_nom) VALUES (5, '77', '501', 'a.pdf'), (6, '78', '502', 'b.pdf');")
+            shop.Run("extraireTalnevex", Situation)
+            Assert.Equal("ARCHIVE|20240310120000|0|NEW|20240311120000|1", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_LibelError || '|' || dateHeureEtatDossier || '|' || C_Erreur, '|') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
+            shop.Run("deletePJ", Situation.Concat({New XElement("option5", "5"), New XElement("option8", "77")}).ToArray(), Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key Return"))
+            ' The confirmation opens on "Non": go back to "Oui" and confirm.
+            shop.Run("deletePJ", Situation.Concat({New XElement("option5", "6"), New XElement("option8", "78")}).ToArray(), Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key shift+Tab", "key Return"))
+            Assert.Equal("a.pdf", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalnevex_nom) FROM T_InfosTalnevex"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownAppelantStillWritesTheResponse()
+        Using shop As New Shop()
+            Dim response = shop.Run("inconnu", Situation)
+            Assert.Equal("inconnu", Shop.Field(response, "title"))
+            Assert.Equal("123456789", Shop.Field(response, "noFacturation"))
+        End Using
+    End Sub
+
+End Class
