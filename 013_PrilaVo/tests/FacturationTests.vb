@@ -238,6 +238,59 @@ Public Class FacturationTests
         End Using
     End Sub
 
+    ' Archived attachment PDF a.pdf, at the place the send loops rebuild from option1 and the row's path.
+    Private Shared Function ArchivedPdf(shop As Shop) As Byte()
+        Dim pdf As Byte() = Text.Encoding.ASCII.GetBytes("%PDF-1.4 ordonnance DURAND")
+        Dim folder As String = Path.Combine(shop.Dir, "Sv140Talnevex", "evex", "20")
+        Directory.CreateDirectory(folder)
+        File.WriteAllBytes(Path.Combine(folder, "a.pdf"), pdf)
+        shop.Exec(shop.Donnees, "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+        Return pdf
+    End Function
+
+    Private Shared Function Talnevex(id As Integer, nom As String, pointage As Integer) As String
+        Return "INSERT INTO T_InfosTalnevex (InfosTalneVex_ID, idDossier, InfosTalneVex_NUMFAC, InfosTalnevex_Nature, InfosTalneVex_Mode, InfosTalnevex_Chemin, InfosTalnevex_nom, InfosTalnevex_DateGeneration, InfosTalneVex_HreGeneration, Pointage) " &
+               "VALUES (" & id & ", '501', '42', 'FSNC', 'P', 'C:\Archives\Sv140Talnevex\202403\', '" & nom & "', '2024-03-05 00:00:00', '093000', " & pointage & ");"
+    End Function
+
+    ' The ajouterPJ calls (with the PDF in base64 in the posted pj document) and teletransmettre, in order.
+    Private Shared Sub AssertPostedThenTransmitted(shop As Shop, pdf As Byte())
+        Dim calls = shop.Calls().Where(Function(c) c.StartsWith("ajouterPJ?") OrElse c.StartsWith("teletransmettre?")).ToArray()
+        Assert.Equal(2, calls.Length)
+        Assert.Contains("numIdentFact=123456789&numFacture=000000042&dateFacture=20240305&pj=", calls(0))
+        Assert.Contains("<contenu>" & Convert.ToBase64String(pdf) & "</contenu>", Uri.UnescapeDataString(calls(0).Replace("+", " ")))
+        Assert.Contains("teletransmettre?", calls(1))
+        Assert.Contains("&numIdentFact=123456789&topEnvoyer=1", calls(1))
+    End Sub
+
+    ' Flagged unsent attachments: one posted and marked sent, one whose archived file is missing deleted; a row
+    ' not flagged stays as it is. Then the mailbox is teletransmitted.
+    <Fact>
+    Public Sub TransmettrePjPostsTheFlaggedAttachmentsThenTransmits()
+        Using shop = ShopWithService()
+            Dim pdf = ArchivedPdf(shop)
+            shop.Exec(shop.Sv, Talnevex(5, "a.pdf", -1) & Talnevex(6, "b.pdf", -1) & Talnevex(7, "a.pdf", 0))
+            Dim response = shop.Run("transmettrePJ", Situation.Concat({New XElement("option1", shop.Dir)}).ToArray())
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            AssertPostedThenTransmitted(shop, pdf)
+            Assert.Equal("5|0|0|OK|" & Date.Today.ToString("yyyy-MM-dd") & " 00:00:00;7|0|||", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_ID || '|' || Pointage || '|' || ifnull(C_Erreur, '') || '|' || ifnull(InfosTalneVex_LibelError, '') || '|' || ifnull(InfosTalneVex_DateEnvoi, ''), ';') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
+            Assert.False(String.IsNullOrEmpty(CStr(shop.Scalar(shop.Sv, "SELECT idPJ FROM T_InfosTalnevex WHERE InfosTalneVex_ID = 5"))))
+        End Using
+    End Sub
+
+    ' The single attachment of option2 is posted even though it is not flagged and was sent before; the others wait.
+    <Fact>
+    Public Sub TransmettrePjUniquePostsTheChosenAttachmentThenTransmits()
+        Using shop = ShopWithService()
+            Dim pdf = ArchivedPdf(shop)
+            shop.Exec(shop.Sv, Talnevex(5, "a.pdf", 0) & Talnevex(6, "a.pdf", -1) & "UPDATE T_InfosTalnevex SET InfosTalneVex_DateEnvoi = '2024-03-06 00:00:00' WHERE InfosTalneVex_ID = 5;")
+            Dim response = shop.Run("transmettrePJUnique", Situation.Concat({New XElement("option1", shop.Dir), New XElement("option2", "5")}).ToArray())
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            AssertPostedThenTransmitted(shop, pdf)
+            Assert.Equal("5|0|0|" & Date.Today.ToString("yyyy-MM-dd") & " 00:00:00;6|-1||", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_ID || '|' || Pointage || '|' || ifnull(C_Erreur, '') || '|' || ifnull(InfosTalneVex_DateEnvoi, ''), ';') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UnknownAppelantStillWritesTheResponse()
         Using shop As New Shop()

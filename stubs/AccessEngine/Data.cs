@@ -171,10 +171,10 @@ namespace AccessEngine
 
         protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
         {
-            var cmd = Build();
             var reader = NewReader();
-            reader.Init(cmd.ExecuteReader(behavior & ~CommandBehavior.CloseConnection), cmd,
-                (behavior & CommandBehavior.CloseConnection) != 0 ? connection : null);
+            using (var cmd = Build())
+            using (var inner = cmd.ExecuteReader(behavior & ~CommandBehavior.CloseConnection))
+                reader.Load(inner, (behavior & CommandBehavior.CloseConnection) != 0 ? connection : null);
             return reader;
         }
 
@@ -196,64 +196,130 @@ namespace AccessEngine
         }
     }
 
+    /// <summary>
+    /// Reads all its rows at ExecuteReader and releases the SQLite statement at once, so that (as in Access) another
+    /// connection may write to the table while the program still walks the reader.
+    /// </summary>
     public class AccessDataReader : DbDataReader
     {
-        DbDataReader inner;
-        IDisposable command;
-        AccessConnection closeWith;
-
-        internal void Init(DbDataReader inner, IDisposable command, AccessConnection closeWith)
+        class ResultSet
         {
-            this.inner = inner; this.command = command; this.closeWith = closeWith;
+            public string[] Names, TypeNames;
+            public Type[] Types;
+            public readonly List<object[]> Rows = new List<object[]>();
         }
 
-        public override int Depth { get { return inner.Depth; } }
-        public override int FieldCount { get { return inner.FieldCount; } }
-        public override bool HasRows { get { return inner.HasRows; } }
-        public override bool IsClosed { get { return inner.IsClosed; } }
-        public override int RecordsAffected { get { return inner.RecordsAffected; } }
+        readonly List<ResultSet> sets = new List<ResultSet>();
+        int set, row = -1, recordsAffected;
+        bool closed;
+        AccessConnection closeWith;
+
+        internal void Load(DbDataReader inner, AccessConnection closeWith)
+        {
+            this.closeWith = closeWith;
+            do
+            {
+                int n = inner.FieldCount;
+                var rs = new ResultSet { Names = new string[n], TypeNames = new string[n], Types = new Type[n] };
+                for (int i = 0; i < n; i++)
+                {
+                    rs.Names[i] = inner.GetName(i);
+                    rs.TypeNames[i] = inner.GetDataTypeName(i);
+                    rs.Types[i] = FieldType(inner, i);
+                }
+                if (n > 0)
+                    while (inner.Read())
+                    {
+                        var values = new object[n];
+                        for (int i = 0; i < n; i++) values[i] = Stored(inner, i);
+                        rs.Rows.Add(values);
+                    }
+                sets.Add(rs);
+            } while (inner.NextResult());
+            recordsAffected = inner.RecordsAffected;
+        }
+
+        ResultSet Current { get { return sets[set]; } }
+
+        public override int Depth { get { return 0; } }
+        public override int FieldCount { get { return Current.Names.Length; } }
+        public override bool HasRows { get { return Current.Rows.Count > 0; } }
+        public override bool IsClosed { get { return closed; } }
+        public override int RecordsAffected { get { return recordsAffected; } }
         public override object this[int ordinal] { get { return GetValue(ordinal); } }
         public override object this[string name] { get { return GetValue(GetOrdinal(name)); } }
 
         public override void Close()
         {
-            if (inner.IsClosed) return;
-            inner.Close();
-            command.Dispose();
+            if (closed) return;
+            closed = true;
             if (closeWith != null) closeWith.Close();
         }
 
-        public override string GetName(int ordinal) { return inner.GetName(ordinal); }
-        public override int GetOrdinal(string name) { return inner.GetOrdinal(name); }
-        public override string GetDataTypeName(int ordinal) { return inner.GetDataTypeName(ordinal); }
-        public override DataTable GetSchemaTable() { return inner.GetSchemaTable(); }
-        public override bool NextResult() { return inner.NextResult(); }
-        public override bool Read() { return inner.Read(); }
+        public override string GetName(int ordinal) { return Current.Names[ordinal]; }
+        public override string GetDataTypeName(int ordinal) { return Current.TypeNames[ordinal]; }
+        public override Type GetFieldType(int ordinal) { return Current.Types[ordinal]; }
         public override IEnumerator GetEnumerator() { return new DbEnumerator(this); }
 
-        public override Type GetFieldType(int ordinal)
+        /// <summary>As Mono.Data.Sqlite: case-insensitive, first match, -1 when there is none.</summary>
+        public override int GetOrdinal(string name)
         {
-            var t = inner.GetFieldType(ordinal);
-            if (t == typeof(long) && !IsBig(ordinal)) return typeof(int);
-            if (t == typeof(string) && IsDateColumn(ordinal)) return typeof(DateTime);
+            var names = Current.Names;
+            for (int i = 0; i < names.Length; i++)
+                if (string.Compare(name, names[i], true, CultureInfo.InvariantCulture) == 0) return i;
+            return -1;
+        }
+
+        public override DataTable GetSchemaTable()
+        {
+            var t = new DataTable("SchemaTable");
+            t.Columns.Add("ColumnName", typeof(string));
+            t.Columns.Add("ColumnOrdinal", typeof(int));
+            t.Columns.Add("DataType", typeof(Type));
+            t.Columns.Add("DataTypeName", typeof(string));
+            t.Columns.Add("AllowDBNull", typeof(bool));
+            for (int i = 0; i < FieldCount; i++) t.Rows.Add(GetName(i), i, GetFieldType(i), GetDataTypeName(i), true);
             return t;
         }
 
-        bool IsBig(int ordinal) { return (inner.GetDataTypeName(ordinal) ?? "").ToUpperInvariant().Contains("BIGINT"); }
+        public override bool NextResult()
+        {
+            if (closed || set + 1 >= sets.Count) return false;
+            set++;
+            row = -1;
+            return true;
+        }
 
-        bool IsDateColumn(int ordinal)
+        public override bool Read()
+        {
+            if (closed) throw new InvalidOperationException("Invalid attempt to call Read when reader is closed.");
+            if (row < Current.Rows.Count) row++;
+            return row < Current.Rows.Count;
+        }
+
+        static Type FieldType(DbDataReader inner, int ordinal)
+        {
+            var t = inner.GetFieldType(ordinal);
+            if (t == typeof(long) && !IsBig(inner, ordinal)) return typeof(int);
+            if (t == typeof(string) && IsDateColumn(inner, ordinal)) return typeof(DateTime);
+            return t;
+        }
+
+        static bool IsBig(DbDataReader inner, int ordinal) { return (inner.GetDataTypeName(ordinal) ?? "").ToUpperInvariant().Contains("BIGINT"); }
+
+        static bool IsDateColumn(DbDataReader inner, int ordinal)
         {
             var declared = (inner.GetDataTypeName(ordinal) ?? "").ToUpperInvariant();
             return declared.Contains("DATE") || declared.Contains("TIME");
         }
 
         /// <summary>Values as Access hands them back: Long as Int32, stored date text as DateTime, Yes/No as Boolean.</summary>
-        public override object GetValue(int ordinal)
+        static object Stored(DbDataReader inner, int ordinal)
         {
             object v;
             try { v = inner.GetValue(ordinal); }
             catch (FormatException) { return DBNull.Value; }   // text in a DATETIME column that is no date (e.g. '')
-            if (v is long && !IsBig(ordinal))
+            if (v is long && !IsBig(inner, ordinal))
             {
                 long l = (long)v;
                 if (l >= int.MinValue && l <= int.MaxValue) return (int)l;
@@ -265,6 +331,13 @@ namespace AccessEngine
                 if (Sql.TryParseStored(s, out d)) return d;
             }
             return v;
+        }
+
+        public override object GetValue(int ordinal)
+        {
+            if (closed) throw new InvalidOperationException("Invalid attempt to read when reader is closed.");
+            if (row < 0 || row >= Current.Rows.Count) throw new InvalidOperationException("No data exists for the row/column.");
+            return Current.Rows[row][ordinal];
         }
 
         public override int GetValues(object[] values)
@@ -289,11 +362,21 @@ namespace AccessEngine
         public override string GetString(int ordinal) { return Convert.ToString(Value(ordinal), CultureInfo.CurrentCulture); }
         public override long GetBytes(int ordinal, long dataOffset, byte[] buffer, int bufferOffset, int length)
         {
-            return inner.GetBytes(ordinal, dataOffset, buffer, bufferOffset, length);
+            var v = Value(ordinal);
+            var bytes = v as byte[] ?? System.Text.Encoding.UTF8.GetBytes(Convert.ToString(v, CultureInfo.InvariantCulture));
+            return Copy(bytes, dataOffset, buffer, bufferOffset, length);
         }
         public override long GetChars(int ordinal, long dataOffset, char[] buffer, int bufferOffset, int length)
         {
-            return inner.GetChars(ordinal, dataOffset, buffer, bufferOffset, length);
+            return Copy(Convert.ToString(Value(ordinal), CultureInfo.CurrentCulture).ToCharArray(), dataOffset, buffer, bufferOffset, length);
+        }
+
+        static long Copy<T>(T[] source, long offset, T[] buffer, int bufferOffset, int length)
+        {
+            if (buffer == null) return source.Length;
+            int n = (int)Math.Max(0, Math.Min(length, source.Length - offset));
+            Array.Copy(source, offset, buffer, bufferOffset, n);
+            return n;
         }
 
         object Value(int ordinal)

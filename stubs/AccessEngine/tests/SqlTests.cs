@@ -78,6 +78,22 @@ namespace AccessEngine.Tests
             Assert.Equal(1, Exec("DELETE E_Mail.E_Mail FROM E_Mail WHERE Lien = 2"));
         }
 
+        // As in Access, another connection may update the table a reader still walks.
+        [Fact]
+        public void SecondConnectionWritesWhileAReaderIsOpen()
+        {
+            var reader = new OleDbCommand("SELECT [N°], Nom FROM [Saisie des Clients] ORDER BY [N°]", cn).ExecuteReader();
+            using (var other = new OleDbConnection("Data Source=" + file))
+            {
+                other.Open();
+                while (reader.Read())
+                    new OleDbCommand("UPDATE [Saisie des Clients] SET Nom = Nom & 'X' WHERE [N°] = " + reader["n°"], other).ExecuteNonQuery();
+            }
+            reader.Close();
+            Assert.Equal("DupontX", Scalar("SELECT Nom FROM [Saisie des Clients] WHERE [N°] = 1"));
+            Assert.Equal("MartinX", Scalar("SELECT Nom FROM [Saisie des Clients] WHERE [N°] = 2"));
+        }
+
         [Fact]
         public void TopGoesToTheEndOfItsOwnQuery()
         {
