@@ -619,6 +619,7 @@ Public Class Hoyailink2API
     ' Bits 0 ... 15 identifying the application
     ' Corresponding bits are optional (not mandatory)
 
+    Public Const APPID_NONE As UInteger = 0
     Public Const APPID_HVCC_CENTERCENTER As UInteger = 1
     ''' <summary>
     ''' Each value is a single bit, so identifiers can be combined with Or and tested with And.

@@ -103,7 +103,7 @@ Public Class Logon
             Dim Status As New DRAVOVIA.LogonAssistant.Status
             ' LogonGui returns a state enum; assigning it to the string Retour stores its numeric
             ' text, which later checks compare with "0", "1" and "2".
-            Status = interf.LogonGui(rep.idTransaction, True, repTravail)
+            Status = interf.LogonGui(rep.idTransaction, repTravail)
             Stock.Retour = Status.State
 
             If Status.State = DRAVOVIA.LogonAssistant.Status.StatusError.Success Then 'Retour sans erreur
@@ -146,7 +146,8 @@ Public Class Logon
 
         ' LOAD makes no web call. The assistant opens directly on the caller's transaction id, and
         ' no file paths are set unless it succeeds.
-        Status = interf.LogonGui(Optimum.Interf.idTransaction, True, repTravail)
+        Status = interf.LogonGui(Optimum.Interf.idTransaction, repTravail)
+        Stock.Retour = Status.State
 
         If Status.State = DRAVOVIA.LogonAssistant.Status.StatusError.Success Then 'Retour sans erreur
             Stock.b2bOpticInfoFile = Parametre.f_getParam(Parametre.eParam.logonDirectory) & "\" & Optimum.Interf.idTransaction & "-b2bOpticInfo.xml"

@@ -434,7 +434,7 @@ Public Class Obnovik
         Dim forV As String
         Dim sessionIdent As String
         'Now
-        S_Now = Format(Year(Tmp_Now), "0000") & "-" & Format(Month(Tmp_Now), "00") & "-" & Format(Day(Tmp_Now), "00") & " " & Format(Hour(Tmp_Now), "00") & ":" & Format(Minute(Tmp_Now), "00") & ":" & Format(Second(Tmp_Now), "00")
+        S_Now = Format(Year(Tmp_Now), "0000") & "-" & Format(Month(Tmp_Now), "00") & "-" & Format(Microsoft.VisualBasic.Day(Tmp_Now), "00") & " " & Format(Hour(Tmp_Now), "00") & ":" & Format(Minute(Tmp_Now), "00") & ":" & Format(Second(Tmp_Now), "00")
 
         Dim readFichier As StreamReader
         Dim Ser As XmlSerializer
@@ -1092,7 +1092,7 @@ Public Class Obnovik
         Dim MyNow As Date = Now()
 
         ' The "00" format sets only a minimum width, so the year still shows all its digits.
-        DateCreate = Format(Year(MyNow), "00") & "-" & Format(Month(MyNow), "00") & "-" & Format(Day(Now), "00") & "T" & Format(Hour(MyNow), "00") & ":" & Format(Minute(MyNow), "00") & ":" & Format(Second(MyNow), "00")
+        DateCreate = Format(Year(MyNow), "00") & "-" & Format(Month(MyNow), "00") & "-" & Format(Microsoft.VisualBasic.Day(Now), "00") & "T" & Format(Hour(MyNow), "00") & ":" & Format(Minute(MyNow), "00") & ":" & Format(Second(MyNow), "00")
 
         W.WriteStartElement("settings")
         W.WriteElementString("manufacturer-code", "hcom")

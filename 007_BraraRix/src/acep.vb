@@ -222,10 +222,10 @@ Public Class ACEP
                     Else
                         leCote = "MINLEFTDIAMETER="
                     End If
+                    ' A diameter above 100 is divided by 100, e.g. 6500 gives 65. A value of 100 or
+                    ' less is written empty.
+                    sw.WriteLine(leCote & IIf(leVerre.Detail.diametrePhysique > 100, (leVerre.Detail.diametrePhysique / 100).ToString, ""))
                 Next
-                ' A diameter above 100 is divided by 100, e.g. 6500 gives 65. A value of 100 or
-                ' less is written empty.
-                sw.WriteLine(leCote & IIf(leVerre.Detail.diametrePhysique > 100, (leVerre.Detail.diametrePhysique / 100).ToString, ""))
                 sw.WriteLine("NAME=" & .etatCivil.Nom)
                 sw.WriteLine("PHONENUMBER1=")
                 sw.WriteLine("PHONENUMBER2=")

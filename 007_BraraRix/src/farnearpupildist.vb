@@ -27,7 +27,6 @@ End Class
 <GeneratedCodeAttribute("xsd", "4.0.30319.17929"), _
  SerializableAttribute(), _
  DebuggerStepThroughAttribute(), _
- DesignerCategoryAttribute("code"), _
  XmlTypeAttribute(Namespace:="", AnonymousType:=True)> _
 Public Enum farnearpdType
 

@@ -56,7 +56,7 @@ Public Class frmEditeur
         Dim sw As System.IO.StreamWriter
         Dim sContent As String
 
-        sw = New System.IO.StreamWriter(Application.StartupPath & "\LORRONIX_Params.xml")
+        sw = New System.IO.StreamWriter(Application.StartupPath & "\LORRONIX_params.xml")
         sContent = RTB.Text
 
         sw.Write(sContent)

@@ -286,9 +286,9 @@ Public Class frmMain
 #Region "AIDE CONTEXTUELLE"
     Private Sub aideContextuelle_Boutons_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btFichierAppel.MouseHover, btFichierReponse.MouseHover, btParamsLogon.MouseHover, btLancementAuto.MouseHover, btAcepShowLastFile.MouseHover, btAcepCreerExFile.MouseHover
 
-        ' The tooltip setting is compared without regard to case. Only the text "false" turns
-        ' tooltips off; any other value keeps them.
-        If Parametre.f_getParam(Parametre.eParam.afficheInfoBulles).ToLower = "false" Then
+        ' The tooltip setting is stored as "1" or "0". Only "0" turns tooltips off; any other
+        ' value keeps them.
+        If Parametre.f_getParam(Parametre.eParam.afficheInfoBulles).ToLower = "0" Then
             ToolTip1.RemoveAll()
             Exit Sub
         End If
@@ -399,13 +399,14 @@ Public Class frmMain
                 _Logon = New Logon
                 DerniereInformation = _Logon.f_start(Optimum)
                 tsbFichierRetour.Enabled = True
-                ' Only when f_isErrorFile returns True is the response parsed. When it returns
-                ' False, the status bar reports a web-service error.
-                If Not _Logon.f_isErrorFile(DerniereInformation) Then
+                ' The Logon service reply is checked: an error item is reported in the status bar,
+                ' otherwise the reply is parsed.
+                Dim fichierReponseLogon As String = Parametre.f_getParam(Parametre.eParam.logonDirectory) & "\" & Parametre.f_getParam(Parametre.eParam.logonFileResponse)
+                If _Logon.f_isErrorFile(fichierReponseLogon) Then
                     tss.Text = "Une erreur est remontée par le webService"
                 Else
                     Dim rep As New Reponse
-                    rep.f_getObject(DerniereInformation, iInterface.eTypeInterface.LOGON)
+                    rep.f_getObject(fichierReponseLogon, iInterface.eTypeInterface.LOGON)
 
                     ' OTHER means the response file could not be interpreted, so no title, status
                     ' or transaction number is shown.

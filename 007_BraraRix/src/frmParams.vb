@@ -16,7 +16,7 @@ Public Class frmParams
     Private Sub chargeParams()
         ' When the parameters file is missing, every box is left empty and the raw XML editor
         ' button is disabled. Nothing is read from Parametre.
-        If Not System.IO.File.Exists(Application.StartupPath & "\LORRONIX_Params.xml") Then
+        If Not System.IO.File.Exists(Application.StartupPath & "\LORRONIX_params.xml") Then
             btEditeXML.Enabled = False
             Exit Sub
         End If
@@ -353,7 +353,7 @@ Public Class frmParams
                 leParametre = Parametre.eParam.acepDirectory
             Case "txtObnovikDirectory"
                 leRepertoire = txtObnovikDirectory.Text
-                ' attention pas changé (évite de sauvegarder deux fois dans obnovik)
+                leParametre = Parametre.eParam.obnovikDirectory
         End Select
         ' A missing folder is not saved. The text is selected again for correction.
         If IO.Directory.Exists(leRepertoire) = False Then
