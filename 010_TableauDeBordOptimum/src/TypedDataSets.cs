@@ -2,12 +2,12 @@
 // (GestionDb.Remplissage fills Tables[0]); columns are the aliases of the queries in FrmAnalyse.2.cs.
 namespace TableauDeBordOptimum
 {
-    public partial class dsChiffreDaffaire : global::System.Data.DataSet
+    // The header tables every report shows (period, company name, the two address lines, postcode),
+    // written once here and added by each DataSet after its own tables.
+    public abstract partial class DataSetEnTete : global::System.Data.DataSet
     {
-        public dsChiffreDaffaire()
+        protected void AjouterEnTete()
         {
-            this.DataSetName = "dsChiffreDaffaire";
-            base.Tables.Add(new ChiffreDaffaireDataTable());
             base.Tables.Add(new DateDataTable());
             base.Tables.Add(new NomEntrepriseDataTable());
             base.Tables.Add(new Adresse1DataTable());
@@ -15,12 +15,67 @@ namespace TableauDeBordOptimum
             base.Tables.Add(new CodePostalDataTable());
         }
 
-        public ChiffreDaffaireDataTable ChiffreDaffaire => (ChiffreDaffaireDataTable)base.Tables["ChiffreDaffaire"];
         public DateDataTable Date => (DateDataTable)base.Tables["Date"];
         public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
         public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
         public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
         public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
+
+        public partial class DateDataTable : global::System.Data.DataTable
+        {
+            public DateDataTable()
+            {
+                this.TableName = "Date";
+                this.Columns.Add("debut", typeof(System.DateTime));
+                this.Columns.Add("fin", typeof(System.DateTime));
+            }
+        }
+
+        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
+        {
+            public NomEntrepriseDataTable()
+            {
+                this.TableName = "NomEntreprise";
+                this.Columns.Add("val", typeof(string));
+            }
+        }
+
+        public partial class Adresse1DataTable : global::System.Data.DataTable
+        {
+            public Adresse1DataTable()
+            {
+                this.TableName = "Adresse1";
+                this.Columns.Add("val", typeof(string));
+            }
+        }
+
+        public partial class Adresse2DataTable : global::System.Data.DataTable
+        {
+            public Adresse2DataTable()
+            {
+                this.TableName = "Adresse2";
+                this.Columns.Add("val", typeof(string));
+            }
+        }
+
+        public partial class CodePostalDataTable : global::System.Data.DataTable
+        {
+            public CodePostalDataTable()
+            {
+                this.TableName = "CodePostal";
+                this.Columns.Add("val", typeof(string));
+            }
+        }
+    }
+
+    public partial class dsChiffreDaffaire : DataSetEnTete
+    {
+        public dsChiffreDaffaire()
+        {
+            this.DataSetName = "dsChiffreDaffaire";
+            base.Tables.Add(new ChiffreDaffaireDataTable());
+            this.AjouterEnTete();
+        }
 
         public partial class ChiffreDaffaireDataTable : global::System.Data.DataTable
         {
@@ -32,128 +87,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CAAnt", typeof(double));
                 this.Columns.Add("Reste", typeof(double));
             }
-
-            internal ChiffreDaffaireDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireVendeur : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireVendeur : DataSetEnTete
     {
         public dsChiffreDaffaireVendeur()
         {
             this.DataSetName = "dsChiffreDaffaireVendeur";
             base.Tables.Add(new VendeurDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public VendeurDataTable Vendeur => (VendeurDataTable)base.Tables["Vendeur"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class VendeurDataTable : global::System.Data.DataTable
         {
@@ -168,128 +112,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CaDif", typeof(double));
                 this.Columns.Add("% Remise", typeof(double));
             }
-
-            internal VendeurDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireConseiller : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireConseiller : DataSetEnTete
     {
         public dsChiffreDaffaireConseiller()
         {
             this.DataSetName = "dsChiffreDaffaireConseiller";
             base.Tables.Add(new ConseillerDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public ConseillerDataTable Conseiller => (ConseillerDataTable)base.Tables["Conseiller"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class ConseillerDataTable : global::System.Data.DataTable
         {
@@ -304,128 +137,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CaDif", typeof(double));
                 this.Columns.Add("% Remise", typeof(double));
             }
-
-            internal ConseillerDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireVendeurProduit : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireVendeurProduit : DataSetEnTete
     {
         public dsChiffreDaffaireVendeurProduit()
         {
             this.DataSetName = "dsChiffreDaffaireVendeurProduit";
             base.Tables.Add(new VendeurProduitDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public VendeurProduitDataTable VendeurProduit => (VendeurProduitDataTable)base.Tables["VendeurProduit"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class VendeurProduitDataTable : global::System.Data.DataTable
         {
@@ -441,128 +163,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("% Remise", typeof(double));
                 this.Columns.Add("Produit", typeof(string));
             }
-
-            internal VendeurProduitDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireConseillerProduit : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireConseillerProduit : DataSetEnTete
     {
         public dsChiffreDaffaireConseillerProduit()
         {
             this.DataSetName = "dsChiffreDaffaireConseillerProduit";
             base.Tables.Add(new ConseillerProduitDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public ConseillerProduitDataTable ConseillerProduit => (ConseillerProduitDataTable)base.Tables["ConseillerProduit"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class ConseillerProduitDataTable : global::System.Data.DataTable
         {
@@ -578,128 +189,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("% Remise", typeof(double));
                 this.Columns.Add("Produit", typeof(string));
             }
-
-            internal ConseillerProduitDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireProduit : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireProduit : DataSetEnTete
     {
         public dsChiffreDaffaireProduit()
         {
             this.DataSetName = "dsChiffreDaffaireProduit";
             base.Tables.Add(new ProduitDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public ProduitDataTable Produit => (ProduitDataTable)base.Tables["Produit"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class ProduitDataTable : global::System.Data.DataTable
         {
@@ -711,128 +211,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Pourcent", typeof(double));
                 this.Columns.Add("CA_HT", typeof(double));
             }
-
-            internal ProduitDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireLL : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireLL : DataSetEnTete
     {
         public dsChiffreDaffaireLL()
         {
             this.DataSetName = "dsChiffreDaffaireLL";
             base.Tables.Add(new LunetteLentilleDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public LunetteLentilleDataTable LunetteLentille => (LunetteLentilleDataTable)base.Tables["LunetteLentille"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class LunetteLentilleDataTable : global::System.Data.DataTable
         {
@@ -845,128 +234,19 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CompteDeType_Dossier", typeof(double));
                 this.Columns.Add("CA_HT", typeof(double));
             }
-
-            internal LunetteLentilleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsChiffreDaffaireProvenance : global::System.Data.DataSet
+    public partial class dsChiffreDaffaireProvenance : DataSetEnTete
     {
         public dsChiffreDaffaireProvenance()
         {
             this.DataSetName = "dsChiffreDaffaireProvenance";
             base.Tables.Add(new ProvenanceDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public ProvenanceDataTable Provenance => (ProvenanceDataTable)base.Tables["Provenance"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class ProvenanceDataTable : global::System.Data.DataTable
         {
@@ -978,128 +258,19 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CA_HT", typeof(double));
                 this.Columns.Add("Nombre", typeof(double));
             }
-
-            internal ProvenanceDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseMarque : global::System.Data.DataSet
+    public partial class dsAnalyseMarque : DataSetEnTete
     {
         public dsAnalyseMarque()
         {
             this.DataSetName = "dsAnalyseMarque";
             base.Tables.Add(new MarquesDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public MarquesDataTable Marques => (MarquesDataTable)base.Tables["Marques"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class MarquesDataTable : global::System.Data.DataTable
         {
@@ -1111,128 +282,19 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CA_HT", typeof(double));
                 this.Columns.Add("Quantité", typeof(double));
             }
-
-            internal MarquesDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseMutuelle : global::System.Data.DataSet
+    public partial class dsAnalyseMutuelle : DataSetEnTete
     {
         public dsAnalyseMutuelle()
         {
             this.DataSetName = "dsAnalyseMutuelle";
             base.Tables.Add(new MutuelleDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public MutuelleDataTable Mutuelle => (MutuelleDataTable)base.Tables["Mutuelle"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class MutuelleDataTable : global::System.Data.DataTable
         {
@@ -1244,128 +306,19 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CA_HT", typeof(double));
                 this.Columns.Add("Quantité", typeof(double));
             }
-
-            internal MutuelleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseFournisseur : global::System.Data.DataSet
+    public partial class dsAnalyseFournisseur : DataSetEnTete
     {
         public dsAnalyseFournisseur()
         {
             this.DataSetName = "dsAnalyseFournisseur";
             base.Tables.Add(new AnalyseFournisseurDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public AnalyseFournisseurDataTable AnalyseFournisseur => (AnalyseFournisseurDataTable)base.Tables["AnalyseFournisseur"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class AnalyseFournisseurDataTable : global::System.Data.DataTable
         {
@@ -1377,128 +330,17 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("CA_HT", typeof(double));
                 this.Columns.Add("Quantité", typeof(double));
             }
-
-            internal AnalyseFournisseurDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseClientele : global::System.Data.DataSet
+    public partial class dsAnalyseClientele : DataSetEnTete
     {
         public dsAnalyseClientele()
         {
             this.DataSetName = "dsAnalyseClientele";
             base.Tables.Add(new ClienteleDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
-
-        public ClienteleDataTable Clientele => (ClienteleDataTable)base.Tables["Clientele"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class ClienteleDataTable : global::System.Data.DataTable
         {
@@ -1508,110 +350,10 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Civilite", typeof(string));
                 this.Columns.Add("Total", typeof(double));
             }
-
-            internal ClienteleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseTranche : global::System.Data.DataSet
+    public partial class dsAnalyseTranche : DataSetEnTete
     {
         public dsAnalyseTranche()
         {
@@ -1619,21 +361,12 @@ namespace TableauDeBordOptimum
             base.Tables.Add(new TrancheGlobaleDataTable());
             base.Tables.Add(new TranchePeriodeDataTable());
             base.Tables.Add(new TranchePeriodeLentilleDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public TrancheGlobaleDataTable TrancheGlobale => (TrancheGlobaleDataTable)base.Tables["TrancheGlobale"];
         public TranchePeriodeDataTable TranchePeriode => (TranchePeriodeDataTable)base.Tables["TranchePeriode"];
         public TranchePeriodeLentilleDataTable TranchePeriodeLentille => (TranchePeriodeLentilleDataTable)base.Tables["TranchePeriodeLentille"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class TrancheGlobaleDataTable : global::System.Data.DataTable
         {
@@ -1648,15 +381,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("de 17 à 35 ans", typeof(double));
                 this.Columns.Add("de 36 à 55 ans", typeof(double));
                 this.Columns.Add("plus de 55 ans", typeof(double));
-            }
-
-            internal TrancheGlobaleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -1674,15 +398,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("de 36 à 55 ans", typeof(double));
                 this.Columns.Add("plus de 55 ans", typeof(double));
             }
-
-            internal TranchePeriodeDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
 
         public partial class TranchePeriodeLentilleDataTable : global::System.Data.DataTable
@@ -1699,128 +414,19 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("de 36 à 55 ans", typeof(double));
                 this.Columns.Add("plus de 55 ans", typeof(double));
             }
-
-            internal TranchePeriodeLentilleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalyseNc : global::System.Data.DataSet
+    public partial class dsAnalyseNc : DataSetEnTete
     {
         public dsAnalyseNc()
         {
             this.DataSetName = "dsAnalyseNc";
             base.Tables.Add(new DonneesDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public DonneesDataTable Donnees => (DonneesDataTable)base.Tables["Donnees"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class DonneesDataTable : global::System.Data.DataTable
         {
@@ -1830,130 +436,21 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Lunette", typeof(double));
                 this.Columns.Add("Lentille", typeof(double));
             }
-
-            internal DonneesDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsDevis : global::System.Data.DataSet
+    public partial class dsDevis : DataSetEnTete
     {
         public dsDevis()
         {
             this.DataSetName = "dsDevis";
             base.Tables.Add(new DevisLunetteDataTable());
             base.Tables.Add(new DevisDetailDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public DevisLunetteDataTable DevisLunette => (DevisLunetteDataTable)base.Tables["DevisLunette"];
         public DevisDetailDataTable DevisDetail => (DevisDetailDataTable)base.Tables["DevisDetail"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class DevisLunetteDataTable : global::System.Data.DataTable
         {
@@ -1963,15 +460,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("QteTotal", typeof(double));
                 this.Columns.Add("Valide", typeof(double));
                 this.Columns.Add("PourcentageValide", typeof(double));
-            }
-
-            internal DevisLunetteDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -1985,110 +473,10 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Valide", typeof(double));
                 this.Columns.Add("PourcentageValide", typeof(double));
             }
-
-            internal DevisDetailDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsDll : global::System.Data.DataSet
+    public partial class dsDll : DataSetEnTete
     {
         public dsDll()
         {
@@ -2100,11 +488,7 @@ namespace TableauDeBordOptimum
             base.Tables.Add(new LentilleDataTable());
             base.Tables.Add(new OffreCoDataTable());
             base.Tables.Add(new TypeEquipementDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public LunetteDataTable Lunette => (LunetteDataTable)base.Tables["Lunette"];
@@ -2114,11 +498,6 @@ namespace TableauDeBordOptimum
         public LentilleDataTable Lentille => (LentilleDataTable)base.Tables["Lentille"];
         public OffreCoDataTable OffreCo => (OffreCoDataTable)base.Tables["OffreCo"];
         public TypeEquipementDataTable TypeEquipement => (TypeEquipementDataTable)base.Tables["TypeEquipement"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class LunetteDataTable : global::System.Data.DataTable
         {
@@ -2128,15 +507,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Qte", typeof(double));
                 this.Columns.Add("Ca", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
-            }
-
-            internal LunetteDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -2149,15 +519,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Ca", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
             }
-
-            internal CompletDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
 
         public partial class PlusCentDataTable : global::System.Data.DataTable
@@ -2168,15 +529,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Qte", typeof(double));
                 this.Columns.Add("Ca", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
-            }
-
-            internal PlusCentDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -2189,15 +541,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Px", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
             }
-
-            internal DetailMontureDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
 
         public partial class LentilleDataTable : global::System.Data.DataTable
@@ -2209,15 +552,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Ca", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
             }
-
-            internal LentilleDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
 
         public partial class OffreCoDataTable : global::System.Data.DataTable
@@ -2228,15 +562,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("Nb", typeof(double));
                 this.Columns.Add("Ca", typeof(double));
                 this.Columns.Add("Moyenne", typeof(double));
-            }
-
-            internal OffreCoDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -2250,130 +575,21 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("TotalTTC", typeof(double));
                 this.Columns.Add("MoyenneDeTotal_Ca", typeof(double));
             }
-
-            internal TypeEquipementDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
         }
     }
 
-    public partial class dsAnalysePrescripteur : global::System.Data.DataSet
+    public partial class dsAnalysePrescripteur : DataSetEnTete
     {
         public dsAnalysePrescripteur()
         {
             this.DataSetName = "dsAnalysePrescripteur";
             base.Tables.Add(new PrescripteurLunDataTable());
             base.Tables.Add(new PrescripteurLenDataTable());
-            base.Tables.Add(new DateDataTable());
-            base.Tables.Add(new NomEntrepriseDataTable());
-            base.Tables.Add(new Adresse1DataTable());
-            base.Tables.Add(new Adresse2DataTable());
-            base.Tables.Add(new CodePostalDataTable());
+            this.AjouterEnTete();
         }
 
         public PrescripteurLunDataTable PrescripteurLun => (PrescripteurLunDataTable)base.Tables["PrescripteurLun"];
         public PrescripteurLenDataTable PrescripteurLen => (PrescripteurLenDataTable)base.Tables["PrescripteurLen"];
-        public DateDataTable Date => (DateDataTable)base.Tables["Date"];
-        public NomEntrepriseDataTable NomEntreprise => (NomEntrepriseDataTable)base.Tables["NomEntreprise"];
-        public Adresse1DataTable Adresse1 => (Adresse1DataTable)base.Tables["Adresse1"];
-        public Adresse2DataTable Adresse2 => (Adresse2DataTable)base.Tables["Adresse2"];
-        public CodePostalDataTable CodePostal => (CodePostalDataTable)base.Tables["CodePostal"];
 
         public partial class PrescripteurLunDataTable : global::System.Data.DataTable
         {
@@ -2383,15 +599,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("nb", typeof(double));
                 this.Columns.Add("Prescripteur", typeof(string));
                 this.Columns.Add("CA", typeof(double));
-            }
-
-            internal PrescripteurLunDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
 
@@ -2403,106 +610,6 @@ namespace TableauDeBordOptimum
                 this.Columns.Add("nb", typeof(double));
                 this.Columns.Add("Prescripteur", typeof(string));
                 this.Columns.Add("CA", typeof(double));
-            }
-
-            internal PrescripteurLenDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class DateDataTable : global::System.Data.DataTable
-        {
-            public DateDataTable()
-            {
-                this.TableName = "Date";
-                this.Columns.Add("debut", typeof(System.DateTime));
-                this.Columns.Add("fin", typeof(System.DateTime));
-            }
-
-            internal DateDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class NomEntrepriseDataTable : global::System.Data.DataTable
-        {
-            public NomEntrepriseDataTable()
-            {
-                this.TableName = "NomEntreprise";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal NomEntrepriseDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse1DataTable : global::System.Data.DataTable
-        {
-            public Adresse1DataTable()
-            {
-                this.TableName = "Adresse1";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse1DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class Adresse2DataTable : global::System.Data.DataTable
-        {
-            public Adresse2DataTable()
-            {
-                this.TableName = "Adresse2";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal Adresse2DataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
-            }
-        }
-
-        public partial class CodePostalDataTable : global::System.Data.DataTable
-        {
-            public CodePostalDataTable()
-            {
-                this.TableName = "CodePostal";
-                this.Columns.Add("val", typeof(string));
-            }
-
-            internal CodePostalDataTable(global::System.Data.DataTable table) : this()
-            {
-                this.Merge(table, false, global::System.Data.MissingSchemaAction.Add);
-            }
-
-            internal void InitVars()
-            {
             }
         }
     }
