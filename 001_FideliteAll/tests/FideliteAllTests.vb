@@ -83,14 +83,23 @@ Public Class FideliteAllTests
             New XElement("option1", "fid"), New XElement("option2", "secret"),
             New XElement("option3", "127.0.0.1:" & ftpPort), New XElement("option4", "OPT"))
         request.Save(Path.Combine(Dir, "LORRONIX_Request_FidALL.XML"))
-        ' A display of its own, so that the Return keys reach only this program's message boxes.
-        Using x As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 1024x768x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        ' A display of its own, so that the Return keys reach only this program's message boxes. -noreset: without
+        ' it Xvfb resets whenever its last client leaves (each xdotool before the exe connects), and a client
+        ' connecting during a reset fails to open the display.
+        Using x As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -noreset -screen 0 1024x768x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim display As String = ":" & x.StandardOutput.ReadLine().Trim()
             Try
-                Dim psi As New ProcessStartInfo("mono", "FideliteAll.exe") With {.WorkingDirectory = Dir, .UseShellExecute = False}
+                Dim psi As New ProcessStartInfo("mono", "FideliteAll.exe") With {.WorkingDirectory = Dir, .UseShellExecute = False,
+                    .RedirectStandardOutput = True, .RedirectStandardError = True}
                 psi.EnvironmentVariables("MONO_IOMAP") = "all"
                 psi.EnvironmentVariables("DISPLAY") = display
-                Using p As Process = Process.Start(psi)
+                Dim output As New Text.StringBuilder()
+                Using p As New Process With {.StartInfo = psi}
+                    AddHandler p.OutputDataReceived, Sub(s, e) Append(output, e.Data)
+                    AddHandler p.ErrorDataReceived, Sub(s, e) Append(output, e.Data)
+                    p.Start()
+                    p.BeginOutputReadLine()
+                    p.BeginErrorReadLine()
                     For i As Integer = 1 To 60
                         If p.WaitForExit(1000) Then Exit For
                         Dim k As New ProcessStartInfo("xdotool", "key Return") With {.UseShellExecute = False}
@@ -99,15 +108,26 @@ Public Class FideliteAllTests
                             key.WaitForExit()
                         End Using
                     Next
-                    If Not p.HasExited Then p.Kill()
-                    Assert.True(p.HasExited)
+                    Dim ended As Boolean = p.HasExited
+                    If Not ended Then p.Kill()
+                    p.WaitForExit()
+                    SyncLock output
+                        Assert.True(ended, "the exe did not end on display " & display & vbLf & output.ToString())
+                    End SyncLock
                 End Using
             Finally
                 x.Kill()
+                x.WaitForExit()
             End Try
         End Using
         Return XElement.Load(Path.Combine(Dir, "LORRONIX_Response_FidALL.xml"))
     End Function
+
+    Private Shared Sub Append(output As Text.StringBuilder, line As String)
+        SyncLock output
+            output.AppendLine(line)
+        End SyncLock
+    End Sub
 
     Private Shared Function FreePort() As Integer
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
@@ -121,8 +141,13 @@ Public Class FideliteAllTests
         Dim root As String = Path.Combine(Dir, "ftproot")
         Directory.CreateDirectory(root)
         Dim port As Integer = FreePort()
-        Using ftp As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3",
-                "-m pyftpdlib -i 127.0.0.1 -p " & port & " -u fid -P secret -w -d """ & root & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+        ' The exe may end before the server has read the whole upload: the server logs "STOR ... completed=" once
+        ' the file is written and closed, and is stopped only then.
+        Dim stored As New ManualResetEvent(False)
+        Using ftp As New Process With {.StartInfo = New ProcessStartInfo("/usr/bin/python3",
+                "-m pyftpdlib -i 127.0.0.1 -p " & port & " -u fid -P secret -w -d """ & root & """") With {.UseShellExecute = False, .RedirectStandardError = True}}
+            AddHandler ftp.ErrorDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains(" STOR ") AndAlso e.Data.Contains("completed=") Then stored.Set()
+            ftp.Start()
             ftp.BeginErrorReadLine()
             For i As Integer = 1 To 100
                 Try
@@ -135,8 +160,12 @@ Public Class FideliteAllTests
             Next
             Try
                 response = Run(port)
+                stored.WaitOne(30000)
             Finally
                 ftp.Kill()
+                ' Until the end of its output, the reader of the server's log still holds that pipe's descriptor, whose
+                ' number the next file opened here could take (and lose its content to that reader).
+                ftp.WaitForExit()
             End Try
         End Using
         Dim uploaded As String = Path.Combine(root, "123456789_OPT_75001_" & Date.Today.ToString("yyyyMMdd") & ".CSV")

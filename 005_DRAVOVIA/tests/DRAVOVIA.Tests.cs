@@ -2,6 +2,7 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.Runtime.InteropServices;
+using System.Text;
 using System.Threading;
 using Xunit;
 
@@ -12,24 +13,80 @@ namespace DRAVOVIA.Tests
         private static readonly string BuiltFolder = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "src", "bin",
             new DirectoryInfo(AppContext.BaseDirectory).Parent.Name, "net48"));
 
+        // Mono's report of a native crash, written to the program's standard output.
+        private const string NativeCrash = "Native Crash Reporting";
+
         /// <summary>"DRAVOVIA.exe -?" shows the help page in MainForm and ends with code 2 once the window is closed.</summary>
         [Fact]
         public void HelpSwitchShowsHelpAndExitsWithTwo()
         {
-            string folder = CopyProgram();
-            // One CPU: the program builds its two UI threads at once, and Mono's text measuring
-            // (libgdiplus/pango) is not thread-safe; on several CPUs the start crashes at random.
-            using (Process program = Start("taskset", "-c 0 mono DRAVOVIA.exe -?", folder))
+            // The test stays connected to the display: Xvfb resets when its last client leaves, and a program
+            // connecting during the reset ends at once with "Could not open display".
+            IntPtr display = XOpenDisplay(IntPtr.Zero);
+            Assert.NotEqual(IntPtr.Zero, display);
+            try
             {
-                string window = WaitForWindow("Logon Assistant", program);
-                Assert.NotNull(window);
-                // A message box (error) would be the active window: Return closes it first.
-                Run("xdotool", "key Return");
-                CloseWindow(ulong.Parse(window));
-                Assert.True(program.WaitForExit(60000), "the program did not end");
-                Assert.Equal(2, program.ExitCode);
+                // The program builds its two UI threads at once, and Mono's text measuring (libgdiplus/pango) is
+                // not thread-safe: a start can die, or hang in Mono's crash report, inside a Form constructor.
+                // One CPU makes that rare, not impossible, so only a start ending in that report is made again.
+                for (int attempt = 1; ; attempt++)
+                {
+                    string output = RunHelp(display, out string window, out int? exitCode);
+                    if (output.Contains(NativeCrash) && attempt < 5)
+                    {
+                        continue;
+                    }
+                    Assert.True(window != null, "no help window\n" + output);
+                    Assert.True(exitCode.HasValue, "the program did not end\n" + output);
+                    Assert.Equal(2, exitCode.Value);
+                    return;
+                }
+            }
+            finally
+            {
+                XCloseDisplay(display);
+            }
+        }
+
+        /// <summary>Starts the program with -?, closes its help window and waits for its end; returns its output.</summary>
+        private static string RunHelp(IntPtr display, out string window, out int? exitCode)
+        {
+            string folder = CopyProgram();
+            StringBuilder output = new StringBuilder();
+            window = null;
+            exitCode = null;
+            // One CPU: the crash above comes at random, far more often on several CPUs.
+            using (Process program = Start("taskset", "-c 0 mono DRAVOVIA.exe -?", folder, output))
+            {
+                try
+                {
+                    window = WaitForWindow("Logon Assistant", program, output);
+                    if (window != null)
+                    {
+                        // A message box (error) would be the active window: Return closes it first.
+                        Run("xdotool", "key Return");
+                        CloseWindow(display, ulong.Parse(window));
+                    }
+                    if (program.WaitForExit(window != null ? 60000 : 0))
+                    {
+                        program.WaitForExit();
+                        exitCode = program.ExitCode;
+                    }
+                }
+                finally
+                {
+                    if (!program.HasExited)
+                    {
+                        program.Kill();
+                        program.WaitForExit();
+                    }
+                }
             }
             Directory.Delete(folder, true);
+            lock (output)
+            {
+                return output.ToString();
+            }
         }
 
         private static string CopyProgram()
@@ -43,13 +100,23 @@ namespace DRAVOVIA.Tests
             return folder;
         }
 
-        private static Process Start(string file, string arguments, string folder)
+        private static Process Start(string file, string arguments, string folder, StringBuilder output)
         {
             ProcessStartInfo info = new ProcessStartInfo(file, arguments);
             info.WorkingDirectory = folder;
             info.UseShellExecute = false;
+            info.RedirectStandardOutput = true;
+            info.RedirectStandardError = true;
             info.EnvironmentVariables["MONO_IOMAP"] = "all";
-            return Process.Start(info);
+            Process process = new Process();
+            process.StartInfo = info;
+            DataReceivedEventHandler add = (sender, e) => { lock (output) { output.AppendLine(e.Data); } };
+            process.OutputDataReceived += add;
+            process.ErrorDataReceived += add;
+            process.Start();
+            process.BeginOutputReadLine();
+            process.BeginErrorReadLine();
+            return process;
         }
 
         private static string Run(string file, string arguments)
@@ -66,9 +133,9 @@ namespace DRAVOVIA.Tests
             }
         }
 
-        private static string WaitForWindow(string title, Process program)
+        private static string WaitForWindow(string title, Process program, StringBuilder output)
         {
-            for (int i = 0; i < 60 && !program.HasExited; i++)
+            for (int i = 0; i < 60 && !program.HasExited && !Contains(output, NativeCrash); i++)
             {
                 string[] ids = Run("xdotool", "search --name \"" + title + "\"").Split(new[] { '\n' }, StringSplitOptions.RemoveEmptyEntries);
                 if (ids.Length > 0)
@@ -80,10 +147,17 @@ namespace DRAVOVIA.Tests
             return null;
         }
 
-        // The window is closed the way a window manager closes it: a WM_DELETE_WINDOW message.
-        private static void CloseWindow(ulong window)
+        private static bool Contains(StringBuilder output, string text)
         {
-            IntPtr display = XOpenDisplay(IntPtr.Zero);
+            lock (output)
+            {
+                return output.ToString().Contains(text);
+            }
+        }
+
+        // The window is closed the way a window manager closes it: a WM_DELETE_WINDOW message.
+        private static void CloseWindow(IntPtr display, ulong window)
+        {
             XClientMessageEvent message = new XClientMessageEvent();
             message.type = 33;
             message.window = window;
@@ -92,7 +166,6 @@ namespace DRAVOVIA.Tests
             message.data0 = (long)XInternAtom(display, "WM_DELETE_WINDOW", false);
             XSendEvent(display, window, false, 0, ref message);
             XFlush(display);
-            XCloseDisplay(display);
         }
 
         [StructLayout(LayoutKind.Sequential)]
