@@ -8,6 +8,7 @@ internal static class FtpHelper
     /// <summary>True when the whole file was read into the stream, which is left at position 0.</summary>
     internal static bool DownloadToStream(string url, string user, string password, ref MemoryStream stream)
     {
+        Log.TraceEntry("FtpHelper.DownloadToStream");
         try
         {
             WebRequest request = WebRequest.Create(url);

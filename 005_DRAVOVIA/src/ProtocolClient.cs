@@ -67,6 +67,7 @@ internal sealed class ProtocolClient
 
     private void ReadLoop(StreamReader reader)
     {
+        Log.TraceEntry("ProtocolClient.ReadLoop");
         try
         {
             string line;
@@ -91,6 +92,7 @@ internal sealed class ProtocolClient
 
     internal bool Send(string message)
     {
+        Log.TraceEntry("ProtocolClient.Send");
         try
         {
             lock (this.sendLock)

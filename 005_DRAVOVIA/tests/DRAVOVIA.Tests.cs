@@ -20,6 +20,20 @@ namespace DRAVOVIA.Tests
         [Fact]
         public void HelpSwitchShowsHelpAndExitsWithTwo()
         {
+            Assert.Equal(2, RunUntilClosed("-?", "Logon Assistant", null));
+        }
+
+        /// <summary>"-SW:logon" chooses the software and the validation still runs: an order outside the schema ends with code 2
+        /// after its message box, where a failed switch ends in an error box with code 0.</summary>
+        [Fact]
+        public void SoftwareSwitchKeepsTheValidation()
+        {
+            Assert.Equal(2, RunUntilClosed("-SW:logon -VALB2B -FI:order.xml", "^Logon$", "<b2bOptic><unknown/></b2bOptic>"));
+        }
+
+        /// <summary>Runs the program until the window of that title is closed, and returns its exit code.</summary>
+        private static int RunUntilClosed(string arguments, string title, string order)
+        {
             // The test stays connected to the display: Xvfb resets when its last client leaves, and a program
             // connecting during the reset ends at once with "Could not open display".
             IntPtr display = XOpenDisplay(IntPtr.Zero);
@@ -31,15 +45,14 @@ namespace DRAVOVIA.Tests
                 // One CPU makes that rare, not impossible, so only a start ending in that report is made again.
                 for (int attempt = 1; ; attempt++)
                 {
-                    string output = RunHelp(display, out string window, out int? exitCode);
+                    string output = Run(display, arguments, title, order, out string window, out int? exitCode);
                     if (output.Contains(NativeCrash) && attempt < 5)
                     {
                         continue;
                     }
-                    Assert.True(window != null, "no help window\n" + output);
+                    Assert.True(window != null, "no window " + title + "\n" + output);
                     Assert.True(exitCode.HasValue, "the program did not end\n" + output);
-                    Assert.Equal(2, exitCode.Value);
-                    return;
+                    return exitCode.Value;
                 }
             }
             finally
@@ -48,24 +61,31 @@ namespace DRAVOVIA.Tests
             }
         }
 
-        /// <summary>Starts the program with -?, closes its help window and waits for its end; returns its output.</summary>
-        private static string RunHelp(IntPtr display, out string window, out int? exitCode)
+        /// <summary>Starts the program, closes the window of that title and waits for its end; returns its output.</summary>
+        private static string Run(IntPtr display, string arguments, string title, string order, out string window, out int? exitCode)
         {
             string folder = CopyProgram();
+            if (order != null)
+            {
+                File.WriteAllText(Path.Combine(folder, "order.xml"), order);
+            }
             StringBuilder output = new StringBuilder();
             window = null;
             exitCode = null;
             // One CPU: the crash above comes at random, far more often on several CPUs.
-            using (Process program = Start("taskset", "-c 0 mono DRAVOVIA.exe -?", folder, output))
+            using (Process program = Start("taskset", "-c 0 mono DRAVOVIA.exe " + arguments, folder, output))
             {
                 try
                 {
-                    window = WaitForWindow("Logon Assistant", program, output);
+                    window = WaitForWindow(title, program, output);
                     if (window != null)
                     {
-                        // A message box (error) would be the active window: Return closes it first.
+                        // A message box is the active window: Return closes it (the help window after it).
                         Run("xdotool", "key Return");
-                        CloseWindow(display, ulong.Parse(window));
+                        if (order == null)
+                        {
+                            CloseWindow(display, ulong.Parse(window));
+                        }
                     }
                     if (program.WaitForExit(window != null ? 60000 : 0))
                     {

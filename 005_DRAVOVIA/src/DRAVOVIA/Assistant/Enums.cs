@@ -1,12 +1,15 @@
 namespace DRAVOVIA.Assistant
 {
-    /// <summary>The software the assistant works for.</summary>
+    /// <summary>The software the assistant works for; the lower-case names are the values of the -SW switch.</summary>
     public enum EnuSoft
     {
         None,
         Logon,
         EasyPlug,
-        Icom
+        Icom,
+        logon = Logon,
+        icom = Icom,
+        byconfig = None
     }
 
     /// <summary>The b2bOptic message kinds ValidateXmlText checks against their schemas.</summary>
