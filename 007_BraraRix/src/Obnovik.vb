@@ -661,6 +661,9 @@ Public Class Obnovik
         '#														 #
         '#############################################
 
+        dEpaisseur = 0
+        reductionEp = False
+        epaisseurPoint = ""
         With LVerre
 
             'VERRE

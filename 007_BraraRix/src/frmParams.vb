@@ -327,6 +327,7 @@ Public Class frmParams
             ' ecrire le nom du fichier dans les params
             Parametre.f_setParam(leParametre, leFichier)
         End If
+        EnValidation = False
     End Sub
     Private Sub txtDirectory_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtLogonDirectory.Validating, txtAcepDirectory.Validating, txtObnovikDirectory.Validating
         Static EnValidation As Boolean
@@ -366,6 +367,7 @@ Public Class frmParams
             ' ecrire le nom du répertoire dans les params
             Parametre.f_setParam(leParametre, leRepertoire)
         End If
+        EnValidation = False
     End Sub
     Private Sub btGenereParamsFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenereParamsFile.Click
         Dim msg As String

@@ -233,11 +233,11 @@ Public Class BraraRixTests
         Try
             Dim id As String = PostIncomplete(port)
             Run("-f:" & LogonExchange("DELETE", id))
-            Assert.Equal("DELETED", Response().Element("transaction").Element("status").Value)
+            Assert.Equal("OPEN", Response().Element("transaction").Element("status").Value)
 
             Run("-f:" & LogonExchange("DELETE", "999"))
             Dim onError As XElement = Response().Element("transaction").Element("onError")
-            Assert.Equal("UNKNOWNORDER", onError.Element("errorCode").Value)
+            Assert.Equal("404", onError.Element("errorCode").Value)
             Assert.Contains("999", onError.Element("errorText").Value)
         Finally
             StopService(service)
@@ -297,10 +297,8 @@ Public Class BraraRixTests
         Return XElement.Load(Path.Combine(Dir, "LORRONIX_params.xml")).Element(name).Value
     End Function
 
-    ''' <summary>frmParams (-config): the tooltip box saves "0" at once; btGenereParamsFile recreates the defaults.</summary>
-    <Fact>
-    Public Sub Config_TooltipBoxSavesAtOnce_AndDefaultsAreRecreated()
-        WriteParams()
+    ''' <summary>Opens the settings dialog (BraraRix.exe -config), waits for its window, runs the steps and ends the program.</summary>
+    Private Sub WithConfigDialog(steps As Action)
         Dim psi As New ProcessStartInfo("mono", "BraraRix.exe -config") With {.WorkingDirectory = Dir, .UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Using p As Process = Process.Start(psi)
@@ -310,15 +308,36 @@ Public Class BraraRixTests
                     Thread.Sleep(300)
                 Loop
                 Thread.Sleep(1500)
-                Xdo("Gestion des param", "at 22 141")
-                Assert.Equal("0", Param("afficheInfoBulles"))
-                Xdo("Gestion des param", "at 300 177; sleep 1; for d in $(xdotool search --name 'Supprimer params'); do xdotool windowfocus $d key Return; done; sleep 1.5")
-                Assert.Equal("1", Param("afficheInfoBulles"))
-                Assert.Equal(Path.Combine(Dir, "LORRONIX_params.xml").Replace("LORRONIX_params.xml", "") & "Logon", Param("logonDirectory").Replace("\", "/"))
+                steps()
             Finally
                 p.Kill() : p.WaitForExit()
             End Try
         End Using
+    End Sub
+
+    ''' <summary>frmParams (-config): the tooltip box saves "0" at once; btGenereParamsFile recreates the defaults.</summary>
+    <Fact>
+    Public Sub Config_TooltipBoxSavesAtOnce_AndDefaultsAreRecreated()
+        WriteParams()
+        WithConfigDialog(Sub()
+                             Xdo("Gestion des param", "at 22 141")
+                             Assert.Equal("0", Param("afficheInfoBulles"))
+                             Xdo("Gestion des param", "at 300 177; sleep 1; for d in $(xdotool search --name 'Supprimer params'); do xdotool windowfocus $d key Return; done; sleep 1.5")
+                         End Sub)
+        Assert.Equal("1", Param("afficheInfoBulles"))
+        Assert.Equal(Path.Combine(Dir, "LORRONIX_params.xml").Replace("LORRONIX_params.xml", "") & "Logon", Param("logonDirectory").Replace("\", "/"))
+    End Sub
+
+    ''' <summary>frmParams: the Logon folder box, then the ACEP folder box, each typed and left with Tab: both are saved.</summary>
+    <Fact>
+    Public Sub Config_TwoFolderBoxesEditedInTurn_AreBothSaved()
+        WriteParams()
+        Dim logon As String = Folder("L2"), acep As String = Folder("A2")
+        ' plain clicks: the text boxes refuse at's windowfocus, and the keys typed after it are lost
+        WithConfigDialog(Sub() Xdo("Gestion des param", "c() { xdotool mousemove $((X+$1)) $((Y+$2)) click 1; sleep 0.7; }; " &
+            "put() { c $1 $2; xdotool key End shift+Home; xdotool type $3; xdotool key Tab; sleep 1; }; c 84 11; put 377 59 " & logon & "; c 172 11; put 307 82 " & acep))
+        Assert.Equal(logon, Param("logonDirectory"))
+        Assert.Equal(acep, Param("acepDirectory"))
     End Sub
 
     ''' <summary>
@@ -353,6 +372,8 @@ Public Class BraraRixTests
         For Each v As XElement In x.Descendants("verre")
             v.Add(New XElement("prescription", New XElement("sphere", "1.25")), New XElement("mesures", New XElement("hauteur", "22")))
         Next
+        ' a centre thickness on the right lens only
+        x.Descendants("mesures").First().Add(New XElement("epaisseur", "2.4"), New XElement("epaisseurType", "CENTRE"))
         x.Element("client").Add(New XElement("monture", New XElement("nom", "Ray"),
             New XElement("boxing", New XElement("A", "52"), New XElement("B", "40"))))
         x.Save(f)
@@ -427,6 +448,9 @@ Public Class BraraRixTests
             Assert.Equal({"VD1", "VG1"}, verres.Select(Function(v) v.Element("code").Value))
             Assert.Equal("TG85", verres(0).Element("supplements").Element("supplement").Attribute("code").Value)
             Assert.Equal({"52", "52"}, verres.Select(Function(v) v.Element("boxingA").Value))
+            ' the left lens, without a thickness of its own, does not take the right lens's
+            Assert.Equal({"2.4", "0"}, verres.Select(Function(v) v.Element("epaisseurCalculee").Value))
+            Assert.Equal({"CENTER", "EDGE"}, verres.Select(Function(v) v.Element("epaisseurPoint").Value))
         Finally
             StopService(service)
         End Try

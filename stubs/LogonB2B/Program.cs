@@ -1,8 +1,10 @@
 // Stand-in for the Logon B2B order web service. Listens on http://127.0.0.1:<port>/ (first argument) and takes
 // the b2bOptic XML POSTs the programs send: ?incomplete and ?order (a b2bOptic order), ?status, ?delete and ?load
 // (a b2bOpticRequest naming items/item/confirmedOrderId). Orders are kept in memory with a confirmedOrderId and a
-// state; the replies are b2bOpticInfo (items/item: referenceNo, confirmedOrderId, orderStatus, errorCode, errorText),
-// and ?load answers with the stored b2bOptic. An unknown order gets an item with errorCode and errorText.
+// state (INCOMPLETE, ORDERED; a deleted order is OPEN); the replies are b2bOpticInfo (items/item: referenceNo,
+// confirmedOrderId, orderStatus), and ?load answers with the stored b2bOptic, inside a b2bOpticWrapper with its
+// b2bOpticInfo when B2BOpticWrapper=true is asked. A failed request gets an item with a numeric errorCode (404 for
+// an unknown order, 400 otherwise) and errorText, without confirmedOrderId (005 tells an error by its absence).
 // Prints "ready" once listening; every request is also appended to requests.log beside the exe.
 using System;
 using System.Collections.Generic;
@@ -47,8 +49,8 @@ namespace LogonB2B
             string verb = query.Split('&')[0];
             File.AppendAllText(log, verb + " " + body.Replace("\r", "").Replace("\n", "") + "\n");
             XElement reply;
-            try { reply = Answer(verb, XElement.Parse(body)); }
-            catch (Exception ex) { reply = Info(Error(null, "INVALIDREQUEST", ex.Message)); }
+            try { reply = Answer(verb, ctx.Request.QueryString["B2BOpticWrapper"] == "true", XElement.Parse(body)); }
+            catch (Exception ex) { reply = Info(Error(400, ex.Message)); }
             byte[] bytes = Encoding.UTF8.GetBytes(new XDeclaration("1.0", "utf-8", null) + reply.ToString());
             ctx.Response.KeepAlive = false;
             ctx.Response.ContentType = "text/xml; charset=utf-8";
@@ -57,7 +59,7 @@ namespace LogonB2B
             ctx.Response.Close();
         }
 
-        static XElement Answer(string verb, XElement request)
+        static XElement Answer(string verb, bool wrapper, XElement request)
         {
             if (verb == "incomplete" || verb == "order")
             {
@@ -69,13 +71,13 @@ namespace LogonB2B
             string id = (string)request.Descendants("confirmedOrderId").FirstOrDefault() ?? "";
             Order found;
             if (!Orders.TryGetValue(id, out found))
-                return Info(Error(id, "UNKNOWNORDER", "Commande inconnue : " + id));
+                return Info(Error(404, "Commande inconnue : " + id));
             switch (verb)
             {
                 case "status": return Info(Item(found));
-                case "delete": found.State = "DELETED"; return Info(Item(found));
-                case "load": return found.Body;
-                default: return Info(Error(id, "UNKNOWNREQUEST", "Requête inconnue : " + verb));
+                case "delete": found.State = "OPEN"; return Info(Item(found));
+                case "load": return wrapper ? new XElement("b2bOpticWrapper", found.Body, Info(Item(found))) : found.Body;
+                default: return Info(Error(400, "Requête inconnue : " + verb));
             }
         }
 
@@ -87,10 +89,9 @@ namespace LogonB2B
                 new XElement("orderStatus", o.State));
         }
 
-        static XElement Error(string id, string code, string text)
+        static XElement Error(int code, string text)
         {
-            return new XElement("item", new XElement("confirmedOrderId", id ?? ""), new XElement("errorCode", code),
-                new XElement("errorText", text));
+            return new XElement("item", new XElement("errorCode", code), new XElement("errorText", text));
         }
     }
 }
