@@ -52,6 +52,9 @@ namespace TableauDeBordOptimum
 
         private void RegenerationDesRequete()
         {
+            // A full reload: the filter goes back to "tous" before the queries are rebuilt, so a
+            // filter chosen earlier (a top N, the objective) does not limit the rebuild to one panel.
+            filtre = "tous";
             ChangementVarQuery();
             InitialisationDesGraph();
         }

@@ -512,6 +512,7 @@ namespace TableauDeBordOptimum
             this.tabPage1.Name = "tabPage1";
             this.tabPage1.Text = "CA Global";
             this.tabPage1.UseVisualStyleBackColor = true;
+            this.tabPage1.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCAGlobal
             // 
@@ -543,6 +544,7 @@ namespace TableauDeBordOptimum
             this.tabPage2.Name = "tabPage2";
             this.tabPage2.Text = "CA Vendeurs";
             this.tabPage2.UseVisualStyleBackColor = true;
+            this.tabPage2.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCAVendeur
             // 
@@ -574,6 +576,7 @@ namespace TableauDeBordOptimum
             this.tabPage3.Name = "tabPage3";
             this.tabPage3.Text = "CA Conseillers";
             this.tabPage3.UseVisualStyleBackColor = true;
+            this.tabPage3.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaConseiller
             // 
@@ -605,6 +608,7 @@ namespace TableauDeBordOptimum
             this.tpVendeurProduit.Name = "tpVendeurProduit";
             this.tpVendeurProduit.Text = "Vendeurs / Produits";
             this.tpVendeurProduit.UseVisualStyleBackColor = true;
+            this.tpVendeurProduit.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaVendeurProduit
             // 
@@ -636,6 +640,7 @@ namespace TableauDeBordOptimum
             this.tpConseillerProduit.Name = "tpConseillerProduit";
             this.tpConseillerProduit.Text = "Conseillers / Produits";
             this.tpConseillerProduit.UseVisualStyleBackColor = true;
+            this.tpConseillerProduit.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaConseillerProduit
             // 
@@ -667,6 +672,7 @@ namespace TableauDeBordOptimum
             this.tpConseiller.Name = "tpConseiller";
             this.tpConseiller.Text = "Produits";
             this.tpConseiller.UseVisualStyleBackColor = true;
+            this.tpConseiller.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaProduit
             // 
@@ -698,6 +704,7 @@ namespace TableauDeBordOptimum
             this.tpLL.Name = "tpLL";
             this.tpLL.Text = "Lunettes / Lentilles";
             this.tpLL.UseVisualStyleBackColor = true;
+            this.tpLL.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaLl
             // 
@@ -729,6 +736,7 @@ namespace TableauDeBordOptimum
             this.tpProvenance.Name = "tpProvenance";
             this.tpProvenance.Text = "Provenances";
             this.tpProvenance.UseVisualStyleBackColor = true;
+            this.tpProvenance.Size = new System.Drawing.Size(606, 597);
             // 
             // crvCaProvenance
             // 
@@ -775,6 +783,7 @@ namespace TableauDeBordOptimum
             this.tabPage4.Name = "tabPage4";
             this.tabPage4.Text = "Marques";
             this.tabPage4.UseVisualStyleBackColor = true;
+            this.tabPage4.Size = new System.Drawing.Size(606, 597);
             // 
             // crvMarque
             // 
@@ -825,6 +834,7 @@ namespace TableauDeBordOptimum
             this.tabPage5.Name = "tabPage5";
             this.tabPage5.Text = "Mutuelles";
             this.tabPage5.UseVisualStyleBackColor = true;
+            this.tabPage5.Size = new System.Drawing.Size(606, 597);
             // 
             // crvMutuelle
             // 
@@ -875,6 +885,7 @@ namespace TableauDeBordOptimum
             this.tpParMutuelle.Name = "tpParMutuelle";
             this.tpParMutuelle.Text = "Fournisseurs";
             this.tpParMutuelle.UseVisualStyleBackColor = true;
+            this.tpParMutuelle.Size = new System.Drawing.Size(606, 597);
             // 
             // crvFournisseur
             // 
@@ -925,6 +936,7 @@ namespace TableauDeBordOptimum
             this.tabPage6.Name = "tabPage6";
             this.tabPage6.Text = "Clientèle";
             this.tabPage6.UseVisualStyleBackColor = true;
+            this.tabPage6.Size = new System.Drawing.Size(606, 597);
             // 
             // crvAnalyseClientele
             // 
@@ -956,6 +968,7 @@ namespace TableauDeBordOptimum
             this.tabPage7.Name = "tabPage7";
             this.tabPage7.Text = "Tranches d'âge";
             this.tabPage7.UseVisualStyleBackColor = true;
+            this.tabPage7.Size = new System.Drawing.Size(606, 597);
             // 
             // crvTranche
             // 
@@ -987,6 +1000,7 @@ namespace TableauDeBordOptimum
             this.tpNC.Name = "tpNC";
             this.tpNC.Text = "Nouveaux clients";
             this.tpNC.UseVisualStyleBackColor = true;
+            this.tpNC.Size = new System.Drawing.Size(606, 597);
             // 
             // crvNC
             // 
@@ -1018,6 +1032,7 @@ namespace TableauDeBordOptimum
             this.tabPage8.Name = "tabPage8";
             this.tabPage8.Text = "Dossiers";
             this.tabPage8.UseVisualStyleBackColor = true;
+            this.tabPage8.Size = new System.Drawing.Size(606, 597);
             // 
             // crvAnalyseLunettes
             // 
@@ -1049,6 +1064,7 @@ namespace TableauDeBordOptimum
             this.tabPage9.Name = "tabPage9";
             this.tabPage9.Text = "Prescripteurs";
             this.tabPage9.UseVisualStyleBackColor = true;
+            this.tabPage9.Size = new System.Drawing.Size(606, 597);
             // 
             // crvAnalysePrescripteu
             // 
@@ -1099,6 +1115,7 @@ namespace TableauDeBordOptimum
             this.tpP.Name = "tpP";
             this.tpP.Text = "Devis";
             this.tpP.UseVisualStyleBackColor = true;
+            this.tpP.Size = new System.Drawing.Size(606, 597);
             // 
             // crvAnalyseDevis
             // 

@@ -298,9 +298,6 @@ namespace TableauDeBordOptimum
         private void InitialisationDesGraph()
         {
             ResetProgressBar();
-            // The filter goes back to "tous" on every full reload, so a filter chosen earlier does
-            // not carry over into the new charts.
-            filtre = "tous";
             DesactiverLesControles();
             // The stats database is opened first because the detail analysis, the average visit
             // prices and the final Close all use connDbStats; it stays open until every read from

@@ -85,6 +85,7 @@ namespace TableauDeBordOptimum.Tests
 
         [Fact] public void LoadFillsEveryViewerForTheLastYear() => Run(nameof(LoadFillsEveryViewerForTheLastYear));
         [Fact] public void NewPeriodReloadsEveryViewer() => Run(nameof(NewPeriodReloadsEveryViewer));
+        [Fact] public void NewPeriodAfterATopChange() => Run(nameof(NewPeriodAfterATopChange));
         [Fact] public void ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue() => Run(nameof(ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue));
         // The objective multiplier is pasted into SQL: on a French machine too it is written with a dot.
         [Fact] public void ObjectiveOnAFrenchMachine() => Run(nameof(ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue), "fr-FR");

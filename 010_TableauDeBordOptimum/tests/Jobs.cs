@@ -77,17 +77,29 @@ namespace TableauDeBordOptimum.Tests
             Assert.DoesNotContain("48.41", script);   // first visit long before the period
         }
 
-        public void NewPeriodReloadsEveryViewer()
+        void NewPeriod()
         {
             Get<DateTimePicker>("dtpDateDebut").Value = DateTime.Today.AddDays(-45);
             Get<DateTimePicker>("dtpDateFin").Value = DateTime.Today.AddDays(-1);
             // The handler ends by reloading the map page, which needs a browser engine Mono does not have.
             var e = Assert.Throws<TargetInvocationException>(() => Call("btnValidDate_Click", null, EventArgs.Empty));
             Assert.IsType<NullReferenceException>(e.InnerException);
+        }
+
+        public void NewPeriodReloadsEveryViewer()
+        {
+            NewPeriod();
             Assert.Equal(200.0, Cell("crvCAGlobal", "CA"));
             Assert.Equal(420.0, Cell("crvCAGlobal", "Objectif"));   // same period a year earlier
             Assert.Equal(new[] { "Silhouette" }, Shown("crvMarque").Rows.Cast<DataRow>().Select(r => (string)r["Marque"]));
             Assert.Equal(DateTime.Today.AddDays(-1).AddYears(-1).ToString("MM/dd/yyyy"), FrmAnalyse.finAnt);
+        }
+
+        public void NewPeriodAfterATopChange()
+        {
+            Get<ComboBox>("cmbTopMarque").SelectedItem = "3";
+            NewPeriod();
+            Assert.Equal(200.0, Cell("crvCAGlobal", "CA"));
         }
 
         public void ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue()
