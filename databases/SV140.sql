@@ -90,7 +90,7 @@ CREATE TABLE T_InfosBordereaux (
   Info_Bordereau_ID INTEGER PRIMARY KEY AUTOINCREMENT,
   Info_Adresse_ID_FK INT,
   Info_Bordereau_DateNaissanceAssure TEXT,
-  Info_Bordereau_ID_lotInterne INT,
+  Info_Bordereau_ID_lotInterne TEXT,
   Info_Bordereau_LibelRegroupement TEXT,
   Info_Bordereau_NIRassure TEXT,
   Info_Bordereau_NomAssure TEXT,
@@ -302,8 +302,8 @@ CREATE TABLE T_InfosFacture (
   Info_Facture_TypDOS TEXT,
   Info_Facture_dteCreate DATETIME,
   Info_Facture_nomBenef TEXT,
-  MontantPayeAMC DOUBLE,
-  MontantPayeAMO DOUBLE,
+  MontantPayeAMC DOUBLE DEFAULT 0,
+  MontantPayeAMO DOUBLE DEFAULT 0,
   Statut TEXT,
   dateComptable TEXT,
   rangNaissance TEXT,
@@ -314,7 +314,7 @@ CREATE TABLE T_InfosFacture (
 );
 CREATE TABLE T_InfosLots (
   IDLot INTEGER PRIMARY KEY AUTOINCREMENT,
-  ID_lotInterne INT,
+  ID_lotInterne TEXT,
   dateHeureEtatLot TEXT,
   dateLot TEXT,
   diagAnomalie TEXT,

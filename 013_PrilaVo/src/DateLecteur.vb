@@ -28,10 +28,9 @@ Public Class DateLecteur
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim dt_Now As DateTime = Now()
-        ' Both pickers take the same instant, so the date and time cannot straddle midnight; the
-        ' DateTime is converted to text implicitly.
-        Dt_DateLecteur.Text = dt_Now
-        Dt_HeureLecteur.Text = dt_Now
+        ' Both pickers take the same instant, so the date and time cannot straddle midnight.
+        Dt_DateLecteur.Value = dt_Now
+        Dt_HeureLecteur.Value = dt_Now
     End Sub
 
 End Class

@@ -389,7 +389,7 @@ Public Class Facturer
 
 
         '------------ setcontrols---------------
-        Cb_modeSecur.SelectedValue = ModeSecurAMO
+        Cb_modeSecur.SelectedValue = CStr(ModeSecurAMO)
         Cb_NatureAssurance.SelectedValue = NatureAssurance
         Chb_TopAlsaceMoselle.Checked = TopAlsaceMoselle
         Cb_ServiceAMO.SelectedValue = ServiceAMO

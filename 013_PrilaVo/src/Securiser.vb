@@ -13,10 +13,11 @@ Public Class Securiser
     End Sub
 
     Private Sub Bt_Securiser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_Securiser.Click
-        ' Subitem 1 holds the invoice number and subitem 2 its date, as Get_Factures_Synchroniser lists them.
+        ' Subitem 1 holds the invoice number, subitem 2 its date and subitem 3 its id, as Get_Factures_Synchroniser
+        ' lists them.
         For Each lvlItem As ListViewItem In Lb_Securisation.Items
             If f_Synchroniser(lvlItem.SubItems(1).Text, lvlItem.SubItems(2).Text) = True Then
-                Call R_f_Synchroniser("", "", "")
+                If R_f_Synchroniser("", "", "") = True Then Call Update_Statut_Securiser(lvlItem.SubItems(3).Text)
             End If
         Next
         Me.Close()

@@ -77,11 +77,11 @@ Partial Module Sv_Database
 
 
                 If posInStr > 0 Then
-                    ' InStr is 1-based and the marker is 10 characters long, so index posInStr + 8
+                    ' InStr is 1-based and the marker is 14 characters long, so index posInStr + 12
                     ' is the marker's closing backslash. The 7 characters taken are that backslash
                     ' plus the next 6. Chemin needs at least 6 characters after the marker, or
                     ' Substring throws and the Catch ends the run.
-                    chemin_archivage_temp = Accueil.Zt_Option1.Text & "\Sv140Talnevex\" & Chemin.Substring(posInStr + 8, 7) & "\" & nomfic
+                    chemin_archivage_temp = Accueil.Zt_Option1.Text & "\Sv140Talnevex\" & Chemin.Substring(posInStr + 12, 7) & "\" & nomfic
                     debourTP = "00000000"
                     ' A row whose archived file is missing is deleted, not sent.
                     If controle_fileExist(chemin_archivage_temp) = False Then
@@ -201,7 +201,7 @@ Partial Module Sv_Database
 
 
                 If posInStr > 0 Then
-                    chemin_archivage_temp = Accueil.Zt_Option1.Text & "\Sv140Talnevex\" & Chemin.Substring(posInStr + 8, 7) & "\" & nomfic
+                    chemin_archivage_temp = Accueil.Zt_Option1.Text & "\Sv140Talnevex\" & Chemin.Substring(posInStr + 12, 7) & "\" & nomfic
                     debourTP = "00000000"
                     If controle_fileExist(chemin_archivage_temp) = False Then
                         confirm = Delete_docTalnevex(Id_docTalnevex)

@@ -42,7 +42,7 @@ Partial Module Sv_Database
                 ModifierActe.Cb_GroupeDetail.SelectedValue = nzdbnull(Reader.Item("groupeFonctionnelDetaille"), "0")
                 'Ep et exo
                 ModifierActe.Cb_accordEP.SelectedValue = nzdbnull(Reader.Item("accordEP"), "0")
-                ModifierActe.Dt_Accord.Text = nzdbnull(Reader.Item("dateEP"), Now())
+                ModifierActe.Dt_Accord.Value = nzdbnull(Reader.Item("dateEP"), Now())
                 ModifierActe.Chb_ForceEP.Checked = nzdbnull(Reader.Item("ForcageEP"), False)
                 ModifierActe.Tb_NoAccord.Text = nzdbnull(Reader.Item("identEP"), "")
                 ModifierActe.Chb_ForceEX.Checked = nzdbnull(Reader.Item("ForcageEx"), False)

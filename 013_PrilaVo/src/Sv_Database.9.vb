@@ -239,7 +239,7 @@ Partial Module Sv_Database
     ''' <summary>
     ''' Validation de droits AMC attestation
     ''' </summary>
-    Public Function Search_Periode_AMC_Att(ByVal DateVisite_g, ByVal IdAssure, ByVal Info_CV_DAMC_DEB, ByVal Info_CV_DAMC_FIN, ByVal numMutuelle)
+    Public Function Search_Periode_AMC_Att(ByVal DateVisite_g, ByVal IdAssure, ByRef Info_CV_DAMC_DEB, ByRef Info_CV_DAMC_FIN, ByVal numMutuelle)
         ' Checks complementary coverage from a paper certificate. Unlike the card, it holds a
         ' single period in dateDebut and dateFin, which must be yyyymmdd values for the numeric
         ' comparison to hold.

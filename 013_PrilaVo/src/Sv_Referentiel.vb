@@ -1191,7 +1191,7 @@ Module Sv_Referentiel
                 Dt_DateLecteur = Convert.ToDateTime(str_Dt_DateLecteur)
                 DateLecteur.Dt_DateLecteur.Text = Dt_DateLecteur
                 Dt_TimeLecteur = Convert.ToDateTime(str_Dt_TimeLecteur)
-                DateLecteur.Dt_HeureLecteur.Text = Dt_TimeLecteur
+                DateLecteur.Dt_HeureLecteur.Value = Dt_TimeLecteur
             Catch ex As Exception
             End Try
 

@@ -44,6 +44,7 @@ Public Class CarteTests
     End Sub
 
     ' With the card read (option4 = 4) for record 12, its AMO service code reaches the dossier's Sesam_Vitale row.
+    ' An ACS B complementary number (22222228) gives code 13 while the AMC attestation's period covers today.
     <Fact>
     Public Sub UpdateNatureAssuranceStoresTheCardService()
         Using shop As New Shop()
@@ -56,6 +57,11 @@ Public Class CarteTests
             shop.Run("MettreAJourIdEtc", Opts("option1", "12"))
             shop.Run("UpdateNatureAssurance", Opts("option1", "12", "option2", "O", "option3", "12", "option4", "4"))
             Assert.Equal("00|00", shop.Scalar(shop.Donnees, "SELECT codeSrvAMOBenef || '|' || codeSrvAMOBenefCarte FROM Sesam_Vitale WHERE Lien = 12"))
+            shop.Exec(shop.Sv, "UPDATE T_InfosCarteVitale SET Info_CV_CPL_NU2 = '22222228';" &
+                      "UPDATE T_AttestationAMC SET dateDebut = '20250101', dateFin = '20291231' WHERE ETC_ID_FK = 12;")
+            shop.Exec(shop.Donnees, "UPDATE Sesam_Vitale SET codeSrvAMOBenef = '99';")
+            shop.Run("UpdateNatureAssurance", Opts("option1", "12", "option2", "O", "option3", "12", "option4", "4"))
+            Assert.Equal("13|13", shop.Scalar(shop.Donnees, "SELECT codeSrvAMOBenef || '|' || codeSrvAMOBenefCarte FROM Sesam_Vitale WHERE Lien = 12"))
         End Using
     End Sub
 

@@ -51,11 +51,8 @@ Public Class FacturationTests
     End Sub
 
     <Fact>
-    Public Sub TraiterLotAReconstituerAndCreerDreAnnulationGiveTheServiceCodes()
+    Public Sub CreerDreAnnulationGivesTheServiceCodes()
         Using shop = ShopWithService()
-            Assert.Equal("0", Shop.Field(shop.Run("traiterLotAReconstituer", Situation.Concat({New XElement("option1", "LOT7"), New XElement("option2", "20240305"), New XElement("option3", "1")}).ToArray()), "codeErreur"))
-            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("traiterLotAReconstituer?") AndAlso c.EndsWith("&refLot=LOT7&dateLot=20240305&topRefaireLot=1"))
-            Assert.Equal("-40", Shop.Field(shop.Run("traiterLotAReconstituer", Situation), "codeErreur"))
             Dim response = shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "42"), New XElement("option2", "20240305")}).ToArray(),
                                     Sub(p) Shop.Window("^Annulation DRE$", 300, 80, "key Return"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
@@ -83,7 +80,8 @@ Public Class FacturationTests
         End Using
     End Sub
 
-    ' A desynchronised invoice of the shop is listed in the Securiser window, whose button secures it on the service.
+    ' A desynchronised invoice of the shop is listed in the Securiser window, whose button secures it on the service
+    ' and records it as secured.
     <Fact>
     Public Sub SynchroniserSecuresTheDesynchronisedInvoices()
         Using shop = ShopWithService()
@@ -93,6 +91,7 @@ Public Class FacturationTests
             shop.Run("Synchroniser", Situation, Sub(p) Shop.Window("^Factures .*curiser$", 584, 317, "click 431 293"))
             Assert.Equal("DURAND|42|20240305", String.Join("|", From c In {"Description", "Nb_enregistrements", "Nom_fichier"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM Controle_Cat")))
             Assert.Contains(shop.Calls(), Function(c) c.StartsWith("securiserFacture?") AndAlso c.Contains("&numFacture=000000042&dateFacture=20240305&numSituation=1"))
+            Assert.Equal("Sesam-Vitale", shop.Scalar(shop.Sv, "SELECT Info_Facture_TYPECERTIF FROM T_InfosFacture"))
         End Using
     End Sub
 
@@ -111,47 +110,25 @@ Public Class FacturationTests
         End Using
     End Sub
 
-    ' The network's batch list: the batch, its invoice's slip and batch number, and the extraction time are stored.
-    <Fact>
-    Public Sub ExtraireLotsStoresTheBatches()
-        Using shop = ShopWithService()
-            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
-                     <extractLots><dateHeureGeneration>20240310120000</dateHeureGeneration>
-                         <lot><refLot>123</refLot><dateLot>20240306</dateLot><topDRE>0</topDRE><numIdentFact>123456789</numIdentFact>
-                             <numIdentSignataire>10001234567</numIdentSignataire><numOrgaDest>017510001</numOrgaDest><etatLot>TRANSMIS</etatLot>
-                             <dateHeureEtatLot>20240306180000</dateHeureEtatLot><diagAnomalie></diagAnomalie><traitAnomalie></traitAnomalie>
-                             <facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture><etatFacture>ACCEPTEE</etatFacture>
-                                 <dateHeureEtatFacture>20240307090000</dateHeureEtatFacture></facture>
-                         </lot>
-                     </extractLots></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireLots.xml"))
-            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_CODREG, Info_Facture_CODCAI, Info_Facture_CODCEN, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', '01', '751', '0001', 60, 350);")
-            shop.Run("extraireLots", Situation)
-            Assert.Equal("123|TRANSMIS", shop.Scalar(shop.Sv, "SELECT refLot || '|' || etatLot FROM T_InfosLots"))
-            Assert.Equal("123", CStr(shop.Scalar(shop.Sv, "SELECT Info_Facture_Nlot FROM T_InfosFacture")))
-            Assert.Equal("42|ACCEPTEE", shop.Scalar(shop.Sv, "SELECT Info_Bordereau_numFacture || '|' || etatFacture FROM T_InfosBordereaux"))
-            Assert.Equal("20240310120000", shop.Scalar(shop.Sv, "SELECT dernMajLots FROM T_InfoParam"))
-        End Using
-    End Sub
-
-    ' A payment return (dates as DDMMYY) rejecting invoice 42: the payment, its rejection and the extraction time are stored.
+    ' The insurers' payment return (dates as DDMMYY) rejecting invoice 42: the payment, its rejection and the
+    ' extraction time are stored.
     <Fact>
     Public Sub ExtraireRspsStoresARejectedInvoice()
         Using shop = ShopWithService()
-            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
-                     <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
-                         <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><typeDestFic>PS</typeDestFic><nomFic>RSP0001</nomFic>
-                             <dateFic>190324</dateFic><norme>580</norme><numMandat>1</numMandat><numDestRegl>123456789</numDestRegl><topRSPDRE>0</topRSPDRE>
-                             <RSP><dateComptable>190324</dateComptable><refLot>123</refLot><dateLot>060324</dateLot><numFacture>000000042</numFacture>
-                                 <dateFacture>050324</dateFacture><numSecu>1800175123456</numSecu><dateNaissBenef>150180</dateNaissBenef><rangNaiss>1</rangNaiss>
-                                 <nomBenef>DURAND</nomBenef><prenomBenef>JEAN</prenomBenef><typeRetour>02</typeRetour><risque>10</risque><numOC></numOC>
-                                 <lienArchiv></lienArchiv><libVirement1></libVirement1><libVirement2></libVirement2><opReglementAMC></opReglementAMC>
-                                 <traitementPartAMC></traitementPartAMC><totalPaiement>0</totalPaiement><totalAMO>0</totalAMO><totalAMC>0</totalAMC>
-                                 <totalMFI>0</totalMFI><totalAutrePaiement>0</totalAutrePaiement><premierRejet>A23</premierRejet><topRejet>1</topRejet><topDiffere>0</topDiffere>
-                                 <rejet><code>A23</code><libelle>Assuré inconnu</libelle><niveau>F</niveau><partConcernee>AMO</partConcernee><naturePresta>PAD</naturePresta>
-                                     <dateExec>050324</dateExec><numExec>10001234567</numExec><numLigne>1</numLigne><rangRejet>1</rangRejet><infoCompl></infoCompl></rejet>
-                             </RSP>
-                         </fichierRSP>
-                     </extractRSPs></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireRSPs.xml"))
+            Call <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
+                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><typeDestFic>PS</typeDestFic><nomFic>RSP0001</nomFic>
+                         <dateFic>190324</dateFic><norme>580</norme><numMandat>1</numMandat><numDestRegl>123456789</numDestRegl><topRSPDRE>0</topRSPDRE>
+                         <RSP><dateComptable>190324</dateComptable><refLot>123</refLot><dateLot>060324</dateLot><numFacture>000000042</numFacture>
+                             <dateFacture>050324</dateFacture><numSecu>1800175123456</numSecu><dateNaissBenef>150180</dateNaissBenef><rangNaiss>1</rangNaiss>
+                             <nomBenef>DURAND</nomBenef><prenomBenef>JEAN</prenomBenef><typeRetour>02</typeRetour><risque>10</risque><numOC></numOC>
+                             <lienArchiv></lienArchiv><libVirement1></libVirement1><libVirement2></libVirement2><opReglementAMC></opReglementAMC>
+                             <traitementPartAMC></traitementPartAMC><totalPaiement>0</totalPaiement><totalAMO>0</totalAMO><totalAMC>0</totalAMC>
+                             <totalMFI>0</totalMFI><totalAutrePaiement>0</totalAutrePaiement><premierRejet>A23</premierRejet><topRejet>1</topRejet><topDiffere>0</topDiffere>
+                             <rejet><code>A23</code><libelle>Assuré inconnu</libelle><niveau>F</niveau><partConcernee>AMO</partConcernee><naturePresta>PAD</naturePresta>
+                                 <dateExec>050324</dateExec><numExec>10001234567</numExec><numLigne>1</numLigne><rangRejet>1</rangRejet><infoCompl></infoCompl></rejet>
+                         </RSP>
+                     </fichierRSP>
+                 </extractRSPs>.Save(Path.Combine(shop.Cards, "rsps.xml"))
             shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350);")
             shop.Run("extraireRsps", Situation)
             Assert.Equal("A23|Assuré inconnu|AMO", shop.Scalar(shop.Sv, "SELECT code || '|' || libelle || '|' || partConcernee FROM T_rsprejet"))
@@ -189,6 +166,8 @@ Public Class FacturationTests
             Dim response = shop.Run("Facturer", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
             Assert.Contains(shop.Calls(), Function(c) c.StartsWith("facturer?") AndAlso c.Contains("&topSimulation=0"))
+            ' The dossier's securing mode (1) goes out by its name.
+            Assert.Contains("<modeSecur>SESAM_VITALE</modeSecur>", Uri.UnescapeDataString(shop.Calls().Last(Function(c) c.StartsWith("facturer?")).Replace("+", " ")))
             ' AMO part: LPP tariff 12.04 at 60 %.
             Assert.Equal("42|150.0|7.22|0.0", shop.Scalar(shop.Sv, "SELECT Info_Facture_NUMFAC || '|' || Info_Facture_TOTALFAC || '|' || Info_Facture_TPAMO || '|' || Info_Facture_TPAMC FROM T_InfosFacture"))
             Assert.Equal("2203240|7.22|150.0", shop.Scalar(shop.Sv, "SELECT Info_Facture_CODLPP || '|' || Info_DetailFacture_MtAMO || '|' || Info_DetailFacture_prixUnitaire FROM T_InfosDetailFacture"))
@@ -199,49 +178,67 @@ Public Class FacturationTests
         End Using
     End Sub
 
-    ' Without the advanced mode the one button batches, files and transmits; with it (ModeAvance) each step has its
-    ' button and Télétransmettre only empties the mailbox.
+    ' Without the advanced mode the one button batches the shop's invoice 42 the service holds, files and transmits its lot;
+    ' with it (ModeAvance) each step has its button. extraireLots then stores the lot, the invoice's slip and batch
+    ' number, and the extraction time, again on a second extraction; traiterLotAReconstituer knows only that lot.
     <Fact>
-    Public Sub EmettreLotsBatchesFilesAndTransmits()
+    Public Sub EmettreLotsBatchesAndExtraireLotsStoresTheBatch()
         Using shop = ShopWithService()
-            shop.Exec(shop.Donnees, "INSERT INTO Paramètres (nu, ModeAvance) VALUES (1, 0);")
+            shop.Exec(shop.Donnees, "INSERT INTO Paramètres (nu, ModeAvance) VALUES (1, 0);" &
+                      "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
+                      "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_CODREG, Info_Facture_CODCAI, Info_Facture_CODCEN, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', '01', '751', '0001', 60, 350);")
+            Dim steps = Function() String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre"))
             Dim response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 170"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
-            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre")))
+            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", steps())
             shop.Exec(shop.Donnees, "UPDATE Paramètres SET ModeAvance = -1;")
             File.Delete(Path.Combine(shop.Cards, "requests.log"))
             response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 81", "click 794 125", "click 794 170"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
-            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre")))
+            Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", steps())
+
+            Dim dateLot As String = Date.Today.ToString("yyyyMMdd")
+            shop.Run("extraireLots", Situation)
+            Assert.Equal("001|" & dateLot & "|EMIS", shop.Scalar(shop.Sv, "SELECT refLot || '|' || dateLot || '|' || etatLot FROM T_InfosLots"))
+            Assert.Equal("1", CStr(shop.Scalar(shop.Sv, "SELECT Info_Facture_Nlot FROM T_InfosFacture")))
+            Assert.Equal("42|EMIS", shop.Scalar(shop.Sv, "SELECT Info_Bordereau_numFacture || '|' || etatFacture FROM T_InfosBordereaux"))
+            Assert.Equal("0", Shop.Field(shop.Run("extraireLots", Situation), "codeErreur"))
+            Dim generated = XElement.Load(Path.Combine(shop.Dir, "Ws_response_extraireLots.xml")).Element("extractLots").Element("dateHeureGeneration").Value
+            Assert.Equal(generated, shop.Scalar(shop.Sv, "SELECT dernMajLots FROM T_InfoParam"))
+            Assert.Equal(1L, shop.Scalar(shop.Sv, "SELECT COUNT(*) FROM T_InfosLots"))
+
+            Assert.Equal("0", Shop.Field(shop.Run("traiterLotAReconstituer", Situation.Concat({New XElement("option1", "001"), New XElement("option2", dateLot), New XElement("option3", "1")}).ToArray()), "codeErreur"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("traiterLotAReconstituer?") AndAlso c.EndsWith("&refLot=001&dateLot=" & dateLot & "&topRefaireLot=1"))
+            Assert.Equal("-40", Shop.Field(shop.Run("traiterLotAReconstituer", Situation.Concat({New XElement("option1", "LOT7"), New XElement("option2", dateLot)}).ToArray()), "codeErreur"))
         End Using
     End Sub
 
-    ' The attachments' states come from the service's TALNEVEX extraction; deletePJ removes an attachment only
-    ' when its state allows it (a new one), not an archived one.
+    ' Two attachments sent to the service, the first acknowledged at the second's exchange: extraireTalnevex stores
+    ' the states it reports, and deletePJ follows them: the archived one stays, the one just sent goes.
     <Fact>
     Public Sub ExtraireTalnevexUpdatesTheStatesAndDeletePjFollowsThem()
         Using shop = ShopWithService()
-            Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
-                     <extractTALNEVEX>
-                         <dossier><codeAction>AUCUNE</codeAction><etatDossier>ARCHIVE</etatDossier><dateHeureEtatDossier>20240310120000</dateHeureEtatDossier>
-                             <diagnostic>OK</diagnostic><PJ><idPJ>77</idPJ></PJ></dossier>
-                         <dossier><codeAction>EN_COURS</codeAction><etatDossier>NEW</etatDossier><dateHeureEtatDossier>20240311120000</dateHeureEtatDossier>
-                             <diagnostic></diagnostic><PJ><idPJ>78</idPJ></PJ></dossier>
-                     </extractTALNEVEX></HTTPResponse>.Save(Path.Combine(shop.Cards, "extraireTALNEVEX.xml"))
-            shop.Exec(shop.Sv, "INSERT INTO T_InfosTalnevex (InfosTalneVex_ID, idPJ, idDossier, InfosTalnevex_nom) VALUES (5, '77', '501', 'a.pdf'), (6, '78', '502', 'b.pdf');")
+            ArchivedPdf(shop)
+            shop.Exec(shop.Sv, Talnevex(5, "a.pdf", -1) & Talnevex(6, "a.pdf", 0))
+            shop.Run("transmettrePJ", Situation.Concat({New XElement("option1", shop.Dir)}).ToArray())
+            shop.Run("transmettrePJUnique", Situation.Concat({New XElement("option1", shop.Dir), New XElement("option2", "6")}).ToArray())
             shop.Run("extraireTalnevex", Situation)
-            Assert.Equal("ARCHIVE|20240310120000|0|NEW|20240311120000|1", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_LibelError || '|' || dateHeureEtatDossier || '|' || C_Erreur, '|') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
-            shop.Run("deletePJ", Situation.Concat({New XElement("option5", "5"), New XElement("option8", "77")}).ToArray(), Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key Return"))
-            ' The confirmation opens on "Non": go back to "Oui" and confirm.
-            shop.Run("deletePJ", Situation.Concat({New XElement("option5", "6"), New XElement("option8", "78")}).ToArray(), Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key shift+Tab", "key Return"))
-            Assert.Equal("a.pdf", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalnevex_nom) FROM T_InfosTalnevex"))
+            Assert.Equal("ARCHIVE|0|EMIS|3", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_LibelError || '|' || C_Erreur, '|') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
+            ' The same keys say "Oui" to the confirmation (it opens on "Non") and close the refusal.
+            For Each id As String In {"5", "6"}
+                Dim idPj = CStr(shop.Scalar(shop.Sv, "SELECT idPJ FROM T_InfosTalnevex WHERE InfosTalneVex_ID = " & id))
+                shop.Run("deletePJ", Situation.Concat({New XElement("option5", id), New XElement("option7", "20100101000000"), New XElement("option8", idPj)}).ToArray(),
+                         Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key shift+Tab", "key Return"))
+            Next
+            Assert.Equal("5", CStr(shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_ID) FROM T_InfosTalnevex")))
         End Using
     End Sub
 
-    ' Archived attachment PDF a.pdf, at the place the send loops rebuild from option1 and the row's path.
+    ' Archived attachment PDF a.pdf, in the month folder the send loops rebuild from option1 and the row's path.
     Private Shared Function ArchivedPdf(shop As Shop) As Byte()
         Dim pdf As Byte() = Text.Encoding.ASCII.GetBytes("%PDF-1.4 ordonnance DURAND")
-        Dim folder As String = Path.Combine(shop.Dir, "Sv140Talnevex", "evex", "20")
+        Dim folder As String = Path.Combine(shop.Dir, "Sv140Talnevex", "202403")
         Directory.CreateDirectory(folder)
         File.WriteAllBytes(Path.Combine(folder, "a.pdf"), pdf)
         shop.Exec(shop.Donnees, "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")

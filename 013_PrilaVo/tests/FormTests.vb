@@ -35,15 +35,17 @@ Public Class FormTests
         End Using
     End Sub
 
-    ' The form shows the reader's clock; Modifier sends the shown date back.
+    ' The form shows the reader's clock (4 July 2030, day first); Enregistrer sends the shown date and time back,
+    ' after Réinitialiser the PC's.
     <Fact>
-    Public Sub LireDateLecteurShowsTheReaderDateAndModifierSendsIt()
+    Public Sub LireDateLecteurShowsTheReaderDateAndEnregistrerSendsIt()
         Using shop = ShopWithService()
             Call <HTTPResponse><codeRetour>0</codeRetour><libRetour>OK</libRetour><idSession>S000001</idSession>
-                     <lireDateLecteur><dateHeureLect>20240303101112</dateHeureLect></lireDateLecteur></HTTPResponse>.Save(Path.Combine(shop.Cards, "lireDateLecteur.xml"))
+                     <lireDateLecteur><dateHeureLect>20300704101112</dateHeureLect></lireDateLecteur></HTTPResponse>.Save(Path.Combine(shop.Cards, "lireDateLecteur.xml"))
             shop.Run("lireDateLecteur", Situation, Sub(p) Shop.Window("^DateLecteur$", 284, 261, "click 57 237"))
-            ' Mono's time picker keeps its own time of day, so only the date is compared.
-            Assert.StartsWith("modifierDateLecteur?idSession=S000001&nomRessLect=Log_SV&dateHeureLect=20240303", shop.Calls().Last())
+            Assert.Equal("modifierDateLecteur?idSession=S000001&nomRessLect=Log_SV&dateHeureLect=20300704101112", shop.Calls().Last())
+            Assert.Equal("0", Shop.Field(shop.Run("lireDateLecteur", Situation, Sub(p) Shop.Window("^DateLecteur$", 284, 261, "click 199 79", "click 57 237")), "codeErreur"))
+            Assert.Contains("&dateHeureLect=" & Date.Today.ToString("yyyyMMdd"), shop.Calls().Last())
         End Using
     End Sub
 

@@ -7,8 +7,13 @@
 //   <cardsFolder>/cv.xml   the Vitale card: root <empreinteCV> with its <beneficiaire> elements
 //   <cardsFolder>/factures.xml (optional) invoices already on the service: root <extractFactures> with <facture>
 //                          (numFacture, dateFacture) children
+//   <cardsFolder>/rsps.xml (optional) the payment returns the insurers send: root <extractRSPs> with <fichierRSP>
+//                          children; extraireRSPs answers it with only the RSPs of the invoices the service holds
 //   <cardsFolder>/<operation>.xml (optional) a whole HTTPResponse to send for that operation instead
-//                          (e.g. a reply with a negative codeRetour, or the lots/RSP lists the network returns)
+//                          (e.g. a reply with a negative codeRetour)
+// Kept: invoices (batched into numbered lots by mettreEnLot; lots go LOT, A_TRANSMETTRE, EMIS) and the attachments
+// ajouterPJ receives (NEW, EMIS when transmitted, ARCHIVE when acknowledged at the next exchange); extraireLots and
+// extraireTALNEVEX report all of them, whatever date is asked.
 // Every call is appended to <cardsFolder>/requests.log as "operation?query" (+ " body=<body>" when there is one).
 using System;
 using System.Collections.Generic;
@@ -29,6 +34,7 @@ namespace AreaFse
         static readonly Dictionary<string, XElement> invoices = new Dictionary<string, XElement>();
         static readonly List<XElement> organismes = new List<XElement>();
         static readonly List<XElement> pjs = new List<XElement>();
+        static readonly List<XElement> lots = new List<XElement>();
         static DateTime readerClock = DateTime.Now;
         static int counter = 0;
 
@@ -155,7 +161,8 @@ namespace AreaFse
                         string num = (string)fr.Element("numFacture") ?? (++counter).ToString("000000000");
                         if (op == "facturer" && form["topSimulation"] != "1")
                             invoices[num] = new XElement("facture", new XElement("numFacture", num),
-                                new XElement("dateFacture", (string)fr.Element("dateFacture") ?? DateTime.Now.ToString("yyyyMMdd")), new XElement("numIdentFact", fact));
+                                new XElement("dateFacture", (string)fr.Element("dateFacture") ?? DateTime.Now.ToString("yyyyMMdd")), new XElement("numIdentFact", fact),
+                                new XElement("modeSecur", (string)fr.Element("modeSecur")));
                         return Ok(sid, fr);
                     }
                 case "supprimerFacture":
@@ -164,25 +171,63 @@ namespace AreaFse
                         return invoices.Remove(num) || invoices.Remove(num.TrimStart('0')) ? Ok(sid) : Error(sid, -30, "Facture inconnue");
                     }
                 case "securiserFacture":
-                    return Ok(sid);
+                    {
+                        XElement f;
+                        if (!invoices.TryGetValue(q["numFacture"] ?? "", out f)) return Error(sid, -30, "Facture inconnue");
+                        f.SetElementValue("modeSecur", "SESAM_VITALE");
+                        return Ok(sid);
+                    }
                 case "extraireFacturesJamaisMisesEnLot":
-                    return Ok(sid, new XElement("extractFactures", invoices.Values));
+                    return Ok(sid, new XElement("extractFactures", invoices.Values.Where(f => f.Element("refLot") == null)));
                 case "ajouterPJ":
                     {
                         var form = HttpUtility.ParseQueryString(body, Encoding.UTF8);
                         var pj = new XElement("PJ", new XElement("idPJ", ++counter), new XElement("numFacture", form["numFacture"] ?? ""));
-                        pjs.Add(pj);
+                        pjs.Add(new XElement("dossier", new XElement("codeAction", "AUCUNE"), new XElement("etatDossier", "NEW"),
+                            new XElement("dateHeureEtatDossier", Now()), new XElement("diagnostic"), pj));
                         return Ok(sid, pj);
                     }
                 case "mettreEnLot":
+                    {
+                        var waiting = invoices.Values.Where(f => f.Element("refLot") == null).ToList();
+                        if (waiting.Count == 0) return Ok(sid);
+                        string refLot = (lots.Count + 1).ToString("000");
+                        waiting.ForEach(f => f.SetElementValue("refLot", refLot));
+                        lots.Add(new XElement("lot", new XElement("refLot", refLot),
+                            new XElement("dateLot", DateTime.Now.ToString("yyyyMMdd")), new XElement("topDRE", 0),
+                            new XElement("numIdentFact", fact), new XElement("numIdentSignataire", q["numIdentSignataire"]),
+                            new XElement("numOrgaDest"), new XElement("etatLot", "LOT"), new XElement("dateHeureEtatLot", Now()),
+                            new XElement("diagAnomalie"), new XElement("traitAnomalie"),
+                            waiting.Select(f => new XElement("facture", f.Element("numFacture"), f.Element("dateFacture"),
+                                new XElement("etatFacture", "LOT"), new XElement("dateHeureEtatFacture", Now())))));
+                        return Ok(sid);
+                    }
                 case "mettreEnFichier":
-                case "teletransmettre":
-                case "extraireLots":
-                case "extraireRSPs":
-                case "extraireTALNEVEX":
+                    Move(lots, "Lot", "LOT", "A_TRANSMETTRE");
                     return Ok(sid);
+                case "teletransmettre":
+                    // The mailbox brings the acknowledgements of what was sent before, then (topEnvoyer=1) sends what waits.
+                    Move(pjs, "Dossier", "EMIS", "ARCHIVE");
+                    if (q["topEnvoyer"] == "1")
+                    {
+                        Move(lots, "Lot", "A_TRANSMETTRE", "EMIS");
+                        Move(pjs, "Dossier", "NEW", "EMIS");
+                    }
+                    return Ok(sid);
+                case "extraireLots":
+                    return Ok(sid, new XElement("extractLots", new XElement("dateHeureGeneration", Now()), lots));
+                case "extraireTALNEVEX":
+                    return Ok(sid, new XElement("extractTALNEVEX", pjs));
+                case "extraireRSPs":
+                    {
+                        var rsps = Card("rsps.xml");
+                        if (rsps == null) return Ok(sid);
+                        rsps.Descendants("RSP").Where(r => !invoices.ContainsKey((string)r.Element("numFacture") ?? "")).Remove();
+                        return Ok(sid, rsps);
+                    }
                 case "traiterLotAReconstituer":
-                    return string.IsNullOrEmpty(q["refLot"]) ? Error(sid, -40, "Lot inconnu") : Ok(sid);
+                    return lots.Any(l => (string)l.Element("refLot") == q["refLot"] && (string)l.Element("dateLot") == q["dateLot"])
+                        ? Ok(sid) : Error(sid, -40, "Lot inconnu");
                 case "creerDREAnnulation":
                     return invoices.ContainsKey(q["numFacture"] ?? "") ? Ok(sid) : Error(sid, -30, "Facture inconnue");
                 default:
@@ -190,8 +235,8 @@ namespace AreaFse
             }
         }
 
-        // The invoice as the network prices it: each prestationFR gets its AMO part (LPP tariff x AMO rate, in cents)
-        // and AMC part (as asked), and totalFacture sums them with the fees.
+        // The invoice as the network prices it: each prestationFR gets its AMO part (LPP tariff x AMO rate, rounded to
+        // the cent) and AMC part (as asked), and totalFacture sums them with the fees.
         static XElement Invoice(XElement request)
         {
             var fr = new XElement("factureFR", request.Elements().Where(e => e.Name != "totalFacture"));
@@ -203,7 +248,7 @@ namespace AreaFse
                 long fees = Cents(p.Element("montantHonoraires"));
                 long tariff = Cents(p.Element("LPP")?.Element("tarifLPP"));
                 long rate = Cents(p.Element("tauxRemboursementAMO"));
-                long partAmo = tariff > 0 && rate > 0 ? tariff * rate / 100 : Cents(p.Element("montantRemboursementAMO"));
+                long partAmo = tariff > 0 && rate > 0 ? (tariff * rate + 50) / 100 : Cents(p.Element("montantRemboursementAMO"));
                 long partAmc = Math.Min(Cents(p.Element("montantRemboursementAMC")), Math.Max(0, fees - partAmo));
                 p.SetElementValue("montantRemboursementAMO", partAmo);
                 p.SetElementValue("montantRemboursementAMC", partAmc);
@@ -213,6 +258,22 @@ namespace AreaFse
                 new XElement("totalRemboursableAmo", amo), new XElement("totalParticipationAssure", total - amo - amc),
                 new XElement("totalTheoriqueRemboursableAmc", amc), new XElement("totalRemboursableAmc", amc)));
             return fr;
+        }
+
+        static string Now()
+        {
+            return DateTime.Now.ToString("yyyyMMddHHmmss");
+        }
+
+        // Puts each item (lot or attachment dossier) in state `from` into state `to`, and a lot's invoices with it.
+        static void Move(IEnumerable<XElement> items, string kind, string from, string to)
+        {
+            foreach (var e in items.Where(i => (string)i.Element("etat" + kind) == from))
+            {
+                e.SetElementValue("etat" + kind, to);
+                e.SetElementValue("dateHeureEtat" + kind, Now());
+                Move(e.Elements("facture"), "Facture", from, to);
+            }
         }
 
         static long Cents(XElement e)
