@@ -17,10 +17,10 @@ Public Class ActesTests
     Public Sub ModifierAllActesWritesTheForcedActs()
         Using shop As New Shop()
             shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, BaseRo, PartRo, Forcage) VALUES " &
-                      "(12, 2, 'Lunettes', '2203240', 12, 7, -1), (12, 1, 'Lunettes', '2261874', 3, 2, -1), (12, 3, 'Lunettes', '2200000', 1, 1, 0), (13, 1, 'Lunettes', '2299999', 1, 1, -1);")
+                      "(12, 2, 'Lunettes', '2203240', 12.04, 7.22, -1), (12, 1, 'Lunettes', '2261874', 2.84, 1.7, -1), (12, 3, 'Lunettes', '2200000', 1, 1, 0), (13, 1, 'Lunettes', '2299999', 1, 1, -1);")
             shop.Run("modifierAllActes", {New XElement("option1", "12"), New XElement("noFacturation", "123456789"), New XElement("noSituation", "1")})
             Dim actes = XElement.Load(Path.Combine(shop.Dir, "ws_response_modifieAllActe.xml")).Element("actes").Elements("noacte")
-            Assert.Equal("1:2261874:3:2|2:2203240:12:7", String.Join("|", actes.Select(Function(a) a.Element("nuligne").Value & ":" & a.Element("CodeLPP").Value & ":" & a.Element("BaseRo").Value & ":" & a.Element("PartRo").Value)))
+            Assert.Equal("1:2261874:2.84:1.7|2:2203240:12.04:7.22", String.Join("|", actes.Select(Function(a) a.Element("nuligne").Value & ":" & a.Element("CodeLPP").Value & ":" & a.Element("BaseRo").Value & ":" & a.Element("PartRo").Value)))
         End Using
     End Sub
 
@@ -30,11 +30,11 @@ Public Class ActesTests
     Public Sub ModifieActeSavesAndDeletesTheAct()
         Using shop As New Shop()
             shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage, ALD, identEP) VALUES " &
-                      "(12, 2, 'O', '2203240', 'VRT', 'VRT', 12, 7, 60, 1, -1, 0, 'EP7'), (12, 3, 'O', '2261874', 'VRT', 'VRT', 3, 2, 60, 1, -1, 0, '');")
+                      "(12, 2, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1, 0, 'EP7'), (12, 3, 'O', '2261874', 'VRT', 'VRT', 2.84, 1.7, 60, 1, -1, 0, '');")
             Dim opts = {New XElement("option1", "12"), New XElement("option2", "2"), New XElement("option7", "O"), New XElement("noFacturation", "123456789"), New XElement("noSituation", "1")}
             shop.Run("modifieActe", opts, Sub(p) Shop.Window("^Modifier un Acte$", 613, 428, "click 62 406"))
             Assert.Equal(2L, shop.Scalar(shop.Sv, "SELECT COUNT(*) FROM T_InfosActes"))
-            Assert.Equal("2203240|12.0|7.0|EP7", shop.Scalar(shop.Sv, "SELECT CodeLPP || '|' || BaseRo || '|' || PartRo || '|' || identEP FROM T_InfosActes WHERE nuLigne = 2"))
+            Assert.Equal("2203240|12.04|7.22|EP7", shop.Scalar(shop.Sv, "SELECT CodeLPP || '|' || BaseRo || '|' || PartRo || '|' || identEP FROM T_InfosActes WHERE nuLigne = 2"))
             shop.Run("modifieActe", opts, Sub(p) Shop.Window("^Modifier un Acte$", 613, 428, "click 272 406"))
             Assert.Equal("3", CStr(shop.Scalar(shop.Sv, "SELECT group_concat(nuLigne) FROM T_InfosActes")))
         End Using

@@ -60,7 +60,8 @@ Public Class FacturationTests
         End Using
     End Sub
 
-    ' Of the invoices the service holds unbatched, one of the shop's is listed in Controle_Cat and the unknown one is deleted on the service.
+    ' Of the invoices the service holds unbatched, one of the shop's is listed in Controle_Cat, as an FSE (type 1) for its
+    ' AMO part with cents, and the unknown one is deleted on the service.
     <Fact>
     Public Sub ListerFacturesListsTheShopInvoicesAndDeletesTheOthers()
         Using shop As New Shop()
@@ -72,8 +73,9 @@ Public Class FacturationTests
             shop.StartAreaFse()
             shop.Exec(shop.Donnees, "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
                       "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_TYPECERTIF, Info_Facture_TPAMO) VALUES ('42', 'Sesam-Vitale', 14.14);")
             shop.Run("listerFactures", Situation)
-            Assert.Equal("DURAND|JEAN|42|20240305", String.Join("|", From c In {"Description", "Nom_Fournisseur", "Nb_enregistrements", "Nom_fichier"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM Controle_Cat")))
+            Assert.Equal("DURAND|JEAN|42|20240305|1", String.Join("|", From c In {"Description", "Nom_Fournisseur", "Nb_enregistrements", "Nom_fichier", "Type_Catalogue"} Select shop.Scalar(shop.Temporaire, "SELECT " & c & " FROM Controle_Cat")))
             Assert.Equal(1L, shop.Scalar(shop.Temporaire, "SELECT COUNT(*) FROM Controle_Cat"))
             Assert.Contains(shop.Calls(), Function(c) c.StartsWith("supprimerFacture?") AndAlso c.Contains("numFacture=000000077&dateFacture=20240306"))
             Assert.DoesNotContain(shop.Calls(), Function(c) c.Contains("numFacture=000000042"))

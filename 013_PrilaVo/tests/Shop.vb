@@ -73,8 +73,8 @@ Public Class Shop
         File.Delete(Path.Combine(Dir, "LORRONIX_Response.xml"))
         Dim psi As New ProcessStartInfo("mono", "PrilaVo.exe") With {.WorkingDirectory = Dir, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        ' The shop's culture, as the README starts it (LC_ALL would win over LANG).
-        psi.EnvironmentVariables("LANG") = "fr_FR.UTF-8"
+        ' Day-first dates and a decimal point, as the README starts it (LC_ALL would win over LANG).
+        psi.EnvironmentVariables("LANG") = "en_GB.UTF-8"
         psi.EnvironmentVariables.Remove("LC_ALL")
         psi.EnvironmentVariables("REPORTVIEWER_OUTPUT") = Path.Combine(Dir, "report.txt")
         Dim output As New Text.StringBuilder()
