@@ -147,9 +147,9 @@ namespace FTP_Manager
                         {
                             found = true;
                             // The local path is plain concatenation, so localPathLPP must end with
-                            // a separator. OpenWrite does not truncate, so an existing longer
-                            // local file keeps its trailing bytes.
-                            using (Stream file1 = System.IO.File.OpenWrite(localPathLPP + file.Name))
+                            // a separator. File.Create truncates, so an existing local file is
+                            // fully replaced.
+                            using (Stream file1 = System.IO.File.Create(localPathLPP + file.Name))
                             {
                                 client.DownloadFile(directory + file.Name, file1);
                             }
