@@ -171,6 +171,8 @@ namespace Geocoder
             client.Adresse = adresse1 + " " + adresse2 +", "+ codepostal;
 
             client =  GetGeocodeClient(client);
+            if (client == null)
+                throw new Exception("Erreur de géocodage client");
 
             db.InsertUnGeocode(client);
 
