@@ -372,7 +372,7 @@ internal sealed class AssistantSession : IDisposable
         {
             transformStatus.State = Status.StatusState.Error;
             transformStatus.Error = ex.Message;
-            transformStatus.Xml = OpticHelper.CreateErrorOpticInfo(((b2bOpticInfo)transformStatus.Xml).items[0].Items[0].ToString(), -2, ex.Message);
+            transformStatus.Xml = OpticHelper.CreateErrorOpticInfo(transformStatus.Xml is b2bOpticInfo ? ((b2bOpticInfo)transformStatus.Xml).items[0].Items[0].ToString() : string.Empty, -2, ex.Message);
 
             Log.LogError(ex);
         }
@@ -1587,7 +1587,7 @@ internal sealed class AssistantSession : IDisposable
 
                 for (k = 0; k < pair.lens.Length; k++)
                 {
-                    if (!pair.lens[0].commercialCode.Length.Equals(0))
+                    if (!pair.lens[k].commercialCode.Length.Equals(0))
                     {
 
                         if (this.mappingData.Tables.Contains("Product"))
@@ -1919,6 +1919,7 @@ internal sealed class AssistantSession : IDisposable
             this.webForm.WaitForProcessExit();
             lock (this.syncRoot)
             {
+                this.sessionEnded = true;
                 Monitor.Pulse(this.syncRoot);
             }
         }
@@ -2263,7 +2264,7 @@ internal sealed class AssistantSession : IDisposable
             }
         }
 
-        if (!this.orderSession.GetPortalOrderId().Trim().Length.Equals(0))
+        if (this.orderSession != null && !this.orderSession.GetPortalOrderId().Trim().Length.Equals(0))
         {
             FrmShowInformation.ShowStatus("Récupération de la commande.");
 
