@@ -134,7 +134,9 @@ sealed partial class ConfigForm : Form
         if (ValidateUpdate())
         {
             // nouvelle valeur
-            configuration.AppSettings.Settings["Update_Url"].Value = this.txtUpdateHttpUrl.Text.Trim() + (this.txtUpdateHttpUrl.Text.Trim().EndsWith("/") ? string.Empty : "/");
+            string url = this.txtUpdateHttpUrl.Text.Trim();
+            if (!url.ToLower().StartsWith("http://") && !url.ToLower().StartsWith("https://")) { url = "http://" + url; }
+            configuration.AppSettings.Settings["Update_Url"].Value = url + (url.EndsWith("/") ? string.Empty : "/");
             configuration.AppSettings.Settings["Update_User"].Value = this.txtUpdateLoginUser.Text.Trim();
             configuration.AppSettings.Settings["Update_Password"].Value = this.txtUpdateLoginPassword.Text.Trim();
             configuration.AppSettings.Settings["Update_Assistant"].Value = this.cbUpdateProgram.Checked.ToString();
@@ -431,13 +433,17 @@ sealed partial class ConfigForm : Form
     void ThreadGetWebConfig()
     {
         Log.TraceEntry(ResourceStrings.FrmConfigThreadGetWebConfig());
-        MemoryStream stream = new MemoryStream();
-        if (FtpHelper.DownloadToStream(this.configuration.AppSettings.Settings["Update_Url"].Value + "PS.zip", this.configuration.AppSettings.Settings["Update_User"].Value, this.configuration.AppSettings.Settings["Update_Password"].Value, ref stream))
+        try
         {
-            this.webConfigData.ReadXml(PayloadCodec.bly(stream, AppConstants.ps(), AppConstants.pt()));
-            stream.Close();
-            stream.Dispose();
+            MemoryStream stream = new MemoryStream();
+            if (FtpHelper.DownloadToStream(this.configuration.AppSettings.Settings["Update_Url"].Value + "PS.zip", this.configuration.AppSettings.Settings["Update_User"].Value, this.configuration.AppSettings.Settings["Update_Password"].Value, ref stream))
+            {
+                lock (this.webConfigData) { this.webConfigData.ReadXml(PayloadCodec.bly(stream, AppConstants.ps(), AppConstants.pt())); }
+                stream.Close();
+                stream.Dispose();
+            }
         }
+        catch (Exception ex) { Log.LogInfo(ex.Message); }
     }
     // Control format du dossier ICOM
     void TxtIcomAddressTextChanged(object sender, EventArgs e)
@@ -536,9 +542,10 @@ sealed partial class ConfigForm : Form
         // estceunuri ??
         Uri uri = null;
         // check protocole
-        if (!this.txtUpdateHttpUrl.Text.ToLower().StartsWith("http://") && !this.txtUpdateHttpUrl.Text.ToLower().StartsWith("https://")) { this.txtUpdateHttpUrl.Text = "http://" + this.txtUpdateHttpUrl.Text; }
+        string url = this.txtUpdateHttpUrl.Text;
+        if (!url.ToLower().StartsWith("http://") && !url.ToLower().StartsWith("https://")) { url = "http://" + url; }
         // format pas null
-        if (this.txtUpdateHttpUrl.Text.Trim().Length.Equals(0) || !Uri.TryCreate(this.txtUpdateHttpUrl.Text, UriKind.Absolute, out uri))
+        if (this.txtUpdateHttpUrl.Text.Trim().Length.Equals(0) || !Uri.TryCreate(url, UriKind.Absolute, out uri))
         {
             this.txtUpdateHttpUrl.BackColor = Color.Red;
             this.txtUpdateHttpUrl.Tag = "1";
@@ -567,6 +574,7 @@ sealed partial class ConfigForm : Form
             this.txtUserAccount.Tag = "0";
             if (!lastUserAccount.Equals(this.txtUserAccount.Text)) lastUserAccount = this.txtUserAccount.Text;
             // recheck information bddd?
+            lock (this.webConfigData)
             if (this.webConfigData.Tables.Count.Equals(2))
             {
                 DataRow[] rows = this.webConfigData.Tables["Customer"].Select("ID='" + this.txtUserAccount.Text.Replace("'", "''") + "'");
