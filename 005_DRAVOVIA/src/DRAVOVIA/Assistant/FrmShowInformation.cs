@@ -71,6 +71,8 @@ namespace DRAVOVIA.Assistant
                     Thread.Sleep(250);
                     // Target is read every frame, so SetTarget takes effect on the next frame
                     // without a restart.
+                    _sync.Send(new SendOrPostCallback(delegate(object pT)
+                    {
                     switch (DRAVOVIA.Assistant.FrmShowInformation._enmSoft)
                     {
                         case EnuSoft.None:
@@ -90,6 +92,7 @@ namespace DRAVOVIA.Assistant
                             break;
                     }
                     Invalidate();
+                    }), null);
                 } while (!_bFinished);
             };
             _worker.RunWorkerCompleted += delegate(object sender, RunWorkerCompletedEventArgs e)
