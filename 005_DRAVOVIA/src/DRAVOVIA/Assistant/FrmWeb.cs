@@ -44,7 +44,7 @@ namespace DRAVOVIA.Assistant
         private System.Timers.Timer _twDelayCheck = new System.Timers.Timer();             //定时器检测第三方是否关闭
         private System.Timers.Timer _twYield = new System.Timers.Timer();                  //定时器内部协同进程关闭
         /// <summary>
-        /// jp2launcher count taken when shutdown starts; polling waits until the count is back to
+        /// jp2launcher count taken before the site is loaded; polling waits until the count is back to
         /// this baseline.
         /// </summary>
         private int _iMySelferProcessCount = 0;                                                  //容器容器第三方协同进程个数
@@ -222,7 +222,10 @@ namespace DRAVOVIA.Assistant
                 // The system proxy for the site is applied first; explicit settings below then
                 // override it.
                 string proxyUri = WebRequest.DefaultWebProxy.GetProxy(new Uri(strCurrentURL)).AbsoluteUri;
-                webBrowserComponent.GetProxySettings().SetProxy(proxyUri);
+                if (proxyUri != new Uri(strCurrentURL).AbsoluteUri)
+                {
+                    webBrowserComponent.GetProxySettings().SetProxy(proxyUri);
+                }
 
                 #region 设置代理
                 // Blank or whitespace-only values leave the earlier setting unchanged; a null
@@ -242,6 +245,10 @@ namespace DRAVOVIA.Assistant
                     webBrowserComponent.GetProxySettings().SetProxyPassword(_strProxyPassword);
                 }
                 #endregion
+
+                // Counted before the site is loaded, so helpers started by this browser are above
+                // the baseline and must exit.
+                _iMySelferProcessCount = Process.GetProcessesByName("jp2launcher").Length;
 
                 // Loading a blank page first resets a browser left on the site by an earlier open.
                 webBrowserComponent.NavigateTo("about:blank");                                //处理多次打开站点站点不能重置问题。
@@ -273,9 +280,6 @@ namespace DRAVOVIA.Assistant
             DRAVOVIA.Assistant.FrmShowInformation.ShowStatus("Patientez SVP.");
 
             _iCheckCount = 0;
-            // Counted before the browser is disposed, so helpers started by this browser are above
-            // the baseline and must exit.
-            _iMySelferProcessCount = Process.GetProcessesByName("jp2launcher").Length;
             _twYield.Start();
 
             DRAVOVIA.Assistant.FrmShowInformation.ShowForm();
