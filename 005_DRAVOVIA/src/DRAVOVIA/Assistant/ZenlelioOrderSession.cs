@@ -301,7 +301,7 @@ namespace DRAVOVIA.Assistant
                     {
                         for (var holeIndex = 0; holeIndex < pair.frame.drillHoles[lensIndex].Items.Length; holeIndex++)
                         {
-                            text = text + "DRILLE=" + (pair.frame.drillHoles[lensIndex].side.Equals(Sides.LEFT) ? "R;" : "L;") + "C";
+                            text = text + "DRILLE=" + (pair.frame.drillHoles[lensIndex].side.Equals(Sides.LEFT) ? "L;" : "R;") + "C";
                             for (var pointIndex = 0; pointIndex < ((DrillHolesCDrillHole) pair.frame.drillHoles[lensIndex].Items[holeIndex]).point.Length; pointIndex++)
                             {
                                 text = text + ";" + ((DrillHolesCDrillHole) pair.frame.drillHoles[lensIndex].Items[holeIndex]).point[pointIndex].x + ";" + ((DrillHolesCDrillHole) pair.frame.drillHoles[lensIndex].Items[holeIndex]).point[pointIndex].y;
@@ -349,12 +349,12 @@ namespace DRAVOVIA.Assistant
                         {
                             if (((RXDataType) pair.lens[lensIndex].Items[0]).prism.Length == 1)
                             {
-                                prismBase = ((RXDataType) pair.lens[0].Items[0]).prism[0].@base;
-                                prismPower = ((RXDataType) pair.lens[0].Items[0]).prism[0].power;
+                                prismBase = ((RXDataType) pair.lens[lensIndex].Items[0]).prism[0].@base;
+                                prismPower = ((RXDataType) pair.lens[lensIndex].Items[0]).prism[0].power;
                             }
                             else
                             {
-                                CombinePrisms(((RXDataType) pair.lens[0].Items[0]).prism[0].@base, ((RXDataType) pair.lens[0].Items[0]).prism[0].power, ((RXDataType) pair.lens[0].Items[0]).prism[1].@base, ((RXDataType) pair.lens[0].Items[0]).prism[1].power, out prismBase, out prismPower);
+                                CombinePrisms(((RXDataType) pair.lens[lensIndex].Items[0]).prism[0].@base, ((RXDataType) pair.lens[lensIndex].Items[0]).prism[0].power, ((RXDataType) pair.lens[lensIndex].Items[0]).prism[1].@base, ((RXDataType) pair.lens[lensIndex].Items[0]).prism[1].power, out prismBase, out prismPower);
                             }
                         }
                         // The prism base is written as whole degrees and the power to two
@@ -364,13 +364,13 @@ namespace DRAVOVIA.Assistant
                     }
                     // A curve carries one choice, either moreCurved or flat, so at most one of the
                     // _CZOPTCURV and _CZOPTFLAT lines is written.
-                    if (brief == false && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.curve != null && pair.lens[lensIndex].geometry.curve.Equals(ItemChoiceType.moreCurved))
+                    if (brief == false && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.curve != null && pair.lens[lensIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.moreCurved))
                     {
-                        text = text + "_CZOPTCURV=" + pattern.Replace("@@@", "1");
+                        text = text + "_CZOPTCURV=" + pattern.Replace("@@@", true.Equals(pair.lens[lensIndex].geometry.curve.Item) ? "1" : "0");
                     }
-                    if (brief == false && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.curve != null && pair.lens[lensIndex].geometry.curve.Equals(ItemChoiceType.flat))
+                    if (brief == false && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.curve != null && pair.lens[lensIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.flat))
                     {
-                        text = text + "_CZOPTFLAT=" + pattern.Replace("@@@", "1");
+                        text = text + "_CZOPTFLAT=" + pattern.Replace("@@@", true.Equals(pair.lens[lensIndex].geometry.curve.Item) ? "1" : "0");
                     }
                     if (brief == false && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.Items != null && OpticHelper.GetGeometryItem(pair.lens[lensIndex], ItemsChoiceType1.thicknessReduction) != null)
                     {
@@ -384,20 +384,24 @@ namespace DRAVOVIA.Assistant
                     }
                     if (brief == false && pair.lens[lensIndex] != null && pair.lens[lensIndex].geometry != null && pair.lens[lensIndex].geometry.decentration != null && pair.lens[lensIndex].geometry.decentration.Items != null)
                     {
+                        var decentrationLength = 0.0;
+                        var decentrationAngle = 0.0;
                         for (var decentrationIndex = 0; decentrationIndex < pair.lens[lensIndex].geometry.decentration.Items.Length; decentrationIndex++)
                         {
-                            switch (pair.lens[lensIndex].geometry.decentration.ItemsElementName[decentrationIndex].GetType().ToString())
+                            switch (pair.lens[lensIndex].geometry.decentration.ItemsElementName[decentrationIndex])
                             {
-                                case "System.String":
-                                    text = text + "SBOCIN=" + pattern.Replace("@@@", Convert.ToDouble(pair.lens[lensIndex].geometry.decentration.ItemsElementName[decentrationIndex]).ToString());
+                                case ItemsChoiceType.angle:
+                                    decentrationAngle = Convert.ToDouble(pair.lens[lensIndex].geometry.decentration.Items[decentrationIndex]);
                                     break;
-                                case "1":
-                                    text = text + "SBOCUP=" + pattern.Replace("@@@", Convert.ToDouble(pair.lens[lensIndex].geometry.decentration.ItemsElementName[decentrationIndex]).ToString());
+                                case ItemsChoiceType.length:
+                                    decentrationLength = Convert.ToDouble(pair.lens[lensIndex].geometry.decentration.Items[decentrationIndex]);
                                     break;
                                 default:
                                     break;
                             }
                         }
+                        text = text + "SBOCIN=" + pattern.Replace("@@@", Math.Round(decentrationLength * Math.Cos(0.017453292519943295 * decentrationAngle), 2).ToString());
+                        text = text + "SBOCUP=" + pattern.Replace("@@@", Math.Round(decentrationLength * Math.Sin(0.017453292519943295 * decentrationAngle), 2).ToString());
                     }
                 }
                 else
@@ -547,7 +551,7 @@ namespace DRAVOVIA.Assistant
                         {
                             for (var holeIndex = 0; holeIndex < pair.frame.drillHoles[drillIndex].Items.Length; holeIndex++)
                             {
-                                text = text + "DRILLE=" + (pair.frame.drillHoles[drillIndex].side.Equals(Sides.LEFT) ? "R;" : "L;") + "C";
+                                text = text + "DRILLE=" + (pair.frame.drillHoles[drillIndex].side.Equals(Sides.LEFT) ? "L;" : "R;") + "C";
                                 for (var pointIndex = 0; pointIndex < ((DrillHolesCDrillHole) pair.frame.drillHoles[drillIndex].Items[holeIndex]).point.Length; pointIndex++)
                                 {
                                     text = text + ";" + ((DrillHolesCDrillHole) pair.frame.drillHoles[drillIndex].Items[holeIndex]).point[pointIndex].x + ";" + ((DrillHolesCDrillHole) pair.frame.drillHoles[drillIndex].Items[holeIndex]).point[pointIndex].y;
@@ -738,34 +742,34 @@ namespace DRAVOVIA.Assistant
                     }
                     if (brief == false)
                     {
-                        if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.moreCurved) || pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.moreCurved))
+                        if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.moreCurved) || pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.moreCurved))
                         {
                             text += "_CZOPTCURV=";
-                            if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.moreCurved))
+                            if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.moreCurved))
                             {
-                                text += (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.moreCurved)) ? "1" : "0";
+                                text += true.Equals(pair.lens[rightIndex].geometry.curve.Item) ? "1" : "0";
                             }
                             text += ";";
-                            if (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.moreCurved))
+                            if (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.moreCurved))
                             {
-                                text += (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.moreCurved)) ? "1" : "0";
+                                text += true.Equals(pair.lens[leftIndex].geometry.curve.Item) ? "1" : "0";
                             }
                             text += "\r\n";
                         }
                     }
                     if (brief == false)
                     {
-                        if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.flat) || pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.flat))
+                        if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.flat) || pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.flat))
                         {
                             text += "_CZOPTFLAT=";
-                            if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.flat))
+                            if (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.flat))
                             {
-                                text += (pair.lens[rightIndex].geometry != null && pair.lens[rightIndex].geometry.curve != null && pair.lens[rightIndex].geometry.curve.Equals(ItemChoiceType.moreCurved)) ? "1" : "0";
+                                text += true.Equals(pair.lens[rightIndex].geometry.curve.Item) ? "1" : "0";
                             }
                             text += ";";
-                            if (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.flat))
+                            if (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.ItemElementName.Equals(ItemChoiceType.flat))
                             {
-                                text += (pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.curve != null && pair.lens[leftIndex].geometry.curve.Equals(ItemChoiceType.moreCurved)) ? "1" : "0";
+                                text += true.Equals(pair.lens[leftIndex].geometry.curve.Item) ? "1" : "0";
                             }
                             text += "\r\n";
                         }
@@ -869,7 +873,7 @@ namespace DRAVOVIA.Assistant
                                 }
                             }
                         }
-                        for (var decentrationIndex = 0; decentrationIndex < pair.lens[leftIndex].geometry.decentration.Items.Length; decentrationIndex++)
+                        for (var decentrationIndex = 0; pair.lens[leftIndex].geometry != null && pair.lens[leftIndex].geometry.decentration != null && pair.lens[leftIndex].geometry.decentration.Items != null && decentrationIndex < pair.lens[leftIndex].geometry.decentration.Items.Length; decentrationIndex++)
                         {
                             switch (pair.lens[leftIndex].geometry.decentration.ItemsElementName[decentrationIndex].GetType().ToString())
                             {
@@ -1023,9 +1027,9 @@ namespace DRAVOVIA.Assistant
                                     // removal length includes the CRLF (+2), so the tracer line
                                     // must end in CRLF. Otherwise end is -1, Remove throws, and
                                     // the result is an empty string.
-                                    if (tracerText.Contains(keyList[keyIndex] + "="))
+                                    var start = FindKeyLine(tracerText, keyList[keyIndex]);
+                                    if (start >= 0)
                                     {
-                                        var start = tracerText.IndexOf(keyList[keyIndex] + "=");
                                         var end = tracerText.IndexOf("\r\n", start);
                                         tracerText = tracerText.Remove(start, end - start + 2);
                                     }
@@ -1388,8 +1392,7 @@ namespace DRAVOVIA.Assistant
                     }
                     values = ConfigStringHelper.asw<string[]>("HBOX", orderContent);
                     // Boxing is read when at least one of the one or two columns is non-blank. A
-                    // blank column in a two-column value still goes through Convert.ToDecimal and
-                    // throws.
+                    // blank column in a two-column value counts as 0.
                     if (values.Length.Equals(1) && values[0].Trim().Length.Equals(0) == false || values.Length.Equals(2) && ((values[0].Trim().Length.Equals(0) == false) || values[1].Trim().Length.Equals(0) == false))
                     {
                         if (pair.frame == null)
@@ -1406,8 +1409,8 @@ namespace DRAVOVIA.Assistant
                         }
                         else
                         {
-                            var rightWidth = (float) Math.Round(Convert.ToDecimal(values[0]), 2);
-                            var leftWidth = (float) Math.Round(Convert.ToDecimal(values[1]), 2);
+                            var rightWidth = values[0].Trim().Length.Equals(0) ? 0f : (float) Math.Round(Convert.ToDecimal(values[0]), 2);
+                            var leftWidth = values[1].Trim().Length.Equals(0) ? 0f : (float) Math.Round(Convert.ToDecimal(values[1]), 2);
                             // The frame holds a single width for both lenses, so the larger value
                             // is kept. For example, "50.2;49.8" stores 50.2. Ties take the left
                             // value, which is the same number. A width of 0 or less is stored but
@@ -1441,8 +1444,8 @@ namespace DRAVOVIA.Assistant
                         }
                         else
                         {
-                            var rightHeight = (float) Math.Round(Convert.ToDecimal(values[0]), 2);
-                            var leftHeight = (float) Math.Round(Convert.ToDecimal(values[1]), 2);
+                            var rightHeight = values[0].Trim().Length.Equals(0) ? 0f : (float) Math.Round(Convert.ToDecimal(values[0]), 2);
+                            var leftHeight = values[1].Trim().Length.Equals(0) ? 0f : (float) Math.Round(Convert.ToDecimal(values[1]), 2);
                             // Same rule as the width: the larger of the right and left heights is
                             // kept, and only values above 0 count as specified.
                             if (rightHeight > leftHeight)
@@ -2597,6 +2600,19 @@ namespace DRAVOVIA.Assistant
             }
         }
         
+        /// <summary>
+        /// Returns the start of the line whose key is exactly the given key, or -1.
+        /// </summary>
+        private static int FindKeyLine(string source, string key)
+        {
+            if (source.StartsWith(key + "="))
+            {
+                return 0;
+            }
+            var index = source.IndexOf("\r\n" + key + "=");
+            return index < 0 ? -1 : index + 2;
+        }
+
         /// <summary>
         /// The optic is parsed first, because parsing sets portalOrderId and BuildOpticRequest then
         /// reads it.
