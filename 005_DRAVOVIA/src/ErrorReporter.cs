@@ -237,7 +237,7 @@ internal sealed class ErrorReporter
 
                 // The folder is created on the first write. StreamWriter in append mode creates
                 // the file if it is missing.
-                if (!Directory.Exists(Path.GetDirectoryName(debugFileLog)))
+                if (!string.IsNullOrEmpty(Path.GetDirectoryName(debugFileLog)) && !Directory.Exists(Path.GetDirectoryName(debugFileLog)))
                     Directory.CreateDirectory(Path.GetDirectoryName(debugFileLog));
 
                 using (StreamWriter sw = new StreamWriter(debugFileLog, true))
@@ -262,7 +262,7 @@ internal sealed class ErrorReporter
                 if (errorFileLog.Trim().Length.Equals(0))
                     errorFileLog = errorFilePath;
 
-                if (!Directory.Exists(Path.GetDirectoryName(errorFileLog)))
+                if (!string.IsNullOrEmpty(Path.GetDirectoryName(errorFileLog)) && !Directory.Exists(Path.GetDirectoryName(errorFileLog)))
                     Directory.CreateDirectory(Path.GetDirectoryName(errorFileLog));
 
                 using (StreamWriter sw = new StreamWriter(errorFileLog, true))
