@@ -13,25 +13,36 @@ sealed internal class FontLoader
 
     #endregion
 
+    private static readonly System.Collections.Generic.List<PrivateFontCollection> s_collections = new System.Collections.Generic.List<PrivateFontCollection>();
+
     /// <summary>
     /// Loads a font from bytes into a new private collection and returns its first family, or null
     /// on any failure, including empty data.
     /// </summary>
     internal static FontFamily LoadFontFamily(byte[] fontdata)
     {
+        nint buffer = 0;
         try
         {
             PrivateFontCollection pfc = new PrivateFontCollection();
-            nint buffer = Marshal.AllocCoTaskMem(fontdata.Length);
+            buffer = Marshal.AllocCoTaskMem(fontdata.Length);
             Marshal.Copy(fontdata, 0, buffer, fontdata.Length);
             pfc.AddMemoryFont(buffer, fontdata.Length);
-            // The memory is freed right after AddMemoryFont. The collection is neither kept nor
-            // disposed by this method.
-            Marshal.FreeCoTaskMem(buffer);
-            return pfc.Families[0];
+            // The memory stays allocated and the collection is kept for as long as the returned
+            // family may be used; the memory is freed only on failure.
+            FontFamily family = pfc.Families[0];
+            lock (s_collections)
+            {
+                s_collections.Add(pfc);
+            }
+            return family;
         }
         catch
         {
+            if (buffer != 0)
+            {
+                Marshal.FreeCoTaskMem(buffer);
+            }
             return null;
         }
     }
