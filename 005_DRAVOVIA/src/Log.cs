@@ -193,9 +193,10 @@ internal sealed class Log {
     /// <param name="Message">Message</param>
     /// <returns>None</returns>
     static internal void TraceEntry(String Message) {
-        // The check is on values: if a second method traces the same message, its key is never
-        // added, and the else branch below reports the missing key.
-        if (!LogKeys.ContainsValue(Message)) {
+        // The check is on keys, so each calling method registers its own entry even when
+        // another method traces the same message.
+        MethodBase caller = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+        if (!LogKeys.ContainsKey(caller.DeclaringType.FullName + "." + caller.Name)) {
             MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
 
             LogKeys[m.DeclaringType.FullName + "." + m.Name] = Message;
