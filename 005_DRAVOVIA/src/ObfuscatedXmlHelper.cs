@@ -274,8 +274,9 @@ internal sealed class ObfuscatedXmlHelper
                 objXSDSchema = XmlSchema.Read(objXSDReader, new ValidationEventHandler(ValidationEvent));
                 objXSDReader.Close();
             }
-            // The XML is encoded as ASCII, so non-ASCII characters become '?' before validation.
-            using (MemoryStream Mystr = new MemoryStream(Encoding.ASCII.GetBytes(XMLToValidate)))
+            // The XML is read as text, so every character reaches the validating reader intact and
+            // the encoding named in its declaration is not applied to it a second time.
+            using (StringReader Mystr = new StringReader(XMLToValidate))
             {
                 XmlSchemaSet ObjSchemaSet = new XmlSchemaSet();
                 ObjSchemaSet.ValidationEventHandler += new ValidationEventHandler(ValidationEvent);
