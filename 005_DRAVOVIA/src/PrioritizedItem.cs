@@ -23,9 +23,9 @@ internal sealed class PrioritizedItem : IComparable<PrioritizedItem>
     #region IComparable<PrioritizedItem>
     public int CompareTo(PrioritizedItem other)
     {
-        // The subtraction can overflow when the priorities are far apart in sign, such as
-        // int.MinValue against a positive value, and this inverts the order.
-        return Priority - other.Priority;
+        // Priorities are compared directly, so values far apart in sign, such as
+        // int.MinValue against a positive value, keep their order.
+        return Priority.CompareTo(other.Priority);
     }
     #endregion
 
