@@ -568,7 +568,7 @@ internal sealed class ServiceSession
         if (b)
         {
             if (WaitMessage("knock!knock!", new TimeSpan(0, 1, 0)))
-                if (SendIdentification(identification)) connected = WaitMessage("operate", new TimeSpan(0, 1, 0));
+                connected = SendIdentification(identification);
         }
         else
         {
@@ -862,23 +862,24 @@ internal sealed class ServiceSession
         try
         {
             //   Is the awaited message in the hashtable otherwise wait until it arrives or Time Out
+            DateTime deadline = DateTime.UtcNow + oTimeOut;
             while (!allMessages.ContainsKey(oMessageName) && x != true)
             {
-                System.Threading.Monitor.Wait(busyLock, oTimeOut);
-                x = true;
+                TimeSpan left = deadline - DateTime.UtcNow;
+                x = left <= TimeSpan.Zero || !System.Threading.Monitor.Wait(busyLock, left);
             }
+
+            // The reply is consumed so that a later wait for the same name needs a fresh reply. A
+            // reply that arrived before the wait began is also accepted, including a stale one left by
+            // an earlier command.
+            b = allMessages.ContainsKey(oMessageName);
+            allMessages.Remove(oMessageName);
         }
 
         finally
         {
             System.Threading.Monitor.Exit(mbe);
         }
-
-        // The reply is consumed so that a later wait for the same name needs a fresh reply. A
-        // reply that arrived before the wait began is also accepted, including a stale one left by
-        // an earlier command.
-        b = allMessages.ContainsKey(oMessageName);
-        allMessages.Remove(oMessageName);
 
         Log.LogInfo(oMessageName + "=>" + b.ToString());
 
@@ -916,18 +917,18 @@ internal sealed class ServiceSession
                 System.Threading.Monitor.Wait(busyLock, oTimeOut);
                 x = true;
             }
+
+            // Succeeds only if both replies arrived; both are removed either way, so a reply that came
+            // alone is discarded.
+            b = allMessages.ContainsKey(oMessage1) && allMessages.ContainsKey(oMessage2);
+            allMessages.Remove(oMessage1);
+            allMessages.Remove(oMessage2);
         }
 
         finally
         {
             System.Threading.Monitor.Exit(ezg);
         }
-
-        // Succeeds only if both replies arrived; both are removed either way, so a reply that came
-        // alone is discarded.
-        b = allMessages.ContainsKey(oMessage1) && allMessages.ContainsKey(oMessage2);
-        allMessages.Remove(oMessage1);
-        allMessages.Remove(oMessage2);
    
 
         Log.LogInfo(oMessage1 + "-" + oMessage2 + "=>" + b.ToString());
