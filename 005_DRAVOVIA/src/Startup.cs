@@ -35,7 +35,7 @@ internal static class Startup
             if (Directory.Exists(dataPath) && File.Exists(dataPath + "ep.config"))
             {
                 using (StreamReader stream = new StreamReader(dataPath + "ep.config"))
-                    AppDomain.CurrentDomain.SetupInformation.PrivateBinPath = stream.ReadToEnd();
+                    AppDomain.CurrentDomain.AppendPrivatePath(stream.ReadToEnd());
             }
 
             int ret = 2;
