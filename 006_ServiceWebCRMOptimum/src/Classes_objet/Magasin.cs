@@ -128,8 +128,8 @@ namespace ServiceWebCRMOptimum.Classes_objet
             request.Timeout = 1200000;
 
 
-            // ASCII encoding replaces accented names with '?' in the sent JSON.
-            var bytes = new ASCIIEncoding().GetBytes(jsonMagasin);
+            // UTF-8 encoding keeps accented names intact in the sent JSON.
+            var bytes = new UTF8Encoding(false).GetBytes(jsonMagasin);
             var os = request.GetRequestStream();
             os.Write(bytes, 0, bytes.Count());
             os.Close();
