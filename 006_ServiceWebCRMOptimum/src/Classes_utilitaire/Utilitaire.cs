@@ -18,9 +18,9 @@ namespace ServiceWebCRMOptimum.Classes_utilitaire
 
         public static string ProcessCCRequest()
         {
-            // Values are joined without URL encoding, so a credential containing '&' or '='
-            // changes the form fields.
-            string Data = "_username=" + RecupdonneesXML("option2") + "&_password=" + RecupdonneesXML("option3") + "";
+            // Values are URL encoded before being joined, so a credential containing '&' or '='
+            // keeps the form fields intact.
+            string Data = "_username=" + WebUtility.UrlEncode(RecupdonneesXML("option2")) + "&_password=" + WebUtility.UrlEncode(RecupdonneesXML("option3")) + "";
             WebRequest request = WebRequest.Create(RecupdonneesXML("option4"));
 
 
