@@ -46,9 +46,9 @@ namespace Optimum_EmuSign.Classe_Utilitaire
         {
             // Both overloads write LORRONIX_R_Api_AtoutVue.xml.
             var toWrite = new StreamWriter(System.Windows.Forms.Application.StartupPath + @"\LORRONIX_R_Api_AtoutVue.xml");
-            // The values are concatenated without XML escaping, so a message containing '<' or '&'
-            // produces malformed output. The methode is empty if the request was never read.
-            toWrite.WriteLine("<Classic_II methode=\"" + GestionXml.method + "\"><title>" + GestionXml.method + "</title><resultat><libelleErreur>" + message + "</libelleErreur><codeErreur>" + codeErr.ToString() + "</codeErreur></resultat><donnees><reponse>" + reponse + "</reponse></donnees></Classic_II>");
+            // The message and reply are XML-escaped before being concatenated into the output.
+            // The methode is empty if the request was never read.
+            toWrite.WriteLine("<Classic_II methode=\"" + GestionXml.method + "\"><title>" + GestionXml.method + "</title><resultat><libelleErreur>" + System.Security.SecurityElement.Escape(message) + "</libelleErreur><codeErreur>" + codeErr.ToString() + "</codeErreur></resultat><donnees><reponse>" + System.Security.SecurityElement.Escape(reponse) + "</reponse></donnees></Classic_II>");
             toWrite.Close();
             // Closing the window happens before the log line, so every outcome ends the form.
             win.Close();
