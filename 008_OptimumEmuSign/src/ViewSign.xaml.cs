@@ -71,9 +71,9 @@ namespace Optimum_EmuSign
             }
             catch (Exception err)
             {
-                // After error 21 the window is closed, but execution continues and encodes the
-                // bitmap, which may be blank.
+                // After error 21 the window is closed and the click ends.
                 GestionXml.GenererRetour(this, "Erreur recuperation de la signature", 21, err.Message);
+                return;
             }
             // The render is round-tripped through an in-memory BMP so that System.Drawing can take
             // it for GDI+ PNG encoding.
