@@ -74,6 +74,7 @@ namespace Optimum_Sign.Classes_Traitement
         private void WebSocket_Error(object sender, ErrorEventArgs e)
         {
             var m = e.Exception.Message;
+            messageReceivedEvent.Set();
         }
 
         private void WebSocket_MessageReceived(object sender, MessageReceivedEventArgs e)
