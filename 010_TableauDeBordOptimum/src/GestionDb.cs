@@ -9,6 +9,7 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 using System.IO;
 using System.Text;
+using System.Globalization;
 using System.Runtime.Remoting.Channels;
 using CrystalDecisions.Shared;
 
@@ -133,10 +134,11 @@ namespace TableauDeBordOptimum
                              "return [\"" +
                              dataReader.GetString(dataReader.GetOrdinal("RaisonSociale")) +
                              "\"," +
-                             dataReader.GetDouble(dataReader.GetOrdinal("lat")) +
+                             dataReader.GetDouble(dataReader.GetOrdinal("lat")).ToString(CultureInfo.InvariantCulture) +
                              "," +
-                             dataReader.GetDouble(dataReader.GetOrdinal("lng")) +
+                             dataReader.GetDouble(dataReader.GetOrdinal("lng")).ToString(CultureInfo.InvariantCulture) +
                              "];\n}\n";
+                dataReader.Close();
 
                 command = new OleDbCommand(requeteClient, connection);
                 dataReader = command.ExecuteReader();
@@ -162,11 +164,12 @@ namespace TableauDeBordOptimum
                             temp = 1;
                             all += "[" +
                                     dataReader.GetInt32(dataReader.GetOrdinal("nb")) + "," +
-                                    dataReader.GetDouble(dataReader.GetOrdinal("lat")) + "," +
-                                    dataReader.GetDouble(dataReader.GetOrdinal("lng")) + "],\n";
+                                    dataReader.GetDouble(dataReader.GetOrdinal("lat")).ToString(CultureInfo.InvariantCulture) + "," +
+                                    dataReader.GetDouble(dataReader.GetOrdinal("lng")).ToString(CultureInfo.InvariantCulture) + "],\n";
                         }
                     }
                 }
+                dataReader.Close();
                 if (temp == 0)
                 {
                     // With no kept row, getData returns null rather than an empty array.
@@ -280,7 +283,7 @@ namespace TableauDeBordOptimum
             // the result, since GetOrdinal throws on an unknown name. A null column leaves that
             // property at its default. Clients are appended to the given list, which is returned.
             OleDbCommand command = new OleDbCommand(requete, connection);
-            OleDbDataReader dataReader = command.ExecuteReader();
+            using (OleDbDataReader dataReader = command.ExecuteReader())
             
             while (dataReader.Read())
             {
