@@ -87,14 +87,14 @@ namespace ServiceWebCRMOptimum
                 // Error code 01 is chosen when a ping fails, 12 when codeErr was set to 12,
                 // otherwise 6 with the path the reply would have had.
                 if (!EstConnecte())
-                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>Pas de connection internet:"+ex.Message + "</libelleErreur><codeErreur>01</codeErreur></resultat><donnees><path>Json Absent</path></donnees></RGPD></Portabilite>");
+                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>Pas de connection internet:"+System.Security.SecurityElement.Escape(ex.Message) + "</libelleErreur><codeErreur>01</codeErreur></resultat><donnees><path>Json Absent</path></donnees></RGPD></Portabilite>");
 
 
                 else  if(codeErr == 12)
-                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur> Probleme d'accees à la base de donnée" + ex.Message.ToString() + "</libelleErreur><codeErreur>12</codeErreur></resultat><donnees><path>none</path></donnees></RGPD></Portabilite>");
+                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur> Probleme d'accees à la base de donnée" + System.Security.SecurityElement.Escape(ex.Message.ToString()) + "</libelleErreur><codeErreur>12</codeErreur></resultat><donnees><path>none</path></donnees></RGPD></Portabilite>");
 
                 else
-                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>"+ex.Message + "</libelleErreur><codeErreur>6</codeErreur></resultat><donnees><path>C:/ Optimum_Classic / Silmo_2016 / MarketingALL/" + DateTime.Now.ToString("yyyyMMdd") + "_" + siret + ".json</path></donnees></RGPD></Portabilite>");
+                    writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>"+System.Security.SecurityElement.Escape(ex.Message) + "</libelleErreur><codeErreur>6</codeErreur></resultat><donnees><path>C:/ Optimum_Classic / Silmo_2016 / MarketingALL/" + DateTime.Now.ToString("yyyyMMdd") + "_" + siret + ".json</path></donnees></RGPD></Portabilite>");
 
                 writerXml.Close();
                 // Closes whatever log writer was last opened before reopening it to append the

@@ -81,7 +81,7 @@ namespace ServiceWebCRMOptimum.Classes_utilitaire
                 MessageBox.Show("erreur dans l'execution", "erreur", MessageBoxButtons.OK, MessageBoxIcon.Error);
             }
 
-            Program.writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>" + libelleErreur + "</libelleErreur><codeErreur>" + codeErreur + "</codeErreur></resultat><donnees><path>" + path + "</path></donnees></RGPD></Portabilite>");
+            Program.writerXml.WriteLine("<Portabilite><RGPD><resultat><libelleErreur>" + System.Security.SecurityElement.Escape(libelleErreur) + "</libelleErreur><codeErreur>" + codeErreur + "</codeErreur></resultat><donnees><path>" + path + "</path></donnees></RGPD></Portabilite>");
         }
 
 
