@@ -347,10 +347,11 @@ internal sealed class OpticClient {
                 proxy.Address = new Uri(_ProxyUri);
             } else {
                 // With no proxy configured, the system proxy for the target is used; GetProxy
-                // returns the target URI itself when it is bypassed.
-                proxy.Address =
-                    new Uri(WebRequest.DefaultWebProxy.GetProxy(
-                            new Uri(strURI)).AbsoluteUri);
+                // returns the target URI itself when it is bypassed, and then none is set.
+                string systemProxy = WebRequest.DefaultWebProxy.GetProxy(new Uri(strURI)).AbsoluteUri;
+                if (systemProxy != new Uri(strURI).AbsoluteUri) {
+                    proxy.Address = new Uri(systemProxy);
+                }
             }
             if (!String.IsNullOrEmpty(_ProxyUser.Trim())) {
                 proxy.Credentials = new NetworkCredential(_ProxyUser, _ProxyPassword);
