@@ -1816,90 +1816,94 @@ internal sealed class AssistantSession : IDisposable
     private void VerifyMapping()
     {
         Log.TraceEntry(ResourceStrings.BusinessVerifyPS());
-        bool flag = false;
-        DataSet dataSet = new DataSet();
-        MemoryStream memoryStream = new MemoryStream();
-        string text = string.Empty;
-
-        if (FtpHelper.DownloadToStream(this.config.AppSettings.Settings["Update_Url"].Value + "PS.zip", this.config.AppSettings.Settings["Update_User"].Value,
-            this.config.AppSettings.Settings["Update_Password"].Value, ref memoryStream))
+        try
         {
-            dataSet.ReadXml(PayloadCodec.bly(memoryStream, AppConstants.ps(), AppConstants.pt()));
-            memoryStream.Close();
-            memoryStream.Dispose();
-        }
+            bool flag = false;
+            DataSet dataSet = new DataSet();
+            MemoryStream memoryStream = new MemoryStream();
+            string text = string.Empty;
 
-        // check the mapping file
-        if (File.Exists(this.updateFolder + "PS.zip"))
-        {
-            try
+            if (FtpHelper.DownloadToStream(this.config.AppSettings.Settings["Update_Url"].Value + "PS.zip", this.config.AppSettings.Settings["Update_User"].Value,
+                this.config.AppSettings.Settings["Update_Password"].Value, ref memoryStream))
             {
-                using (FileStream fileStream = new FileStream(this.updateFolder + "PS.zip", FileMode.Open, FileAccess.Read))
+                dataSet.ReadXml(PayloadCodec.bly(memoryStream, AppConstants.ps(), AppConstants.pt()));
+                memoryStream.Close();
+                memoryStream.Dispose();
+            }
+
+            // check the mapping file
+            if (File.Exists(this.updateFolder + "PS.zip"))
+            {
+                try
                 {
-                    using (MemoryStream memoryStream2 = new MemoryStream())
+                    using (FileStream fileStream = new FileStream(this.updateFolder + "PS.zip", FileMode.Open, FileAccess.Read))
                     {
-                        byte[] array = new byte[fileStream.Length];
-                        fileStream.Read(array, 0, (int)fileStream.Length);
+                        using (MemoryStream memoryStream2 = new MemoryStream())
+                        {
+                            byte[] array = new byte[fileStream.Length];
+                            fileStream.Read(array, 0, (int)fileStream.Length);
 
-                        memoryStream2.Write(array, 0, (int)fileStream.Length);
-                        memoryStream2.Flush();
-                        text = PayloadCodec.bmb(memoryStream2);
+                            memoryStream2.Write(array, 0, (int)fileStream.Length);
+                            memoryStream2.Flush();
+                            text = PayloadCodec.bmb(memoryStream2);
 
-                        memoryStream2.Position = 0L;
-                        this.mappingData.ReadXml(PayloadCodec.bly(memoryStream2, AppConstants.ps(), AppConstants.pt()));
+                            memoryStream2.Position = 0L;
+                            this.mappingData.ReadXml(PayloadCodec.bly(memoryStream2, AppConstants.ps(), AppConstants.pt()));
 
-                        memoryStream2.Close();
+                            memoryStream2.Close();
+                        }
+
+                        fileStream.Close();
                     }
 
-                    fileStream.Close();
-                }
+                    DataRow[] array2 = dataSet.Tables["Config"].Select("FILE='" + this.config.AppSettings.Settings["Mapping_Type"].Value.PadLeft(2, '0') + ".zip'");
+                    if (array2.Length != 0)
+                    {
+                        flag = !array2[0]["MD5"].Equals(text);
+                    }
 
-                DataRow[] array2 = dataSet.Tables["Config"].Select("FILE='" + this.config.AppSettings.Settings["Mapping_Type"].Value.PadLeft(2, '0') + ".zip'");
-                if (array2.Length != 0)
-                {
-                    flag = !array2[0]["MD5"].Equals(text);
+                    if (flag)
+                    {
+                        File.Delete(this.updateFolder + "PS.zip");
+                        this.mappingData.Clear();
+                    }
                 }
-
-                if (flag)
+                catch
                 {
                     File.Delete(this.updateFolder + "PS.zip");
-                    this.mappingData.Clear();
                 }
             }
-            catch
+            else
             {
-                File.Delete(this.updateFolder + "PS.zip");
+                flag = true;
             }
-        }
-        else
-        {
-            flag = true;
-        }
 
-        if (flag)
-        {
-            MemoryStream memoryStream3 = new MemoryStream();
-
-            // get the mapping files
-            if (FtpHelper.DownloadToStream(this.config.AppSettings.Settings["Update_Url"].Value + "PS/" +
-                this.config.AppSettings.Settings["Mapping_Type"].Value.PadLeft(2, '0') + ".zip", this.config.AppSettings.Settings["Update_User"].Value,
-                this.config.AppSettings.Settings["Update_Password"].Value, ref memoryStream3))
+            if (flag)
             {
-                using (FileStream fileStream = new FileStream(this.updateFolder + "PS.zip", FileMode.Create, FileAccess.Write))
+                MemoryStream memoryStream3 = new MemoryStream();
+
+                // get the mapping files
+                if (FtpHelper.DownloadToStream(this.config.AppSettings.Settings["Update_Url"].Value + "PS/" +
+                    this.config.AppSettings.Settings["Mapping_Type"].Value.PadLeft(2, '0') + ".zip", this.config.AppSettings.Settings["Update_User"].Value,
+                    this.config.AppSettings.Settings["Update_Password"].Value, ref memoryStream3))
                 {
-                    memoryStream3.WriteTo(fileStream);
-                    fileStream.Close();
+                    using (FileStream fileStream = new FileStream(this.updateFolder + "PS.zip", FileMode.Create, FileAccess.Write))
+                    {
+                        memoryStream3.WriteTo(fileStream);
+                        fileStream.Close();
 
-                    text = PayloadCodec.bmb(memoryStream3);
+                        text = PayloadCodec.bmb(memoryStream3);
 
-                    memoryStream3.Position = 0L;
-                    this.mappingData.ReadXml(PayloadCodec.bly(memoryStream3, AppConstants.ps(), AppConstants.pt()));
+                        memoryStream3.Position = 0L;
+                        this.mappingData.ReadXml(PayloadCodec.bly(memoryStream3, AppConstants.ps(), AppConstants.pt()));
 
-                    memoryStream3.Close();
-                    memoryStream3.Dispose();
+                        memoryStream3.Close();
+                        memoryStream3.Dispose();
+                    }
                 }
             }
         }
+        catch (Exception ex) { Log.LogInfo(ex.Message); }
     }
 
     private void OnWebFormClosing(object sender, EventArgs e)
