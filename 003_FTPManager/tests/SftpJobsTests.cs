@@ -122,6 +122,8 @@ namespace FTP_Manager.Tests
             string dir = FTPManagerTests.CopyProgram();
             string local = Path.Combine(dir, "recus");
             Directory.CreateDirectory(local);
+            // A longer copy from an earlier run is replaced whole.
+            File.WriteAllText(Path.Combine(local, "LPP_2026_01.txt"), "ancienne version plus longue du fichier");
             XElement result = FTPManagerTests.Run(dir, Request("getLPP", sshd.Password,
                 new XElement("localPathLPP", local + "/"), new XElement("LPPToFind", remote + "/LPP_2026")));
             Assert.Equal("0", Code(result));

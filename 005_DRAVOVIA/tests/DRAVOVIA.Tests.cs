@@ -31,6 +31,14 @@ namespace DRAVOVIA.Tests
             Assert.Equal(2, RunUntilClosed("-SW:logon -VALB2B -FI:order.xml", "^Logon$", "<b2bOptic><unknown/></b2bOptic>"));
         }
 
+        /// <summary>An accented name passes the validation unchanged (the schema leaves "experimental" open), so the run
+        /// goes on past it and ends with code 0.</summary>
+        [Fact]
+        public void AccentedOrderPassesTheValidation()
+        {
+            Assert.Equal(0, RunUntilClosed("-SW:logon -VALB2B -FI:order.xml", "^Logon$", "<b2bOptic><experimental><pr\u00E9nom/></experimental></b2bOptic>"));
+        }
+
         /// <summary>Runs the program until the window of that title is closed, and returns its exit code.</summary>
         private static int RunUntilClosed(string arguments, string title, string order)
         {

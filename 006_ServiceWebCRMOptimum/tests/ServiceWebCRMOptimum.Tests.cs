@@ -41,7 +41,7 @@ namespace ServiceWebCRMOptimum.Tests
             AccessEngine.Database.Run(Path.Combine(dir, "Temporaire.mdb"),
                 "INSERT INTO T_Cli_Port (Civilite, Prenom_Client, Nom_Client, Email, Date_Naissance, DateDernVente, Numero_Mobile) VALUES " +
                 "('M', 'Jean', 'Dupont', 'jean.dupont@exemple.fr', '1980-05-03 00:00:00', '2024-01-15 00:00:00', '0601020304'), " +
-                "('Mme', 'Marie', 'Durand', NULL, '1990-12-25 00:00:00', '2024-02-01 00:00:00', '0605060708'), " +
+                "('Mme', 'Hélène', 'Durand', NULL, '1990-12-25 00:00:00', '2024-02-01 00:00:00', '0605060708'), " +
                 "('M', 'Paul', 'Martin', 'paul.martin@exemple.fr', NULL, NULL, NULL);");
             AccessEngine.Database.Create(Path.Combine(dir, "Donnee.mdb"), Path.Combine(databases, "Donnee.sql"));
             AccessEngine.Database.Run(Path.Combine(dir, "Donnee.mdb"), "INSERT INTO Paramètres (nu, Dern_Marketing) VALUES (1, '2020-01-01 00:00:00');");
@@ -119,6 +119,7 @@ namespace ServiceWebCRMOptimum.Tests
             Assert.Equal("{\"civility\":\"M\",\"firstName\":\"Jean\",\"lastName\":\"Dupont\",\"email\":\"jean.dupont@exemple.fr\",\"birthDate\":\"03/05/1980\",\"sellDate\":\"15/01/2024\",\"mobilePhone\":\"0601020304\"}",
                 sent["customers"][0].ToString(Newtonsoft.Json.Formatting.None));
             Assert.Equal("", (string)sent["customers"][2]["birthDate"]);
+            Assert.Equal("Hélène", (string)sent["customers"][1]["firstName"]);
             // The reply, saved under the day and SIRET (a relative C: folder under Mono).
             JObject reply = JObject.Parse(File.ReadAllText(Path.Combine(dir, saved)));
             Assert.Equal(new[] { 3, 1, 2 }, new[] { (int)reply["total"], (int)reply["missingInformation"], (int)reply["inserted"] });

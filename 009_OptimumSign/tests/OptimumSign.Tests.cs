@@ -110,6 +110,17 @@ namespace OptimumSign.Tests
         }
 
         [Fact]
+        public void SignatureRequest_ServerDown_ReturnsInsteadOfWaitingForever()
+        {
+            var probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+            var call = System.Threading.Tasks.Task.Run(() => new Signature(Tablette, "ws://127.0.0.1:" + port + "/ID_LOGICIEL", "un devis"));
+            Assert.Equal(0, System.Threading.Tasks.Task.WaitAny(new[] { call }, TimeSpan.FromSeconds(30)));
+        }
+
+        [Fact]
         public void Main_SendsRequestToConfiguredUrl()
         {
             string dir = Path.Combine(Path.GetTempPath(), "OptimumSign_" + Guid.NewGuid().ToString("N"));

@@ -89,6 +89,8 @@ namespace TableauDeBordOptimum.Tests
         [Fact] public void ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue() => Run(nameof(ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue));
         // The objective multiplier is pasted into SQL: on a French machine too it is written with a dot.
         [Fact] public void ObjectiveOnAFrenchMachine() => Run(nameof(ObjectiveIsSavedAndAnEmptiedBoxTakesBackThePreviousValue), "fr-FR");
+        // The map's coordinates are script numbers: on a French machine too they are written with a dot.
+        [Fact] public void LoadOnAFrenchMachine() => Run(nameof(LoadFillsEveryViewerForTheLastYear), "fr-FR");
         [Fact] public void TopComboBoxesRebuildTheirRanking() => Run(nameof(TopComboBoxesRebuildTheirRanking));
         [Fact] public void PrintWindowAndPrintButtonsWriteTheReports() => Run(nameof(PrintWindowAndPrintButtonsWriteTheReports));
         [Fact] public void MapButtonSwitchesViews() => Run(nameof(MapButtonSwitchesViews));

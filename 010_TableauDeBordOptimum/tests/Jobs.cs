@@ -70,6 +70,10 @@ namespace TableauDeBordOptimum.Tests
             Assert.Equal("420 €", Get<Label>("lblObjectifCA").Text);
             Assert.Equal("5", Get<TextBox>("txtPourcent").Text);
             Assert.Equal(33.33, Cell("crvAnalyseDevis", "PourcentageValide"));
+            // Advisors are named and grouped by the advisor's code, not the seller's.
+            Assert.Equal(new[] { "Alice (V1)", "Bruno (V2)" }, Shown("crvCaConseiller").Rows.Cast<DataRow>().Select(r => (string)r["Conseiller"]).OrderBy(x => x));
+            // Complete glasses files over 100: 420 and 200, not the 60 and 70 below.
+            Assert.Equal(620.0, Convert.ToDouble(Get<CrystalReportViewer>("crvAnalyseLunettes").ReportData.Tables["PlusCent"].Rows[0]["Ca"]));
             // MapProcess wrote the shop and the new clients per position.
             string script = File.ReadAllText(Path.Combine(Application.StartupPath, "script.js"));
             Assert.Contains("return [\"Optique Centrale\",48.39,-4.48];", script);
