@@ -1,5 +1,5 @@
 // Typed DataSets of the dashboard: one table per query the reports are given, the main table first
-// (GestionDb.Remplissage fills Tables[0]); columns are the aliases of the queries in FrmAnalyse.2.cs.
+// (GestionDb.Remplissage fills Tables[0]); columns are the aliases of the queries in FrmAnalyse.Requetes.cs.
 namespace TableauDeBordOptimum
 {
     // The header tables every report shows (period, company name, the two address lines, postcode),
