@@ -285,7 +285,7 @@ internal sealed class AssistantSession : IDisposable
             if (wrapper != null)
             {
                 dataLogon = new DataLogon(wrapper.b2bOptic, wrapper.b2bOpticInfo, wrapper.b2bOpticLensDescription,
-                    ObfuscatedXmlHelper.ReplaceXmlTokens<b2bOpticWrapper>(template, wrapper));
+                    XmlSerializationHelper.ReplaceXmlTokens<b2bOpticWrapper>(template, wrapper));
             }
             else
             {
@@ -420,7 +420,7 @@ internal sealed class AssistantSession : IDisposable
 
                         File.Copy(writer.GetFilePath(), this.dataFolder + "Log\\IN.txt", true);
 
-                        order = ObfuscatedXmlHelper.FromXml<b2bOptic>(text);
+                        order = XmlSerializationHelper.FromXml<b2bOptic>(text);
                     }
                     else
                     {
@@ -478,7 +478,7 @@ internal sealed class AssistantSession : IDisposable
                 b2bOpticWrapper.b2bOpticInfo = OpticHelper.CreateStatusOpticInfo("EasyPlug", "0", b2bOpticInfoItemOrderStatus.OPEN);
                 writer.WriteAllOrderOutputs(b2bOpticWrapper);
 
-                ObfuscatedXmlHelper.SaveToFile<b2bOptic>(b2bOpticWrapper.b2bOptic, this.dataFolder + "Log\\OUT.txt");
+                XmlSerializationHelper.SaveToFile<b2bOptic>(b2bOpticWrapper.b2bOptic, this.dataFolder + "Log\\OUT.txt");
             }
         }
         catch (Exception ex)
@@ -569,7 +569,7 @@ internal sealed class AssistantSession : IDisposable
                         streamReader.Close();
                     }
 
-                    order = ObfuscatedXmlHelper.FromXml<b2bOptic>(text);
+                    order = XmlSerializationHelper.FromXml<b2bOptic>(text);
                 }
                 else
                 {
@@ -636,7 +636,7 @@ internal sealed class AssistantSession : IDisposable
 
                 if (wrapper != null)
                 {
-                    wrapper.b2bOptic = LensCatalog.hz(this.mappingData, wrapper.b2bOptic);
+                    wrapper.b2bOptic = LensCatalog.ApplyDiameterChoices(this.mappingData, wrapper.b2bOptic);
 
                     writer.SetOutputFolder(writer.GetOutputFolder() + (writer.GetOutputFolder().EndsWith("\\") ? string.Empty : "\\"));
 
@@ -813,7 +813,7 @@ internal sealed class AssistantSession : IDisposable
                         streamReader.Close();
                     }
 
-                    order = ObfuscatedXmlHelper.FromXml<b2bOptic>(text);
+                    order = XmlSerializationHelper.FromXml<b2bOptic>(text);
                 }
                 else
                 {
@@ -907,11 +907,11 @@ internal sealed class AssistantSession : IDisposable
         if (((DRAVOVIA.EasyTrace.Status)this.easyPlugStatus).IsOk)
         {
             result = ((DRAVOVIA.EasyTrace.Data.Values)this.easyPlugValues).GetString;
-            ConfigStringHelper.asy(ref result, "_STATUS", "OPEN");
+            ConfigStringHelper.SetValue(ref result, "_STATUS", "OPEN");
         }
         else
         {
-            ConfigStringHelper.asy(ref result, "_STATUS", "INCOMPLETE");
+            ConfigStringHelper.SetValue(ref result, "_STATUS", "INCOMPLETE");
         }
 
         return result;
@@ -1051,25 +1051,25 @@ internal sealed class AssistantSession : IDisposable
             switch (transformType)
             {
                 case EnuXml.B2bOptic:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd"));
                     break;
                 case EnuXml.B2bOpticInfo:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOpticInfo.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOpticInfo.xsd"));
                     break;
                 case EnuXml.B2bOpticRequest:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOpticRequest.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOpticRequest.xsd"));
                     break;
                 case EnuXml.b2bOpticConsultTopoV110:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticConsultTopoV110.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticConsultTopoV110.xsd"));
                     break;
                 case EnuXml.b2bOpticConsultV110:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticConsultV110.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticConsultV110.xsd"));
                     break;
                 case EnuXml.b2bOpticLenientV151:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticLenientV151.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticLenientV151.xsd"));
                     break;
                 case EnuXml.b2bOpticLensDescriptionV130:
-                    errors = ObfuscatedXmlHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticLensDescriptionV130.xsd"));
+                    errors = XmlSerializationHelper.ValidateXmlSchema(xml, Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Icom.b2bOpticLensDescriptionV130.xsd"));
                     break;
             }
 
@@ -1439,7 +1439,7 @@ internal sealed class AssistantSession : IDisposable
                                         {
                                             memoryStreamUpdater = PayloadCodec.bly(memoryStreamUpdater, AppConstants.ps(), AppConstants.pt());
 
-                                            if (PayloadCodec.bme(memoryStreamUpdater, array2[0]["UpdateMd5"].ToString()))
+                                            if (PayloadCodec.HasMd5(memoryStreamUpdater, array2[0]["UpdateMd5"].ToString()))
                                             {
                                                 try
                                                 {
@@ -1648,7 +1648,7 @@ internal sealed class AssistantSession : IDisposable
             "_CZOPTVSM"
         };
 
-        string[] array = ConfigStringHelper.asw<string[]>("OPC", oma);
+        string[] array = ConfigStringHelper.GetValue<string[]>("OPC", oma);
         int num = array.Length;
         bool validLens = (num.Equals(1) && !array[0].Equals(string.Empty)) ||
             (num.Equals(2) && !array[0].Equals(string.Empty) && !array[1].Equals(string.Empty));
@@ -1667,7 +1667,7 @@ internal sealed class AssistantSession : IDisposable
                 }
             }
             num = array.Length;
-            ConfigStringHelper.asy(ref text, "OPC", array[0] + ";" + (num.Equals(1) ? string.Empty : array[1]));
+            ConfigStringHelper.SetValue(ref text, "OPC", array[0] + ";" + (num.Equals(1) ? string.Empty : array[1]));
         }
 
         if (this.mappingData.Tables.Contains("Supplement"))
@@ -1677,7 +1677,7 @@ internal sealed class AssistantSession : IDisposable
             while (num < array3.Length)
             {
                 string key = array3[num];
-                string[] array4 = ConfigStringHelper.asw<string[]>(key, oma);
+                string[] array4 = ConfigStringHelper.GetValue<string[]>(key, oma);
                 if (array4.Length != 0)
                 {
                     DataRow[] array5 = null;
@@ -1689,7 +1689,7 @@ internal sealed class AssistantSession : IDisposable
                         {
                             this.codesMapped = true;
                             array4[k] = array5[0][targetColumn].ToString();
-                            ConfigStringHelper.asx(ref text, key, array4[0] + ";" + (array4.Length.Equals(1) ? string.Empty : array4[1]));
+                            ConfigStringHelper.ReplaceValue(ref text, key, array4[0] + ";" + (array4.Length.Equals(1) ? string.Empty : array4[1]));
                         }
                     }
                 }
@@ -1739,13 +1739,13 @@ internal sealed class AssistantSession : IDisposable
 
             if (this.opticClient != null)
             {
-                result.Error = ObfuscatedXmlHelper.ValidateXmlSchema(ObfuscatedXmlHelper.ToXml<DRAVOVIA.Logon.Data.b2bOptic>(order),
+                result.Error = XmlSerializationHelper.ValidateXmlSchema(XmlSerializationHelper.ToXml<DRAVOVIA.Logon.Data.b2bOptic>(order),
                     Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd"));
 
                 if (result.Error.Length.Equals(0))
                 {
                     order = this.ConvertOpticCodes(order, AppConstants.pr(), AppConstants.py());
-                    order = LensCatalog.hz(this.mappingData, order);
+                    order = LensCatalog.ApplyDiameterChoices(this.mappingData, order);
 
                     if (isOrder)
                     {
@@ -1845,7 +1845,7 @@ internal sealed class AssistantSession : IDisposable
 
                             memoryStream2.Write(array, 0, (int)fileStream.Length);
                             memoryStream2.Flush();
-                            text = PayloadCodec.bmb(memoryStream2);
+                            text = PayloadCodec.ComputeMd5(memoryStream2);
 
                             memoryStream2.Position = 0L;
                             this.mappingData.ReadXml(PayloadCodec.bly(memoryStream2, AppConstants.ps(), AppConstants.pt()));
@@ -1892,7 +1892,7 @@ internal sealed class AssistantSession : IDisposable
                         memoryStream3.WriteTo(fileStream);
                         fileStream.Close();
 
-                        text = PayloadCodec.bmb(memoryStream3);
+                        text = PayloadCodec.ComputeMd5(memoryStream3);
 
                         memoryStream3.Position = 0L;
                         this.mappingData.ReadXml(PayloadCodec.bly(memoryStream3, AppConstants.ps(), AppConstants.pt()));
@@ -2008,7 +2008,7 @@ internal sealed class AssistantSession : IDisposable
     private void PutStatus()
     {
         Log.TraceEntry(ResourceStrings.BusinessPutStatus());
-        ConfigStringHelper.asy(ref this.omaData, "_STATUS", Enum.GetName(typeof(DRAVOVIA.Logon.Data.b2bOpticInfoItemOrderStatus), this.orderStatus));
+        ConfigStringHelper.SetValue(ref this.omaData, "_STATUS", Enum.GetName(typeof(DRAVOVIA.Logon.Data.b2bOpticInfoItemOrderStatus), this.orderStatus));
     }
 
     private void SendOrderProcess(b2bOptic order)
@@ -2278,7 +2278,7 @@ internal sealed class AssistantSession : IDisposable
             {
                 if (this.orderWrapper.b2bOptic != null)
                 {
-                    this.orderWrapper.b2bOptic = LensCatalog.hz(this.mappingData, this.orderWrapper.b2bOptic);
+                    this.orderWrapper.b2bOptic = LensCatalog.ApplyDiameterChoices(this.mappingData, this.orderWrapper.b2bOptic);
                     if (this.codesMapped)
                     {
                         this.orderWrapper.b2bOptic = this.ConvertOpticCodes(this.orderWrapper.b2bOptic, AppConstants.py(), AppConstants.pr());

@@ -13,9 +13,4 @@ internal static class BuildInfo
     {
         return GetBuildDateAndTime(path).Date;
     }
-
-    internal static DateTime bls(string path)
-    {
-        return GetBuildDate(path);
-    }
 }

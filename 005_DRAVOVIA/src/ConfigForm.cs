@@ -52,7 +52,7 @@ sealed partial class ConfigForm : Form
 
         Log.TraceEntry(ResourceStrings.FrmConfigCtor());
         InitializeComponent();
-        this.Text = this.Text + " - V" + this.ProductVersion + " - " + BuildInfo.bls(Assembly.GetExecutingAssembly().Location).ToString("d", new CultureInfo("fr-FR"));
+        this.Text = this.Text + " - V" + this.ProductVersion + " - " + BuildInfo.GetBuildDate(Assembly.GetExecutingAssembly().Location).ToString("d", new CultureInfo("fr-FR"));
 
         this.Text = this.Text + " - F3.5";
 

@@ -10,7 +10,7 @@ internal static class ConfigStringHelper
     /// Value of the line KEY=... as a string (empty when the key is missing) or, for string[], its
     /// ';'-separated parts (two empty parts, right and left, when the key is missing).
     /// </summary>
-    internal static T asw<T>(string key, string oma)
+    internal static T GetValue<T>(string key, string oma)
     {
         string value = ReadValue(key, oma);
         if (typeof(T) == typeof(string[]))
@@ -22,7 +22,7 @@ internal static class ConfigStringHelper
     }
 
     /// <summary>Replaces the value of the line KEY=..., when the record holds that key.</summary>
-    internal static void asx(ref string oma, string key, string value)
+    internal static void ReplaceValue(ref string oma, string key, string value)
     {
         int start = FindLine(key, oma);
         if (start >= 0)
@@ -32,7 +32,7 @@ internal static class ConfigStringHelper
     }
 
     /// <summary>Sets the line KEY=value: replaced when the key is there, else appended.</summary>
-    internal static void asy(ref string oma, string key, string value)
+    internal static void SetValue(ref string oma, string key, string value)
     {
         if (oma == null)
         {

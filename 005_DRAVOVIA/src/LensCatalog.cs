@@ -12,7 +12,7 @@ internal static class LensCatalog
     /// The diameter choice for a commercial code: true when the catalogue row of that code is
     /// marked Elliptic, false when it is not or the catalogue does not know the code.
     /// </summary>
-    internal static object hy(DataSet catalogue, string commercialCode)
+    internal static object IsElliptic(DataSet catalogue, string commercialCode)
     {
         DataRow row = FindProduct(catalogue, commercialCode);
         if (row != null && row.Table.Columns.Contains("Elliptic") && row["Elliptic"] != DBNull.Value)
@@ -23,7 +23,7 @@ internal static class LensCatalog
     }
 
     /// <summary>Sets the diameter choice of each lens of the order that has a diameter.</summary>
-    internal static b2bOptic hz(DataSet catalogue, b2bOptic order)
+    internal static b2bOptic ApplyDiameterChoices(DataSet catalogue, b2bOptic order)
     {
         if (order == null || order.items == null)
         {
@@ -40,7 +40,7 @@ internal static class LensCatalog
             {
                 if (lens != null && lens.geometry != null && lens.geometry.diameter != null && lens.geometry.diameter.Item == null)
                 {
-                    lens.geometry.diameter.Item = hy(catalogue, lens.commercialCode);
+                    lens.geometry.diameter.Item = IsElliptic(catalogue, lens.commercialCode);
                 }
             }
         }

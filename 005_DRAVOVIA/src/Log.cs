@@ -129,7 +129,7 @@ internal sealed class Log {
         if (initializeFlg && LogOutputFlg && log.IsInfoEnabled) {
             // StackFrame(1) is the caller. The lookup throws KeyNotFoundException if that caller
             // never called TraceEntry first; the same applies to every method below.
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
             log.Info(Message, ex);
         }
@@ -142,7 +142,7 @@ internal sealed class Log {
     static internal void LogInfo(String Message) {
         //Is initializeFlg?
         if (initializeFlg && LogOutputFlg && log.IsInfoEnabled) {
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
             log.Info(Message);
         }
@@ -156,7 +156,7 @@ internal sealed class Log {
     static internal void LogFatalException(String Message , Exception ex) {
         //Is initializeFlg?
         if (initializeFlg && log.IsFatalEnabled) {
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
             log.Fatal(Message, ex);
         }
@@ -169,7 +169,7 @@ internal sealed class Log {
     static internal void LogError(Exception ex) {
         //Is initializeFlg?
         if (initializeFlg && log.IsFatalEnabled) {
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
             log.Fatal("Error", ex);
         }
@@ -182,7 +182,7 @@ internal sealed class Log {
     static internal void LogFatal(String Message) {
         //Is initializeFlg?
         if (initializeFlg && log.IsFatalEnabled) {
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
             log.Fatal(Message);
         }
@@ -195,9 +195,9 @@ internal sealed class Log {
     static internal void TraceEntry(String Message) {
         // The check is on keys, so each calling method registers its own entry even when
         // another method traces the same message.
-        MethodBase caller = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+        MethodBase caller = new System.Diagnostics.StackFrame(1).GetMethod();
         if (!LogKeys.ContainsKey(caller.DeclaringType.FullName + "." + caller.Name)) {
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
 
             LogKeys[m.DeclaringType.FullName + "." + m.Name] = Message;
         }
@@ -205,7 +205,7 @@ internal sealed class Log {
         //Is initializeFlg?
         if (initializeFlg && LogOutputFlg && log.IsInfoEnabled) {
             // Frame 1 is the caller of TraceEntry, the same method whose key was registered above.
-            MethodBase m = (MethodBase)new System.Diagnostics.StackFrame(1).GetMethod();
+            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
             if (LogKeys.ContainsKey(m.DeclaringType.FullName + "." + m.Name)) {
                 GlobalContext.Properties["Name"] = LogKeys[m.DeclaringType.FullName + "." + m.Name];
                 log.Info("Start.");

@@ -94,7 +94,7 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            order = ObfuscatedXmlHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter, ObfuscatedXmlHelper.ToXml<b2bOptic>(inputData)));
+            order = XmlSerializationHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter, XmlSerializationHelper.ToXml<b2bOptic>(inputData)));
             // PostData returns null on a transport failure and has already stored the exception
             // message in _ErrorCode, so that message is carried into the error info.
             if (order == null) {
@@ -135,7 +135,7 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            order = ObfuscatedXmlHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter, ObfuscatedXmlHelper.ToXml<b2bOptic>(inputData)));
+            order = XmlSerializationHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter, XmlSerializationHelper.ToXml<b2bOptic>(inputData)));
             // A null result means PostData failed and left its message in _ErrorCode.
             if (order == null) {
                 errorMessage = _ErrorCode;
@@ -173,8 +173,8 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            orderRes = ObfuscatedXmlHelper.FromXml<b2bOptic>(this.PostData(_OpticsUri + parameter,
-                ObfuscatedXmlHelper.ToXml<b2bOpticRequest>(inputData)));
+            orderRes = XmlSerializationHelper.FromXml<b2bOptic>(this.PostData(_OpticsUri + parameter,
+                XmlSerializationHelper.ToXml<b2bOpticRequest>(inputData)));
         } catch (Exception ex) {
             // エラーとなったときはnullを返す
             orderRes = null;
@@ -202,8 +202,8 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            orderRes = ObfuscatedXmlHelper.FromXml<b2bOpticWrapper>(this.PostData(_OpticsUri + parameter,
-                ObfuscatedXmlHelper.ToXml<b2bOpticRequest>(inputData)));
+            orderRes = XmlSerializationHelper.FromXml<b2bOpticWrapper>(this.PostData(_OpticsUri + parameter,
+                XmlSerializationHelper.ToXml<b2bOpticRequest>(inputData)));
             if (orderRes == null) {
                 errorMessage = _ErrorCode;
             }
@@ -243,8 +243,8 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            orderRes = ObfuscatedXmlHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter,
-                ObfuscatedXmlHelper.ToXml<b2bOpticRequest>(inputData)));
+            orderRes = XmlSerializationHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter,
+                XmlSerializationHelper.ToXml<b2bOpticRequest>(inputData)));
             if (orderRes == null) {
                 errorMessage = _ErrorCode;
             }
@@ -278,8 +278,8 @@ internal sealed class OpticClient {
 
         try {
             // XMLSerializeされたB2B情報を指定のURLにセットし、結果受信XMLをB2Bオブジェクトにデシリアライズして返却する
-            orderRes = ObfuscatedXmlHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter,
-                ObfuscatedXmlHelper.ToXml<b2bOpticRequest>(inputData)));
+            orderRes = XmlSerializationHelper.FromXml<b2bOpticInfo>(this.PostData(_OpticsUri + parameter,
+                XmlSerializationHelper.ToXml<b2bOpticRequest>(inputData)));
             if (orderRes == null) {
                 errorMessage = _ErrorCode;
             }

@@ -147,7 +147,7 @@ internal static class OpticHelper
     /// <summary>The order document: the template with its "&amp;&amp;xpath&amp;&amp;" tokens filled from the wrapper.</summary>
     internal static string ApplyXPathPlaceholders(b2bOpticWrapper wrapper, string template)
     {
-        return ObfuscatedXmlHelper.ReplaceXmlTokens<b2bOpticWrapper>(template, wrapper);
+        return XmlSerializationHelper.ReplaceXmlTokens<b2bOpticWrapper>(template, wrapper);
     }
 
     /// <summary>

@@ -187,7 +187,7 @@ sealed internal class OrderFileWriter
                 if (_bCheckSaveResult)
                 {
                     // ExtractTracerText must not return null, since its Length is read.
-                    ObfuscatedXmlHelper.SaveToFile<b2bOptic>(objOb2bOptic, _Directory + _FileName + "-b2bOptic" + _Extension);
+                    XmlSerializationHelper.SaveToFile<b2bOptic>(objOb2bOptic, _Directory + _FileName + "-b2bOptic" + _Extension);
 
                     if (strFormated.Length != 0)
                     {
@@ -234,7 +234,7 @@ sealed internal class OrderFileWriter
 
                     strIdentity = ToFileName(strIdentity);
 
-                    ObfuscatedXmlHelper.SaveToFile<b2bOptic>(objOb2bOptic, _Directory + strIdentity + "-b2bOptic.xml");
+                    XmlSerializationHelper.SaveToFile<b2bOptic>(objOb2bOptic, _Directory + strIdentity + "-b2bOptic.xml");
 
                     if (strFormated.Length != 0)
                     {
@@ -271,7 +271,7 @@ sealed internal class OrderFileWriter
             if (_bCheckSaveResult)
             {
 
-                ObfuscatedXmlHelper.SaveToFile<b2bOpticInfo>(objOb2bOpticInfo, _Directory + _FileName + "-b2bOpticInfo" + _Extension);
+                XmlSerializationHelper.SaveToFile<b2bOpticInfo>(objOb2bOpticInfo, _Directory + _FileName + "-b2bOpticInfo" + _Extension);
 
             }
             else
@@ -301,7 +301,7 @@ sealed internal class OrderFileWriter
 
                     strIdentity = ToFileName(strIdentity);
 
-                    ObfuscatedXmlHelper.SaveToFile<b2bOpticInfo>(objOb2bOpticInfo, _Directory + strIdentity + "-b2bOpticInfo.xml");
+                    XmlSerializationHelper.SaveToFile<b2bOpticInfo>(objOb2bOpticInfo, _Directory + strIdentity + "-b2bOpticInfo.xml");
 
                 }
             }
@@ -360,7 +360,7 @@ sealed internal class OrderFileWriter
             if (_bCheckSaveResult)
             {
 
-                ObfuscatedXmlHelper.SaveToFile<b2bOptic>(objOb2bOpticWrapper.b2bOptic, _Directory + _FileName + "-b2bOptic" + _Extension);
+                XmlSerializationHelper.SaveToFile<b2bOptic>(objOb2bOpticWrapper.b2bOptic, _Directory + _FileName + "-b2bOptic" + _Extension);
 
                 string strDefautHtml = OpticHelper.ApplyXPathPlaceholders(objOb2bOpticWrapper, AppConstants.GetResolution());
 
@@ -396,7 +396,7 @@ sealed internal class OrderFileWriter
 
                 if (objOb2bOpticWrapper.b2bOpticLensDescription != null)
                 {
-                    ObfuscatedXmlHelper.SaveToFile<LensNames[]>(objOb2bOpticWrapper.b2bOpticLensDescription, _Directory + _FileName + "-b2bOpticLensDescription" + _Extension);
+                    XmlSerializationHelper.SaveToFile<LensNames[]>(objOb2bOpticWrapper.b2bOpticLensDescription, _Directory + _FileName + "-b2bOpticLensDescription" + _Extension);
                 }
             }
             else
@@ -423,11 +423,11 @@ sealed internal class OrderFileWriter
 
                 strIdentity = ToFileName(strIdentity);
 
-                ObfuscatedXmlHelper.SaveToFile<b2bOptic>(objOb2bOpticWrapper.b2bOptic, _Directory + strIdentity + "-b2bOptic.xml");
+                XmlSerializationHelper.SaveToFile<b2bOptic>(objOb2bOpticWrapper.b2bOptic, _Directory + strIdentity + "-b2bOptic.xml");
 
                 if (objOb2bOpticWrapper.b2bOpticLensDescription != null)
                 {
-                    ObfuscatedXmlHelper.SaveToFile<LensNames[]>(objOb2bOpticWrapper.b2bOpticLensDescription, _Directory + strIdentity + "-b2bOpticLensDescription.xml");
+                    XmlSerializationHelper.SaveToFile<LensNames[]>(objOb2bOpticWrapper.b2bOpticLensDescription, _Directory + strIdentity + "-b2bOpticLensDescription.xml");
 
                     string strDefautHtml = OpticHelper.ApplyXPathPlaceholders(objOb2bOpticWrapper, AppConstants.GetResolution());
 

@@ -5,8 +5,8 @@ using System.Text;
 
 /// <summary>
 /// Codec of the assistant's settings, update payloads and order data. blz, blw, bly and
-/// DecryptString are the program's hidden encryption, which is not part of these sources; bmb and
-/// bme are the MD5 checks of the downloaded files.
+/// DecryptString are the program's hidden encryption, which is not part of these sources; ComputeMd5 and
+/// HasMd5 are the MD5 checks of the downloaded files.
 /// </summary>
 internal static class PayloadCodec
 {
@@ -37,7 +37,7 @@ internal static class PayloadCodec
     }
 
     /// <summary>MD5 of the whole stream as lower-case hex; the position is left unchanged.</summary>
-    internal static string bmb(MemoryStream stream)
+    internal static string ComputeMd5(MemoryStream stream)
     {
         using (MD5 md5 = MD5.Create())
         {
@@ -52,8 +52,8 @@ internal static class PayloadCodec
     }
 
     /// <summary>True when the stream's MD5 is the expected one (case ignored).</summary>
-    internal static bool bme(MemoryStream stream, string expectedMd5)
+    internal static bool HasMd5(MemoryStream stream, string expectedMd5)
     {
-        return string.Equals(bmb(stream), (expectedMd5 ?? string.Empty).Trim(), StringComparison.OrdinalIgnoreCase);
+        return string.Equals(ComputeMd5(stream), (expectedMd5 ?? string.Empty).Trim(), StringComparison.OrdinalIgnoreCase);
     }
 }

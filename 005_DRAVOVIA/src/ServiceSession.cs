@@ -485,12 +485,10 @@ internal sealed class ServiceSession
 
                 try
                 {
-                    object y;
-                    y = busyLock;
                     // Each reply name is stored with its arrival time under the same lock the
                     // waiters hold, and Pulse wakes one waiting thread to recheck. A repeated name
                     // overwrites the entry, so two replies with the same name count as one.
-                    System.Threading.Monitor.Enter(y);
+                    System.Threading.Monitor.Enter(busyLock);
                     try
                     {
                         allMessages[message.GetMessageName().ToString()] = DateTime.Now;
@@ -498,7 +496,7 @@ internal sealed class ServiceSession
                     }
                     finally
                     {
-                        System.Threading.Monitor.Exit(y);
+                        System.Threading.Monitor.Exit(busyLock);
                     }
 
                     // Handlers run on the receiving thread after the lock is released, so a
@@ -856,9 +854,7 @@ internal sealed class ServiceSession
         b = false;
         bool x;
         x = false;
-        object mbe;
-        mbe = busyLock;
-        System.Threading.Monitor.Enter(mbe);
+        System.Threading.Monitor.Enter(busyLock);
         try
         {
             //   Is the awaited message in the hashtable otherwise wait until it arrives or Time Out
@@ -878,7 +874,7 @@ internal sealed class ServiceSession
 
         finally
         {
-            System.Threading.Monitor.Exit(mbe);
+            System.Threading.Monitor.Exit(busyLock);
         }
 
         Log.LogInfo(oMessageName + "=>" + b.ToString());
@@ -897,9 +893,7 @@ internal sealed class ServiceSession
 
         bool x;
         x = false;
-        object ezg;
-        ezg = busyLock;
-        System.Threading.Monitor.Enter(ezg);
+        System.Threading.Monitor.Enter(busyLock);
         try
         {
             // The condition holds whenever not both messages are present, so each loop waits once
@@ -927,7 +921,7 @@ internal sealed class ServiceSession
 
         finally
         {
-            System.Threading.Monitor.Exit(ezg);
+            System.Threading.Monitor.Exit(busyLock);
         }
    
 

@@ -138,18 +138,18 @@ namespace DRAVOVIA.Assistant
             this.StartPosition = FormStartPosition.CenterScreen;
             this.TopMost = true;
             this.TransparencyKey = SystemColors.ActiveCaption;
-            this.Load += new EventHandler(FrmEnvoyer_Load);
+            this.Load += new EventHandler(FrmShowInformation_Load);
             this.ResumeLayout(false);
         }
 
-        private void FrmEnvoyer_Load(object sender, EventArgs e)
+        private void FrmShowInformation_Load(object sender, EventArgs e)
         {
             // Tooltip shows the version and build date in French short-date form.
             string strtemptitle = "V" + ProductVersion + " - " + BuildInfo.GetBuildDateAndTime(Assembly.GetExecutingAssembly().Location).ToString("d", new CultureInfo("fr-FR"));
             Text = Text + " - F3.5";
 
-            ToolTip cch = new ToolTip();
-            cch.SetToolTip(this, strtemptitle);
+            ToolTip toolTip = new ToolTip();
+            toolTip.SetToolTip(this, strtemptitle);
 
             // The animation starts only once the form has loaded, which GetInstance forces by
             // calling Show.

@@ -123,12 +123,12 @@ namespace DRAVOVIA.Assistant
                 // string, which means no schema errors. Only the //b2bOptic/items node is
                 // compared, so header fields such as ids, time stamps and software never affect
                 // the result. The stored order is left as it is.
-                if (ObfuscatedXmlHelper.ValidateXmlSchema
-                        (ObfuscatedXmlHelper.ToXml
+                if (XmlSerializationHelper.ValidateXmlSchema
+                        (XmlSerializationHelper.ToXml
                             (opticOrder),
-                            Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd")).Equals(string.Empty) && ObfuscatedXmlHelper.ValidateXmlSchema(ObfuscatedXmlHelper.ToXml(optic), Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd")).Equals(string.Empty))
+                            Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd")).Equals(string.Empty) && XmlSerializationHelper.ValidateXmlSchema(XmlSerializationHelper.ToXml(optic), Assembly.GetExecutingAssembly().GetManifestResourceStream("DRAVOVIA.Assistant.Data.Logon.b2bOptic.xsd")).Equals(string.Empty))
                 {
-                    isEqual = ObfuscatedXmlHelper.AreXmlNodesEqual(opticOrder, optic, "//b2bOptic/items");
+                    isEqual = XmlSerializationHelper.AreXmlNodesEqual(opticOrder, optic, "//b2bOptic/items");
                 }
             }
             catch
@@ -154,7 +154,7 @@ namespace DRAVOVIA.Assistant
             // The first line carries the whole serialised order, encoded with the server name and
             // login. ParseZenlelioOptic decodes it with the same pair, so those two values must
             // match on both sides for the payload to be read back.
-            text = text + "_ZEISSDATA=" + PayloadCodec.blw(ObfuscatedXmlHelper.ToXml(opticOrder), serverName, login) + "\r\n";
+            text = text + "_ZEISSDATA=" + PayloadCodec.blw(XmlSerializationHelper.ToXml(opticOrder), serverName, login) + "\r\n";
             text += "DO=";
             // DO is R or L for one lens, B for two, and N for any other count or side.
             // ParseZenlelioOptic reads R, L and B back and, for any other value, infers the sides
@@ -1081,7 +1081,7 @@ namespace DRAVOVIA.Assistant
                 string[] ipdValues = null;
                 string[] ochtValues = null;
                 string[] seghtValues = null;
-                switch (ConfigStringHelper.asw<string>("DO", orderContent))
+                switch (ConfigStringHelper.GetValue<string>("DO", orderContent))
                 {
                     case "R":
                         lensCount = 1;
@@ -1100,7 +1100,7 @@ namespace DRAVOVIA.Assistant
                     // give 2. This path reads SPH values [0] and [1] directly.
                     default:
                         lensCount = 0;
-                        values = ConfigStringHelper.asw<string[]>("SPH", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("SPH", orderContent);
                         if (values[0].Trim().Length.Equals(0) == false)
                         {
                             lensCount++;
@@ -1126,12 +1126,12 @@ namespace DRAVOVIA.Assistant
                         }
                         break;
                 }
-                value = ConfigStringHelper.asw<string>("_ZEISSDATA", orderContent);
+                value = ConfigStringHelper.GetValue<string>("_ZEISSDATA", orderContent);
                 // The payload is decoded only when withShape is true. Its portal order id is
                 // copied into the field before any _ID key below can replace it.
                 if (value.Length.Equals(0) == false && withShape)
                 {
-                    optic = ObfuscatedXmlHelper.FromXml<b2bOptic>(PayloadCodec.blz(value, serverName, login));
+                    optic = XmlSerializationHelper.FromXml<b2bOptic>(PayloadCodec.blz(value, serverName, login));
                     portalOrderId = optic.header.portalOrderId;
                 }
                 if (lensCount.Equals(0) == false || idOnly)
@@ -1202,19 +1202,19 @@ namespace DRAVOVIA.Assistant
                     optic.header.software[0].typeOf = SoftwareTypes.ORIGINATOR;
                     optic.header.software[0].name = Assembly.GetExecutingAssembly().GetName().Name;
                     optic.header.software[0].version = Assembly.GetExecutingAssembly().GetName().Version.ToString();
-                    value = ConfigStringHelper.asw<string>("JOB", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("JOB", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         optic.items[0].referenceNo = value;
                     }
                     // CLIENT is read after JOB, so when both are present CLIENT becomes the
                     // reference number.
-                    value = ConfigStringHelper.asw<string>("CLIENT", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("CLIENT", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         optic.items[0].referenceNo = value;
                     }
-                    value = ConfigStringHelper.asw<string>("ACCN", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("ACCN", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         customersOrderId = value;
@@ -1227,7 +1227,7 @@ namespace DRAVOVIA.Assistant
                         customersOrderId = "-";
                         optic.header.customersOrderId = "-";
                     }
-                    value = ConfigStringHelper.asw<string>("DBL", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("DBL", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         // A frame created only to hold measurements has quantity "0". A frame
@@ -1242,7 +1242,7 @@ namespace DRAVOVIA.Assistant
                         pair.frame.distanceBetweenLenses = (float) Math.Round(Convert.ToDouble(value), 2);
                         pair.frame.distanceBetweenLensesSpecified = true;
                     }
-                    value = ConfigStringHelper.asw<string>("PANTO", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("PANTO", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         if (pair.frame == null)
@@ -1259,7 +1259,7 @@ namespace DRAVOVIA.Assistant
                         pair.frame.pantoscopicAngle.dimension = AngleDimension.DEG;
                         pair.frame.pantoscopicAngle.Value = (float) Math.Round(Convert.ToDouble(value), 2);
                     }
-                    value = ConfigStringHelper.asw<string>("_WRAP", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("_WRAP", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         if (pair.frame == null)
@@ -1276,7 +1276,7 @@ namespace DRAVOVIA.Assistant
                         pair.frame.frameBowAngle.dimension = AngleDimension.DEG;
                         pair.frame.frameBowAngle.Value = (float) Math.Round(Convert.ToDouble(value), 2);
                     }
-                    value = ConfigStringHelper.asw<string>("_READDIST", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("_READDIST", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         pair.patient.nearObjectDistance = (float) Math.Round(Convert.ToDouble(value), 2);
@@ -1288,7 +1288,7 @@ namespace DRAVOVIA.Assistant
                         // is not serialised.
                         pair.patient.nearObjectDistanceSpecified = false;
                     }
-                    value = ConfigStringHelper.asw<string>("_MID", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("_MID", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         pair.patient.middleObjectDistance = (float) Math.Round(Convert.ToDouble(value), 2);
@@ -1298,7 +1298,7 @@ namespace DRAVOVIA.Assistant
                     {
                         pair.patient.middleObjectDistanceSpecified = false;
                     }
-                    value = ConfigStringHelper.asw<string>("ETYP", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("ETYP", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         // The bevel is created only together with a new edging. An edging taken
@@ -1324,7 +1324,7 @@ namespace DRAVOVIA.Assistant
                     }
                     // FTYP is read after ETYP on purpose. Value 3 becomes NYLOR when the bevel
                     // just parsed is GROOVED, and DRILLED otherwise.
-                    value = ConfigStringHelper.asw<string>("FTYP", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("FTYP", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         if (pair.frame == null)
@@ -1360,7 +1360,7 @@ namespace DRAVOVIA.Assistant
                     }
                     // _ICUTOPT is read after ETYP and FTYP, so its bevel and material replace
                     // theirs. ICC sets only the bevel and keeps any material from FTYP.
-                    value = ConfigStringHelper.asw<string>("_ICUTOPT", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("_ICUTOPT", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         if (pair.frame == null)
@@ -1390,7 +1390,7 @@ namespace DRAVOVIA.Assistant
                                 break;
                         }
                     }
-                    values = ConfigStringHelper.asw<string[]>("HBOX", orderContent);
+                    values = ConfigStringHelper.GetValue<string[]>("HBOX", orderContent);
                     // Boxing is read when at least one of the one or two columns is non-blank. A
                     // blank column in a two-column value counts as 0.
                     if (values.Length.Equals(1) && values[0].Trim().Length.Equals(0) == false || values.Length.Equals(2) && ((values[0].Trim().Length.Equals(0) == false) || values[1].Trim().Length.Equals(0) == false))
@@ -1427,7 +1427,7 @@ namespace DRAVOVIA.Assistant
                             }
                         }
                     }
-                    values = ConfigStringHelper.asw<string[]>("VBOX", orderContent);
+                    values = ConfigStringHelper.GetValue<string[]>("VBOX", orderContent);
                     if (values.Length.Equals(1) && values[0].Trim().Length.Equals(0) == false || values.Length.Equals(2) && ((values[0].Trim().Length.Equals(0) == false) || values[1].Trim().Length.Equals(0) == false))
                     {
                         if (pair.frame == null)
@@ -1461,7 +1461,7 @@ namespace DRAVOVIA.Assistant
                         }
                     }
                     // _ID replaces any portal order id decoded from the payload.
-                    value = ConfigStringHelper.asw<string>("_ID", orderContent);
+                    value = ConfigStringHelper.GetValue<string>("_ID", orderContent);
                     if (value.Length.Equals(0) == false)
                     {
                         optic.header.portalOrderId = value;
@@ -1516,22 +1516,22 @@ namespace DRAVOVIA.Assistant
                         // prism held in a payload are replaced, not merged.
                         var rxData = new RXDataType[2];
                         rxData[lensIndex] = new RXDataType();
-                        values = ConfigStringHelper.asw<string[]>("OPC", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("OPC", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             pair.lens[lensIndex].commercialCode = values[sideIndex];
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZEDICDE", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZEDICDE", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             pair.lens[lensIndex].commercialCode = values[sideIndex];
                         }
-                        value = ConfigStringHelper.asw<string>("LNAM", orderContent);
+                        value = ConfigStringHelper.GetValue<string>("LNAM", orderContent);
                         // _CZLIBDIA and DIA set the physical diameter and look up the diameter
                         // flag from the reference data by commercial code. OPC and _CZEDICDE are
                         // therefore read first. The second _CZLIBDIA pass below overwrites both
                         // fields.
-                        values = ConfigStringHelper.asw<string[]>("_CZLIBDIA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZLIBDIA", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].geometry.diameter == null)
@@ -1539,9 +1539,9 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[lensIndex].geometry.diameter = new Diameter();
                             }
                             pair.lens[lensIndex].geometry.diameter.physical = values[sideIndex];
-                            pair.lens[lensIndex].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[lensIndex].commercialCode);
+                            pair.lens[lensIndex].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[lensIndex].commercialCode);
                         }
-                        values = ConfigStringHelper.asw<string[]>("DIA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("DIA", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].geometry.diameter == null)
@@ -1549,9 +1549,9 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[lensIndex].geometry.diameter = new Diameter();
                             }
                             pair.lens[lensIndex].geometry.diameter.physical = values[sideIndex];
-                            pair.lens[lensIndex].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[lensIndex].commercialCode);
+                            pair.lens[lensIndex].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[lensIndex].commercialCode);
                         }
-                        values = ConfigStringHelper.asw<string[]>("SPH", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("SPH", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             rxData[lensIndex].sphere = (float) Math.Round(Convert.ToDouble(values[sideIndex]), 2);
@@ -1560,7 +1560,7 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[lensIndex].sphere = 0f;
                         }
-                        values = ConfigStringHelper.asw<string[]>("CYL", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("CYL", orderContent);
                         // An unreadable CYL is ignored. A CYL of 0 removes the cylinder, which
                         // also stops any axis from being set below.
                         if (values[sideIndex].Length.Equals(0) == false && double.TryParse(values[sideIndex], out parsedValue))
@@ -1578,19 +1578,19 @@ namespace DRAVOVIA.Assistant
                                 rxData[lensIndex].cylinder.power = (float) Math.Round(Convert.ToDouble(parsedValue), 2);
                             }
                         }
-                        values = ConfigStringHelper.asw<string[]>("GAX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("GAX", orderContent);
                         // AX is read after GAX, so AX wins when both are given. An axis is stored
                         // only on a non-zero cylinder.
                         if (values[sideIndex].Length.Equals(0) == false && rxData[lensIndex].cylinder != null && rxData[lensIndex].cylinder.power != 0 && double.TryParse(values[sideIndex], out parsedValue))
                         {
                             rxData[lensIndex].cylinder.axis = (float) Math.Round(Convert.ToDouble(parsedValue), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("AX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("AX", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false && rxData[lensIndex].cylinder != null && rxData[lensIndex].cylinder.power != 0 && double.TryParse(values[sideIndex], out parsedValue))
                         {
                             rxData[lensIndex].cylinder.axis = (float) Math.Round(Convert.ToDouble(parsedValue), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("ADD", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("ADD", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             rxData[lensIndex].addition = (float) Math.Round(Convert.ToDouble(values[sideIndex]), 2);
@@ -1604,9 +1604,9 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[0].addition = 0f;
                         }
-                        ipdValues = ConfigStringHelper.asw<string[]>("IPD", orderContent);
-                        ochtValues = ConfigStringHelper.asw<string[]>("OCHT", orderContent);
-                        seghtValues = ConfigStringHelper.asw<string[]>("SEGHT", orderContent);
+                        ipdValues = ConfigStringHelper.GetValue<string[]>("IPD", orderContent);
+                        ochtValues = ConfigStringHelper.GetValue<string[]>("OCHT", orderContent);
+                        seghtValues = ConfigStringHelper.GetValue<string[]>("SEGHT", orderContent);
                         // IPD is stored only when OCHT or SEGHT is present for the same side. When
                         // both heights are given, SEGHT is applied last and wins.
                         if (ipdValues[sideIndex].Length.Equals(0) == false)
@@ -1636,7 +1636,7 @@ namespace DRAVOVIA.Assistant
                                 }
                             }
                         }
-                        values = ConfigStringHelper.asw<string[]>("_VERTEX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_VERTEX", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].centration == null)
@@ -1650,7 +1650,7 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[lensIndex].centration.backVertexDistanceSpecified = false;
                         }
-                        values = ConfigStringHelper.asw<string[]>("_IGC", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_IGC", orderContent);
                         // A blank or whitespace-only _IGC clears the frame-fit flag.
                         if (values[sideIndex].Length.Equals(0) == false && values[sideIndex].Trim().Length > 0)
                         {
@@ -1663,7 +1663,7 @@ namespace DRAVOVIA.Assistant
                         }
                         // PRVA and PRVM always write prism[0], so the text round-trips one
                         // combined prism per lens.
-                        values = ConfigStringHelper.asw<string[]>("PRVA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("PRVA", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (rxData[lensIndex].prism == null)
@@ -1673,7 +1673,7 @@ namespace DRAVOVIA.Assistant
                             }
                             rxData[lensIndex].prism[0].@base = (float) Math.Round(Convert.ToDouble(values[sideIndex]), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("PRVM", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("PRVM", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (rxData[lensIndex].prism == null)
@@ -1683,7 +1683,7 @@ namespace DRAVOVIA.Assistant
                             }
                             rxData[lensIndex].prism[0].power = (float) Math.Round(Convert.ToDouble(values[sideIndex]), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTVSM", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTVSM", orderContent);
                         // For a single lens an absent or non-1 _CZOPTVSM stores false. The
                         // two-lens branch below leaves the flag unchanged when the key is absent.
                         if (values[sideIndex].Length.Equals(0) == false && values[sideIndex].Trim().Equals("1"))
@@ -1696,7 +1696,7 @@ namespace DRAVOVIA.Assistant
                         }
                         // MINCTR is written before MINEDG, and both go through SetGeometryItem
                         // under the thickness choice.
-                        values = ConfigStringHelper.asw<string[]>("MINCTR", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("MINCTR", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             var thickness = new GeometryTypeThickness();
@@ -1704,7 +1704,7 @@ namespace DRAVOVIA.Assistant
                             thickness.Value = (float) Math.Round(Convert.ToDouble(values[sideIndex]), 2);
                             OpticHelper.SetGeometryItem(ref pair.lens[lensIndex], ItemsChoiceType1.thickness, thickness);
                         }
-                        values = ConfigStringHelper.asw<string[]>("MINEDG", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("MINEDG", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             var thickness = new GeometryTypeThickness();
@@ -1715,7 +1715,7 @@ namespace DRAVOVIA.Assistant
                         // Each coating key appends one entry and keeps the entries already on the
                         // lens. The array grows by one through Array.Resize, and the result is
                         // assigned back.
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCO", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCO", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1731,7 +1731,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTUV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTUV", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1747,7 +1747,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTAR", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTAR", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1763,7 +1763,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTHD", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTHD", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1779,7 +1779,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCL", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCL", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1795,7 +1795,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTOT", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTOT", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].coating == null)
@@ -1811,7 +1811,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[sideIndex],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCURV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCURV", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].geometry.curve == null)
@@ -1823,7 +1823,7 @@ namespace DRAVOVIA.Assistant
                         }
                         // _CZOPTFLAT is read after _CZOPTCURV. Since a curve holds a single
                         // choice, flat wins when both are present.
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTFLAT", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTFLAT", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].geometry.curve == null)
@@ -1833,12 +1833,12 @@ namespace DRAVOVIA.Assistant
                             pair.lens[lensIndex].geometry.curve.ItemElementName = ItemChoiceType.flat;
                             pair.lens[lensIndex].geometry.curve.Item = values[sideIndex].Trim().Equals("1");
                         }
-                        values = ConfigStringHelper.asw<string[]>("_ENGRAV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_ENGRAV", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false && values[sideIndex].Trim().Length > 0)
                         {
                             pair.lens[lensIndex].engraving = values[sideIndex];
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZLIBDIA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZLIBDIA", orderContent);
                         if (values[sideIndex].Length.Equals(0) == false)
                         {
                             if (pair.lens[lensIndex].geometry.diameter == null)
@@ -1917,7 +1917,7 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[1] = new RXDataType();
                         }
-                        values = ConfigStringHelper.asw<string[]>("OPC", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("OPC", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             pair.lens[0].commercialCode = values[0];
@@ -1926,7 +1926,7 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[1].commercialCode = values[1];
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZEDICDE", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZEDICDE", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             pair.lens[0].commercialCode = values[0];
@@ -1935,8 +1935,8 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[1].commercialCode = values[1];
                         }
-                        value = ConfigStringHelper.asw<string>("LNAM", orderContent);
-                        values = ConfigStringHelper.asw<string[]>("_CZLIBDIA", orderContent);
+                        value = ConfigStringHelper.GetValue<string>("LNAM", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZLIBDIA", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].geometry.diameter == null)
@@ -1944,7 +1944,7 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[0].geometry.diameter = new Diameter();
                             }
                             pair.lens[0].geometry.diameter.physical = values[0];
-                            pair.lens[0].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[0].commercialCode);
+                            pair.lens[0].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[0].commercialCode);
                         }
                         if (values[1].Length.Equals(0) == false)
                         {
@@ -1953,9 +1953,9 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[1].geometry.diameter = new Diameter();
                             }
                             pair.lens[1].geometry.diameter.physical = values[1];
-                            pair.lens[1].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[1].commercialCode);
+                            pair.lens[1].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[1].commercialCode);
                         }
-                        values = ConfigStringHelper.asw<string[]>("DIA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("DIA", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].geometry.diameter == null)
@@ -1963,7 +1963,7 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[0].geometry.diameter = new Diameter();
                             }
                             pair.lens[0].geometry.diameter.physical = values[0];
-                            pair.lens[0].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[0].commercialCode);
+                            pair.lens[0].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[0].commercialCode);
                         }
                         if (values[1].Length.Equals(0) == false)
                         {
@@ -1972,9 +1972,9 @@ namespace DRAVOVIA.Assistant
                                 pair.lens[1].geometry.diameter = new Diameter();
                             }
                             pair.lens[1].geometry.diameter.physical = values[1];
-                            pair.lens[1].geometry.diameter.Item = LensCatalog.hy(referenceData, pair.lens[1].commercialCode);
+                            pair.lens[1].geometry.diameter.Item = LensCatalog.IsElliptic(referenceData, pair.lens[1].commercialCode);
                         }
-                        values = ConfigStringHelper.asw<string[]>("SPH", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("SPH", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             rxData[0].sphere = (float) Math.Round(Convert.ToDouble(values[0]), 2);
@@ -1991,7 +1991,7 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[1].sphere = 0f;
                         }
-                        values = ConfigStringHelper.asw<string[]>("CYL", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("CYL", orderContent);
                         if (values[0].Length.Equals(0) == false && double.TryParse(values[0], out parsedValue))
                         {
                             if (parsedValue.Equals(0))
@@ -2029,7 +2029,7 @@ namespace DRAVOVIA.Assistant
                                 rxData[1].cylinder.power = (float)Math.Round(parsedValue, 2);
                             }
                         }
-                        values = ConfigStringHelper.asw<string[]>("GAX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("GAX", orderContent);
                         if (values[0].Length.Equals(0) == false && rxData[0].cylinder != null && rxData[0].cylinder.power != 0 && double.TryParse(values[0], out parsedValue))
                         {
                             rxData[0].cylinder.axis = (float) Math.Round(parsedValue, 2);
@@ -2038,7 +2038,7 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[1].cylinder.axis = (float) Math.Round(parsedValue, 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("AX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("AX", orderContent);
                         if (values[0].Length.Equals(0) == false && rxData[0].cylinder != null && rxData[0].cylinder.power != 0 && double.TryParse(values[0], out parsedValue))
                         {
                             rxData[0].cylinder.axis = (float) Math.Round(parsedValue, 2);
@@ -2047,7 +2047,7 @@ namespace DRAVOVIA.Assistant
                         {
                             rxData[1].cylinder.axis = (float) Math.Round(parsedValue, 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("ADD", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("ADD", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             rxData[0].addition = (float) Math.Round(Convert.ToDouble(values[0]), 2);
@@ -2076,9 +2076,9 @@ namespace DRAVOVIA.Assistant
                             rxData[1].addition = 0f;
                             rxData[1].additionSpecified = false;
                         }
-                        ipdValues = ConfigStringHelper.asw<string[]>("IPD", orderContent);
-                        ochtValues = ConfigStringHelper.asw<string[]>("OCHT", orderContent);
-                        seghtValues = ConfigStringHelper.asw<string[]>("SEGHT", orderContent);
+                        ipdValues = ConfigStringHelper.GetValue<string[]>("IPD", orderContent);
+                        ochtValues = ConfigStringHelper.GetValue<string[]>("OCHT", orderContent);
+                        seghtValues = ConfigStringHelper.GetValue<string[]>("SEGHT", orderContent);
                         if (ipdValues[0].Length.Equals(0) == false)
                         {
                             if (ochtValues[0].Length.Equals(0) == false || seghtValues[0].Length.Equals(0) == false)
@@ -2133,7 +2133,7 @@ namespace DRAVOVIA.Assistant
                                 }
                             }
                         }
-                        values = ConfigStringHelper.asw<string[]>("_VERTEX", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_VERTEX", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].centration == null)
@@ -2160,7 +2160,7 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[1].centration.backVertexDistanceSpecified = false;
                         }
-                        values = ConfigStringHelper.asw<string[]>("_IGC", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_IGC", orderContent);
                         if (values[0].Length.Equals(0) == false && values[0].Trim().Length > 0)
                         {
                             pair.lens[0].frameFit = (float) Math.Round(Convert.ToDouble(values[0]), 2);
@@ -2179,7 +2179,7 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[1].frameFitSpecified = false;
                         }
-                        values = ConfigStringHelper.asw<string[]>("PRVA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("PRVA", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (rxData[0].prism == null)
@@ -2198,7 +2198,7 @@ namespace DRAVOVIA.Assistant
                             }
                             rxData[1].prism[0].@base = (float) Math.Round(Convert.ToDouble(values[1]), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("PRVM", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("PRVM", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (rxData[0].prism == null)
@@ -2217,7 +2217,7 @@ namespace DRAVOVIA.Assistant
                             }
                             rxData[1].prism[0].power = (float) Math.Round(Convert.ToDouble(values[1]), 2);
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTVSM", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTVSM", orderContent);
                         // The thickness-reduction flag is set only for sides that have a _CZOPTVSM
                         // value.
                         if (values[0].Length.Equals(0) == false)
@@ -2228,7 +2228,7 @@ namespace DRAVOVIA.Assistant
                         {
                             OpticHelper.SetGeometryItem(ref pair.lens[1], ItemsChoiceType1.thicknessReduction, values[1].Trim().Equals("1"));
                         }
-                        values = ConfigStringHelper.asw<string[]>("MINCTR", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("MINCTR", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             var thickness = new GeometryTypeThickness();
@@ -2243,7 +2243,7 @@ namespace DRAVOVIA.Assistant
                             thickness.Value = (float) Math.Round(Convert.ToDouble(values[1]), 2);
                             OpticHelper.SetGeometryItem(ref pair.lens[1], ItemsChoiceType1.thickness, thickness);
                         }
-                        values = ConfigStringHelper.asw<string[]>("MINEDG", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("MINEDG", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             var thickness = new GeometryTypeThickness();
@@ -2258,7 +2258,7 @@ namespace DRAVOVIA.Assistant
                             thickness.Value = (float) Math.Round(Convert.ToDouble(values[1]), 2);
                             OpticHelper.SetGeometryItem(ref pair.lens[1], ItemsChoiceType1.thickness, thickness);
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCO", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCO", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2289,7 +2289,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTUV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTUV", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2320,7 +2320,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTAR", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTAR", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2351,7 +2351,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTHD", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTHD", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2382,7 +2382,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCL", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCL", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2413,7 +2413,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTOT", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTOT", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].coating == null)
@@ -2444,7 +2444,7 @@ namespace DRAVOVIA.Assistant
                                 commercialCode = values[1],
                             };
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTCURV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTCURV", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].geometry.curve == null)
@@ -2463,7 +2463,7 @@ namespace DRAVOVIA.Assistant
                             pair.lens[1].geometry.curve.ItemElementName = ItemChoiceType.moreCurved;
                             pair.lens[1].geometry.curve.Item = values[1].Trim().Equals("1");
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZOPTFLAT", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZOPTFLAT", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].geometry.curve == null)
@@ -2482,7 +2482,7 @@ namespace DRAVOVIA.Assistant
                             pair.lens[1].geometry.curve.ItemElementName = ItemChoiceType.flat;
                             pair.lens[1].geometry.curve.Item = values[1].Trim().Equals("1");
                         }
-                        values = ConfigStringHelper.asw<string[]>("_ENGRAV", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_ENGRAV", orderContent);
                         if (values[0].Length.Equals(0) == false && values[0].Trim().Length > 0)
                         {
                             pair.lens[0].engraving = values[0];
@@ -2491,7 +2491,7 @@ namespace DRAVOVIA.Assistant
                         {
                             pair.lens[1].engraving = values[1];
                         }
-                        values = ConfigStringHelper.asw<string[]>("_CZLIBDIA", orderContent);
+                        values = ConfigStringHelper.GetValue<string[]>("_CZLIBDIA", orderContent);
                         if (values[0].Length.Equals(0) == false)
                         {
                             if (pair.lens[0].geometry.diameter == null)

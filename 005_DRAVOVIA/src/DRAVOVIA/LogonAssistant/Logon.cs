@@ -218,26 +218,26 @@ namespace DRAVOVIA.LogonAssistant
 
 		public Status IncompleteOma(string strOma, EnuOmaType objOmaType)
 		{
-			OrderFileWriter _eq = new OrderFileWriter();
+			OrderFileWriter orderWriter = new OrderFileWriter();
 			if (objOmaType == EnuOmaType.PathOmaFile)
 			{
 				// For a file path, the writer carries the path and the text is cleared, so the
 				// path itself is not passed on as OMA data.
-				_eq.SetFilePath(strOma);
+				orderWriter.SetFilePath(strOma);
 				strOma = string.Empty;
 			}
-			return this.objProgram.MapProperties<Status, DRAVOVIA.Assistant.Status>(this.objProgram.ImportOmaString(strOma, _eq));
+			return this.objProgram.MapProperties<Status, DRAVOVIA.Assistant.Status>(this.objProgram.ImportOmaString(strOma, orderWriter));
 		}
 
 		public Status IncompleteOma(string strOma, string strDirectoryResult, EnuOmaType objOmaType)
 		{
-			OrderFileWriter _eq = new OrderFileWriter(true, true, string.Empty, strDirectoryResult);
+			OrderFileWriter orderWriter = new OrderFileWriter(true, true, string.Empty, strDirectoryResult);
 			if (objOmaType == EnuOmaType.PathOmaFile)
 			{
-				_eq.SetFilePath(strOma);
+				orderWriter.SetFilePath(strOma);
 				strOma = string.Empty;
 			}
-			return this.objProgram.MapProperties<Status, DRAVOVIA.Assistant.Status>(this.objProgram.ImportOmaString(strOma, _eq));
+			return this.objProgram.MapProperties<Status, DRAVOVIA.Assistant.Status>(this.objProgram.ImportOmaString(strOma, orderWriter));
 		}
 
 		public Status Load(string strId)

@@ -10,11 +10,11 @@ using System.Xml.Serialization;
 /// Static helpers that turn serializable objects into XML text and back, fill
 /// "&amp;&amp;path&amp;&amp;" placeholders from an object's XML, and validate XML against a schema.
 /// </summary>
-internal sealed class ObfuscatedXmlHelper
+internal sealed class XmlSerializationHelper
 {
     #region Constructeur et destructeur
 
-    public ObfuscatedXmlHelper()
+    public XmlSerializationHelper()
     {
     }
 
@@ -126,7 +126,7 @@ internal sealed class ObfuscatedXmlHelper
         int iIndex1 = strXml.IndexOf("&&", iIndex0 + 1);
 
         XmlDocument xmlDocument = new XmlDocument();
-        xmlDocument.InnerXml = ObfuscatedXmlHelper.ToXml<T>(objObj);
+        xmlDocument.InnerXml = XmlSerializationHelper.ToXml<T>(objObj);
 
         while (iIndex0 != -1)
         {
@@ -233,7 +233,7 @@ internal sealed class ObfuscatedXmlHelper
         StreamWriter objStreamWriter = null;
         try
         {
-            string strFormatedXML = ObfuscatedXmlHelper.ToXml<T>(objObj);
+            string strFormatedXML = XmlSerializationHelper.ToXml<T>(objObj);
             // Overwrites any existing file. WriteLine adds a trailing newline after the XML.
             objStreamWriter = new StreamWriter(sPath, false, Encoding.UTF8);
             objStreamWriter.WriteLine(strFormatedXML);
