@@ -414,7 +414,7 @@ Module Db_Database
         Dim Cmd As System.Data.OleDb.OleDbCommand
         Dim SqlParams As New List(Of Object)
 
-        Dim atgardene As Boolean
+        Dim feuilletAT As Boolean
         Support_AT = ""
         ' Val gives 0 for non-numeric text, so an empty Zt_Option1 targets Lien 0.
         Lien = Val(Accueil.Zt_Option1.Text)
@@ -429,12 +429,12 @@ Module Db_Database
         Select Case modesecur
             'Cas AT, en utilisant la mode degradé
             Case 6
-                atgardene = True
+                feuilletAT = True
                 'Cas AT, en utilisant la mode début acte
             Case 2
                 NumeroAt = ""
             Case Else
-                atgardene = False
+                feuilletAT = False
         End Select
 
         ' Without an accident number, the row is either reset (no usable date) or set to nature
@@ -465,11 +465,11 @@ Module Db_Database
                 ' last.
                 SqlParams.Add(Support_AT)
             Else
-                ' atgardene is concatenated, so the Boolean becomes the literal True or False in
+                ' feuilletAT is concatenated, so the Boolean becomes the literal True or False in
                 ' the SQL.
                 Sql = "UPDATE Sesam_Vitale SET Sesam_Vitale.Support_AT = 0, Sesam_Vitale.natureAssurance = '41' , " & _
                 "Sesam_Vitale.Nom_OrganismeGestAT = ?, " & _
-                "Sesam_Vitale.feuilletAT = " & atgardene & ", " & _
+                "Sesam_Vitale.feuilletAT = " & feuilletAT & ", " & _
                 "Sesam_Vitale.Date_Accident = #" & dateledate & "# " & _
               "WHERE (((Sesam_Vitale.Type_Dossier)=?) " & _
               "AND ((Sesam_Vitale.Lien)=" & Lien & "));"
@@ -479,7 +479,7 @@ Module Db_Database
         Else
             Sql = "UPDATE Sesam_Vitale SET Sesam_Vitale.Support_AT = 0, Sesam_Vitale.natureAssurance = '41' , " & _
             "Sesam_Vitale.Nom_OrganismeGestAT = ?, " & _
-            "Sesam_Vitale.feuilletAT = " & atgardene & ", " & _
+            "Sesam_Vitale.feuilletAT = " & feuilletAT & ", " & _
             "Sesam_Vitale.Numero_Accident = ? " & _
           "WHERE (((Sesam_Vitale.Type_Dossier)=?) " & _
           "AND ((Sesam_Vitale.Lien)=" & Lien & "));"
@@ -647,14 +647,14 @@ Module Db_Database
             Case 1, 2, 3    'Cas traitement ald
                 Select Case ALDQP
                     Case False
-                        Dim ddd As Byte = MsgBox("Les soins sont-ils en rapport avec l'ALD ?", (32 & 4), "Soins ALD")
+                        Dim reponseALD As Byte = MsgBox("Les soins sont-ils en rapport avec l'ALD ?", (32 & 4), "Soins ALD")
                         ' ALDQP is written whatever the answer. The question is only asked when
                         ' the ALDQP passed in is False, so once the stored flag is passed back in
                         ' it is not asked again.
                         Sql = Sql & ", Sesam_Vitale.ALDQP  = -1 "
                         ' 6 is MsgBoxResult.Yes. Any other answer writes ALD = 0 with
                         ' JustificationExoneration '0'.
-                        Select Case ddd
+                        Select Case reponseALD
                             Case 6
                                 Sql = Sql & ", Sesam_Vitale.ALD  = -1 "
                                 Sql = Sql & ", Sesam_Vitale.codeALD  = " & Val(CV_COD_ALD) & " "
@@ -1376,7 +1376,7 @@ Module Db_Database
         Dim Cmd As System.Data.OleDb.OleDbCommand
         Dim SqlParams As New List(Of Object)
 
-        Dim atgardene As Boolean
+        Dim feuilletAT As Boolean
         Support_AT = ""
         Lien = Val(Accueil.Zt_Option1.Text)
         Support_AT = Accueil.Zt_Option2.Text

@@ -848,8 +848,8 @@ Public Class Facturer
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim ret As Boolean
-        Dim out2 As Boolean = False
-        ret = CBool(Sv_Database.Get_talnevexActif(out2))
+        Dim talnevexActif As Boolean = False
+        ret = CBool(Sv_Database.Get_talnevexActif(talnevexActif))
     End Sub
 
 

@@ -32,7 +32,7 @@ Partial Module Sv_Database
                 Dim Num_AMC As String = ""
                 Dim T_Attestation_AMC As String = ""
                 Dim AMC_Adhérent As String = ""
-                Dim Npass As String = "Null"
+                Dim indicTrait As String = "Null"
                 Dim refusAmo As String = ""
                 Dim STS_pour_MAJ As String = ""
                 Dim Code_Rout_pour_MAJ As String = ""
@@ -50,7 +50,7 @@ Partial Module Sv_Database
                 ''recherche matricuel 
                 If Val(Accueil.Zt_Option4.Text) = 4 Then
 
-                    If Search_infos_AMC_COMPLETE_ATT(Val(Accueil.Zt_Option1.Text), Num_MUT_FINESS, Num_AMC, T_Attestation_AMC, Edi, AMC_Adhérent, Npass, refusAmo, STS_pour_MAJ, idhote, Code_Rout_pour_MAJ, Domaine, Dtdb, Dtfn, critere3, Dtdb_AMC, Dtfn_AMC) = False Then
+                    If Search_infos_AMC_COMPLETE_ATT(Val(Accueil.Zt_Option1.Text), Num_MUT_FINESS, Num_AMC, T_Attestation_AMC, Edi, AMC_Adhérent, indicTrait, refusAmo, STS_pour_MAJ, idhote, Code_Rout_pour_MAJ, Domaine, Dtdb, Dtfn, critere3, Dtdb_AMC, Dtfn_AMC) = False Then
                         Update_Infos_AMC_Manuelle = False
                         Exit Function
                     ElseIf Num_MUT_FINESS > "" Then
@@ -173,7 +173,7 @@ Partial Module Sv_Database
                     "T_AttestationAMC.idAssure = '', " &
                     "T_AttestationAMC.typeContrat = 0, " &
                     "T_AttestationAMC.refusAMO = 0, " &
-                    "T_AttestationAMC.indicTrait = " & Npass & ", " &
+                    "T_AttestationAMC.indicTrait = " & indicTrait & ", " &
                     "T_AttestationAMC.aiguillageSTS = '" & STS_pour_MAJ & "', " &
                     "T_AttestationAMC.codeRoutage = '" & Code_Rout_pour_MAJ & "', " &
                     "T_AttestationAMC.idHote = '" & idhote & "', " &
@@ -185,10 +185,10 @@ Partial Module Sv_Database
 
                 Update_Query = Update_Query & "WHERE (((T_AttestationAMC.ETC_ID_FK)=" & Val(Accueil.Zt_Option1.Text) & "));"
 
-                Dim php As Integer = 0
-                php = InStr(Update_Query, "T_AttestationAMC.indicTrait = ,")
-                If php > 0 Then
-                    Npass = 0
+                Dim posIndicTraitVide As Integer = 0
+                posIndicTraitVide = InStr(Update_Query, "T_AttestationAMC.indicTrait = ,")
+                If posIndicTraitVide > 0 Then
+                    indicTrait = 0
                     Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = '" & Pièce_Justif_AMC & "', " &
                     "T_AttestationAMC.topGestionSeparee = " & Topmutnum & ", " &
                     "T_AttestationAMC.typeAttestationParticuliere = '" & typeAttestationParticuliere & "', " &
@@ -202,7 +202,7 @@ Partial Module Sv_Database
                     "T_AttestationAMC.idAssure = '', " &
                     "T_AttestationAMC.typeContrat = 0, " &
                     "T_AttestationAMC.refusAMO = 0, " &
-                    "T_AttestationAMC.indicTrait = " & Npass & ", " &
+                    "T_AttestationAMC.indicTrait = " & indicTrait & ", " &
                     "T_AttestationAMC.aiguillageSTS = '" & STS_pour_MAJ & "', " &
                     "T_AttestationAMC.codeRoutage = '" & Code_Rout_pour_MAJ & "', " &
                     "T_AttestationAMC.idHote = '" & idhote & "', " &
@@ -270,7 +270,7 @@ Partial Module Sv_Database
         Dim Num_AMC As String = ""
         Dim T_Attestation_AMC As String = ""
         Dim AMC_Adhérent As String = ""
-        Dim Npass As String = "Null"
+        Dim indicTrait As String = "Null"
         Dim refusAmo As String = ""
         Dim STS_pour_MAJ As String = ""
         Dim Code_Rout_pour_MAJ As String = ""
@@ -289,7 +289,7 @@ Partial Module Sv_Database
         If Val(Accueil.Zt_Option4.Text) = 4 Then
 
             If Search_infos_AMC_COMPLETE_ATT(Val(Accueil.Zt_Option1.Text), Num_MUT_FINESS, Num_AMC, T_Attestation_AMC, Edi, AMC_Adhérent,
-                                             Npass, refusAmo, STS_pour_MAJ, idhote, Code_Rout_pour_MAJ, Domaine, Dtdb, Dtfn, critere3, Dtdb_AMC, Dtfn_AMC) = False Then
+                                             indicTrait, refusAmo, STS_pour_MAJ, idhote, Code_Rout_pour_MAJ, Domaine, Dtdb, Dtfn, critere3, Dtdb_AMC, Dtfn_AMC) = False Then
                 Insert_Infos_AMC_Manuelle = False
                 Exit Function
             End If
@@ -406,7 +406,7 @@ Partial Module Sv_Database
                 "SELECT " & (Val(Accueil.Zt_Option1.Text)) & " AS ETC_ID_FK, '" & Pièce_Justif_AMC & "' AS pieceJustifAMC, " & Topmutnum & " AS topGestionSeparee, " &
                 "'" & typeAttestationParticuliere & "' AS typeAttestationParticuliere, '" & Num_AMC & "' AS numAMC, '" & Num_MUT_FINESS & "' AS mutnum, " &
                 "'" & Edi & "' AS numEDI, '" & typeConv & "' AS typeConv, '" & critere3 & "' AS critSecondaire, '" & T_Attestation_AMC & "' AS garanties, " &
-                "'" & AMC_Adhérent & "' AS numAdherent, '' AS idAssure, " & credit & " AS typeContrat, 0 AS refusAMO, " & Npass & " AS indicTrait, '" & STS_pour_MAJ & "' AS aiguillageSTS, " &
+                "'" & AMC_Adhérent & "' AS numAdherent, '' AS idAssure, " & credit & " AS typeContrat, 0 AS refusAMO, " & indicTrait & " AS indicTrait, '" & STS_pour_MAJ & "' AS aiguillageSTS, " &
                 "'" & Code_Rout_pour_MAJ & "' AS codeRoutage, '" & idhote & "' AS idHote, '" & Domaine & "' AS domaine, '" & Dtdb & "' AS dateDebut, " &
                 "'" & Dtfn & "' AS dateFin, '' AS idConvention, Date() as DateUpdate;"
         Tools.logs_prilavo("Insert_Infos_AMC_Manuelle - " & Query)

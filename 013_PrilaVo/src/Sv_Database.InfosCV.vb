@@ -182,12 +182,12 @@ Partial Module Sv_Database
         Next
 
         Dim _empreinteCVTrouve As Integer = 0
-        Dim TrtFead1F As Boolean = False
+        Dim marqueurF001Trouve As Boolean = False
         ' InStr returns the 1-based position of the marker or 0, so any occurrence in
         ' libRetour sets the flag.
         _empreinteCVTrouve = InStr(_retourWS1, "[SSV-f001]")
         If _empreinteCVTrouve <> 0 Then
-            TrtFead1F = True
+            marqueurF001Trouve = True
         End If
 
         ' Boucle de lecture des infos beneficiaires
@@ -700,7 +700,7 @@ Partial Module Sv_Database
 
         ' When the service reply contained the [SSV-f001] marker, coverage-code periods are
         ' not read at all. The count is stored as 0 and all nine ALD slots stay empty.
-        Select Case TrtFead1F
+        Select Case marqueurF001Trouve
             Case True
                 nbPeriodesCC = 0
             Case Else

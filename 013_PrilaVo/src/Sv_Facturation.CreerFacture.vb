@@ -231,7 +231,7 @@ Partial Module Sv_Facturation
 
         ' Noeuds XML
         Dim MFacture As XmlNode = FichierXML.AppendChild(FichierXML.CreateElement("factureFR"))
-        Dim MMiteno As XmlNode
+        Dim noeudFacture As XmlNode
         Dim PS As XmlNode
         Dim MBenef As XmlNode
         Dim MMarge_Omega As XmlNode
@@ -261,12 +261,12 @@ Partial Module Sv_Facturation
         lModeSecurise = ""
 
         ' Mode Securise
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("modeSecur"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("modeSecur"))
 
         lModeSecurise = PrilaVo.Facturer.Cb_modeSecur.Text
 
         NoDossie = CLng(Val(PrilaVo.Facturer.Tb_IdAssure.Text))
-        MMiteno.InnerText = lModeSecurise
+        noeudFacture.InnerText = lModeSecurise
 
         Immatriculation = ""
         tmp_Plafond_Montant = 0
@@ -383,17 +383,17 @@ Partial Module Sv_Facturation
         tmp_Prestation_Forfait_TP = PrilaVo.Facturer.chb_DreSeule.Checked
         If tmp_Prestation_Forfait_TP = True Then
 
-            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("topFactAMO"))
-            MMiteno.InnerText = "0"
+            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("topFactAMO"))
+            noeudFacture.InnerText = "0"
 
         End If
 
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("topTpAMO"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("topTpAMO"))
         tmp_Prestation_TP = PrilaVo.Facturer.Chb_TPAMO.Checked
         If tmp_Prestation_TP Then
-            MMiteno.InnerText = "1"
+            noeudFacture.InnerText = "1"
         Else
-            MMiteno.InnerText = "0"
+            noeudFacture.InnerText = "0"
         End If
 
         tmp_Prestation_ValeurTarifLPP = PrilaVo.Facturer.Chb_TPAMC.Checked
@@ -402,18 +402,18 @@ Partial Module Sv_Facturation
         ' topTpAMC.
         tmp_Prestation_Absconse = PrilaVo.Facturer.Chb_TRAMC.Checked
 
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("topFactAMC"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("topFactAMC"))
         If tmp_Prestation_Absconse = True Then
-            MMiteno.InnerText = "1"
+            noeudFacture.InnerText = "1"
         Else
-            MMiteno.InnerText = "0"
+            noeudFacture.InnerText = "0"
         End If
 
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("topTpAMC"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("topTpAMC"))
         If tmp_Prestation_ValeurTarifLPP = True Then
-            MMiteno.InnerText = "1"
+            noeudFacture.InnerText = "1"
         Else
-            MMiteno.InnerText = "0"
+            noeudFacture.InnerText = "0"
         End If
 
         Tools.logs_prilavo("ws_creerFacture - Etape 4")
@@ -476,14 +476,14 @@ Partial Module Sv_Facturation
                                 DateDreRefAMC = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00")
 
                             End If
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
-                            MMiteno.InnerText = DateDreRefAMC
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture.InnerText = DateDreRefAMC
                         End If
                     Case 2
                         If PrilaVo.Facturer.Chb_TRAMC.Checked Or PrilaVo.Facturer.Chb_TPAMC.Checked Then
                             tmp_dateRefAMC = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00")
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
-                            MMiteno.InnerText = tmp_dateRefAMC
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture.InnerText = tmp_dateRefAMC
                         End If
 
                     Case 3
@@ -491,8 +491,8 @@ Partial Module Sv_Facturation
                             ' Formatting an unset prescription date gives "00010101", because the
                             ' year-1 default is formatted as is.
                             tmp_dateRefAMC = Format(tmp_Prescription_DateEntree, "yyyyMMdd")
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
-                            MMiteno.InnerText = tmp_dateRefAMC
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture.InnerText = tmp_dateRefAMC
                         End If
                 End Select
 
@@ -503,26 +503,26 @@ Partial Module Sv_Facturation
                         If PrilaVo.Facturer.Chb_TRAMC.Checked Or PrilaVo.Facturer.Chb_TPAMC.Checked Then
                             tmp_dateRefAMC = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00")
 
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
 
-                            MMiteno.InnerText = tmp_dateRefAMC
+                            noeudFacture.InnerText = tmp_dateRefAMC
                         End If
 
                     Case 2
                         If PrilaVo.Facturer.Chb_TRAMC.Checked Or PrilaVo.Facturer.Chb_TPAMC.Checked Then
                             tmp_dateRefAMC = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00")
 
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
 
-                            MMiteno.InnerText = tmp_dateRefAMC
+                            noeudFacture.InnerText = tmp_dateRefAMC
                         End If
 
                     Case 3
                         If PrilaVo.Facturer.Chb_TRAMC.Checked Or PrilaVo.Facturer.Chb_TPAMC.Checked Then
 
                             tmp_dateRefAMC = Format(tmp_Prescription_DateEntree, "yyyyMMdd")
-                            MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
-                            MMiteno.InnerText = tmp_dateRefAMC
+                            noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateRefAMC"))
+                            noeudFacture.InnerText = tmp_dateRefAMC
                         End If
                 End Select
 
@@ -530,10 +530,10 @@ Partial Module Sv_Facturation
 
         ' The PMSS amount is sent in cents. CInt rounds halves to even and throws once the amount
         ' exceeds the Integer range.
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("PMSS"))
-        MMiteno.InnerText = CInt(Montant_Paye * 100)
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("PMSS"))
+        noeudFacture.InnerText = CInt(Montant_Paye * 100)
 
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("dateFacture"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("dateFacture"))
         DateFactureAlpha = ""
         DateFactureAlpha = Format(DateTraitement.Year, "0000") & Format(DateTraitement.Month, "00") & Format(DateTraitement.Day, "00")
         ' An unset processing date reads as year 1 and is replaced by today.
@@ -542,7 +542,7 @@ Partial Module Sv_Facturation
         Else
             DateFactureAlpha = Format(DateTraitement.Year, "0000") & Format(DateTraitement.Month, "00") & Format(DateTraitement.Day, "00")
         End If
-        MMiteno.InnerText = DateFactureAlpha
+        noeudFacture.InnerText = DateFactureAlpha
 
         Tools.logs_prilavo("Ws_creerFacture - Numero Facture")
         NumFactureAlpha = "000000000"
@@ -561,9 +561,9 @@ Partial Module Sv_Facturation
 
         End Select
 
-        MMiteno = MFacture.AppendChild(FichierXML.CreateElement("numFacture"))
+        noeudFacture = MFacture.AppendChild(FichierXML.CreateElement("numFacture"))
 
-        MMiteno.InnerText = NumFactureAlpha
+        noeudFacture.InnerText = NumFactureAlpha
 
         FichiersXML = ""
 

@@ -22,11 +22,11 @@ Module Sv_Referentiel
         Dim reponse_text As String
         Dim WebHead As WebHeaderCollection
         Dim openErr As Boolean
-        Dim lity As String = ""
+        Dim numIdentFact As String = ""
 
-        lity = creerParamPS.Tb_NoFacturation.Text
+        numIdentFact = creerParamPS.Tb_NoFacturation.Text
 
-        req_url = "http://" & Accueil.ZtUrl.Text & "/areafse/recupererParamPS?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & lity
+        req_url = "http://" & Accueil.ZtUrl.Text & "/areafse/recupererParamPS?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & numIdentFact
 
         data = ""
         requete = CType(HttpWebRequest.Create(req_url), HttpWebRequest)
@@ -644,11 +644,11 @@ Module Sv_Referentiel
         Dim reponse_text As String
         Dim WebHead As WebHeaderCollection
         Dim openErr As Boolean
-        Dim lity As String = ""
+        Dim numIdentFact As String = ""
 
-        lity = creerParamPS.Tb_NoFacturation.Text
+        numIdentFact = creerParamPS.Tb_NoFacturation.Text
 
-        req_url = "http://" & Accueil.ZtUrl.Text & "/areafse/supprimerParamPS?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & lity
+        req_url = "http://" & Accueil.ZtUrl.Text & "/areafse/supprimerParamPS?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & numIdentFact
 
         data = ""
         requete = CType(HttpWebRequest.Create(req_url), HttpWebRequest)
@@ -1095,9 +1095,9 @@ Module Sv_Referentiel
         Dim reponse_text As String
         Dim WebHead As WebHeaderCollection
         Dim openErr As Boolean
-        Dim lity As String = ""
+        Dim numIdentFact As String = ""
 
-        lity = creerParamPS.Tb_NoFacturation.Text
+        numIdentFact = creerParamPS.Tb_NoFacturation.Text
 
         req_url = "http://" & Accueil.ZtUrl.Text & "/areafse/lireDateLecteur?idSession=" & Accueil.ZT_IDSession.Text & "&nomRessLect=Log_SV"
 

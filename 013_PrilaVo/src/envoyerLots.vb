@@ -17,7 +17,7 @@ Public Class envoyerLots
         '
         Get_Factures_MettreenLot()
         '
-        Dim dral As Double
+        Dim pmss As Double
         Dim bln_Trouve As Boolean
         Dim bln_FactureUnique As Boolean = False
         Dim str_DateFacture As String = ""
@@ -33,7 +33,7 @@ Public Class envoyerLots
         '
         '##############################################################################################
         ' Lecture de la Table Infos Magasin pour renseigner dte_Debut et bln_VidageBal
-        bln_Trouve = search_InfosMagasins(dral, bln_VidageBal, dte_Debut)
+        bln_Trouve = search_InfosMagasins(pmss, bln_VidageBal, dte_Debut)
         ' Without the mailbox-only flag, the transmit button runs lots, files and transmission in
         ' one go, so the separate step buttons are hidden.
         If Not bln_VidageBal Then
@@ -89,10 +89,10 @@ Public Class envoyerLots
         Dim str_prefixeIdLot As String = ""
         Dim str_CodeRetour As String = ""
         Dim bln_VidageBal As Boolean
-        Dim dral As Double
+        Dim pmss As Double
         Dim bln_Trouve As Boolean
         '
-        bln_Trouve = search_InfosMagasins(dral, bln_VidageBal, dte_Debut)
+        bln_Trouve = search_InfosMagasins(pmss, bln_VidageBal, dte_Debut)
         '
         ' Si vidage de la Bal exclusivement (bln_VidageBal = True) pas de miseenotes de factures
         If bln_VidageBal Then
