@@ -12,7 +12,7 @@ Module DB_Donnees
     Public Function Get_infos_Visite(ByRef Dte_Reference, ByRef NumSiret, ByRef CodePostal, ByRef Nam_File, ByRef Nam_File_FTP)
 
 
-        Dim AnneeSom As Long
+        Dim NumMobile As Long
         Dim DatMax As Date
         Dim Derniere_Facture As Date
         Dim Derniere_Facture2 As Date
@@ -73,11 +73,11 @@ Module DB_Donnees
 
         Dim sw As StreamWriter = New StreamWriter(CStr(Nam_File), False)
 
-        Dim ZeLine As String = ""
+        Dim Ligne As String = ""
 
-        ZeLine = "Civilite;nom;prenom;mail;mobile;dateNaissance;dateVente"
+        Ligne = "Civilite;nom;prenom;mail;mobile;dateNaissance;dateVente"
         ' Write one line of text
-        sw.WriteLine(ZeLine)
+        sw.WriteLine(Ligne)
 
         CurPrenom = ""
         civilite = ""
@@ -111,7 +111,7 @@ Module DB_Donnees
                 End Try
 
 
-                AnneeSom = CLng(Tools.nzdbnull(reader("Option"), 0))
+                NumMobile = CLng(Tools.nzdbnull(reader("Option"), 0))
 
                 EMail = Tools.nzdbnull(reader("E_Mail"), 0)
                 CurNumCli = CLng(Tools.nzdbnull(reader("N°"), 0))
@@ -154,7 +154,7 @@ Module DB_Donnees
 
                 ' The mobile number comes from the Option column, padded to ten digits. For
                 ' example, 612345678 becomes 0612345678, and 0 becomes an empty field.
-                Mobile = Format(AnneeSom, "0000000000")
+                Mobile = Format(NumMobile, "0000000000")
 
                 If Val(Mobile) = 0 Then
                     Mobile = ""
@@ -177,9 +177,9 @@ Module DB_Donnees
                     ' their further rows are skipped too.
                     If Pass_Mailing = False Then
                         'Ecrire ligne dans le fichier csv
-                        ZeLine = civilite & ";" & CurNom & ";" & CurPrenom & ";" & EMail & ";" & Mobile & ";" & DteOpticien & ";" & Result
+                        Ligne = civilite & ";" & CurNom & ";" & CurPrenom & ";" & EMail & ";" & Mobile & ";" & DteOpticien & ";" & Result
                         ' Write one line of text
-                        sw.WriteLine(ZeLine)
+                        sw.WriteLine(Ligne)
                     End If
 
                 End If

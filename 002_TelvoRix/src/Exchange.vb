@@ -52,13 +52,13 @@ Public Class Exchange
                     Case "urlSetupFileToDownload"
                         urlSetupFileToDownload = nodeDocument.InnerText
                         '--- accès aux attributs
-                        For Each attine As System.Xml.XmlAttribute In nodeDocument.Attributes
-                            Select Case attine.Name
+                        For Each attribut As System.Xml.XmlAttribute In nodeDocument.Attributes
+                            Select Case attribut.Name
                                 Case "autoExec"
                                     ' Flags only ever switch to True, compared without case. Any
                                     ' other value keeps the previous state, even across repeated
                                     ' calls.
-                                    If attine.InnerText.ToLower = "true" Then urlSetupFileToDownloadLaunch = True
+                                    If attribut.InnerText.ToLower = "true" Then urlSetupFileToDownloadLaunch = True
                             End Select
                         Next
                     Case "localNameSetupFile"
@@ -66,10 +66,10 @@ Public Class Exchange
                     Case "urlHelpWebSite"
                         urlHelpWebSite = nodeDocument.InnerText
                         '--- accès aux attributs
-                        For Each attine As System.Xml.XmlAttribute In nodeDocument.Attributes
-                            Select Case attine.Name
+                        For Each attribut As System.Xml.XmlAttribute In nodeDocument.Attributes
+                            Select Case attribut.Name
                                 Case "autoExec"
-                                    If attine.InnerText.ToLower = "true" Then urlHelpWebSiteLaunch = True
+                                    If attribut.InnerText.ToLower = "true" Then urlHelpWebSiteLaunch = True
                             End Select
                         Next
                     Case "urlNews"

@@ -431,7 +431,7 @@ Public Class Logon
     ''' </summary>
     ''' <returns>Le nom de fichier Xml correctement parametré et créer, en prévision de la connexion Logon </returns>
     Friend Function f_createXmlFirstFile(ByVal Optimum As iOptimum) As String
-        Dim SupInco As String = ""
+        Dim valeurAttribut As String = ""
         Dim dtNow As DateTime = Now
         ' The format is yyyy-MM-ddTHH:mm:ss.000 with a fixed +02:00 offset, whatever the machine's
         ' time zone. Year formatted with "00" still gives all four digits.
@@ -551,22 +551,22 @@ Public Class Logon
                 ' Supplements flagged coucheUV produce no coating element at all; only the others
                 ' are mapped to a coatingType.
                 For Each S As iVerreSupplement In V.Supplements
-                    SupInco = ""
+                    valeurAttribut = ""
                     If S.coucheUV Then
-                        SupInco = "UV"
+                        valeurAttribut = "UV"
                     Else
                         Select Case S.typeSupplement
                             ' Type codes "01", "05" and any unknown code all become OTHER, so
-                            ' SupInco is never empty in this branch.
-                            Case "01", "05" : SupInco = "OTHER"
-                            Case "02" : SupInco = "ANTIREFLEX"
-                            Case "03" : SupInco = "HARD"
-                            Case "04" : SupInco = "COLOR"
-                            Case Else : SupInco = "OTHER"
+                            ' valeurAttribut is never empty in this branch.
+                            Case "01", "05" : valeurAttribut = "OTHER"
+                            Case "02" : valeurAttribut = "ANTIREFLEX"
+                            Case "03" : valeurAttribut = "HARD"
+                            Case "04" : valeurAttribut = "COLOR"
+                            Case Else : valeurAttribut = "OTHER"
                         End Select
-                        If SupInco.Length > 0 Then
+                        If valeurAttribut.Length > 0 Then
                             W.WriteStartElement("coating")
-                            W.WriteAttributeString("coatingType", SupInco)
+                            W.WriteAttributeString("coatingType", valeurAttribut)
                             W.WriteElementString("commercialCode", S.codeCommande)
                             W.WriteEndElement()
                         End If
@@ -574,30 +574,30 @@ Public Class Logon
                 Next
                 W.WriteStartElement("centration")
 
-                ' SupInco is reused here as the reference shared by monocularCentrationDistance
+                ' valeurAttribut is reused here as the reference shared by monocularCentrationDistance
                 ' and height.
                 Dim dVoeil As String = ""
                 ' Geometry 5 forces the FAR reference and leaves dVoeil empty, so
                 ' monocularCentrationDistance is written with no value.
                 If V.Detail.Geometrie = 5 Then
-                    SupInco = "FAR"
+                    valeurAttribut = "FAR"
                 Else
                     Select Case Optimum.Commande.typeVision
                         Case iCommande.eTypeVision.VL
-                            SupInco = "FAR"
+                            valeurAttribut = "FAR"
                             dVoeil = V.Mesures.demiEcartVL
                         Case iCommande.eTypeVision.VP
-                            SupInco = "NEAR"
+                            valeurAttribut = "NEAR"
                             dVoeil = V.Mesures.demiEcartVP
                     End Select
                 End If
                 W.WriteStartElement("monocularCentrationDistance")
-                W.WriteAttributeString("reference", SupInco)
+                W.WriteAttributeString("reference", valeurAttribut)
                 W.WriteString(dVoeil)
                 W.WriteEndElement()
 
                 W.WriteStartElement("height")
-                W.WriteAttributeString("reference", SupInco)
+                W.WriteAttributeString("reference", valeurAttribut)
                 W.WriteAttributeString("referenceHeight", "OVERBOX")
                 W.WriteString(V.Mesures.Hauteur)
                 W.WriteEndElement()
@@ -620,17 +620,17 @@ Public Class Logon
                 End If
                 W.WriteElementString("elliptic", 0)
                 W.WriteEndElement()
-                SupInco = ""
+                valeurAttribut = ""
                 ' Thickness is sent only when a type is set, with EDGE, CENTER or DRILLHOLE as the
                 ' reference.
                 If V.Mesures.epaisseurType <> iVerreMesures.eEpaisseurType.Aucun Then
                     Select Case V.Mesures.epaisseurType
-                        Case iVerreMesures.eEpaisseurType.BORD : SupInco = "EDGE"
-                        Case iVerreMesures.eEpaisseurType.CENTRE : SupInco = "CENTER"
-                        Case iVerreMesures.eEpaisseurType.POINT : SupInco = "DRILLHOLE"
+                        Case iVerreMesures.eEpaisseurType.BORD : valeurAttribut = "EDGE"
+                        Case iVerreMesures.eEpaisseurType.CENTRE : valeurAttribut = "CENTER"
+                        Case iVerreMesures.eEpaisseurType.POINT : valeurAttribut = "DRILLHOLE"
                     End Select
                     W.WriteStartElement("thickness")
-                    W.WriteAttributeString("reference", SupInco)
+                    W.WriteAttributeString("reference", valeurAttribut)
                     W.WriteString(V.Mesures.Epaisseur)
                     W.WriteEndElement()
                 End If

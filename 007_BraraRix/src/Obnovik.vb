@@ -431,7 +431,7 @@ Public Class Obnovik
         Dim RVerre As optimumResponseVerre
         Dim LVerre As optimumResponseVerre
         Dim monRVerre As optimumResponseVerreSupplement
-        Dim forV As String
+        Dim codeOptimum As String
         Dim sessionIdent As String
         'Now
         S_Now = Format(Year(Tmp_Now), "0000") & "-" & Format(Month(Tmp_Now), "00") & "-" & Format(Microsoft.VisualBasic.Day(Tmp_Now), "00") & " " & Format(Hour(Tmp_Now), "00") & ":" & Format(Minute(Tmp_Now), "00") & ":" & Format(Second(Tmp_Now), "00")
@@ -468,7 +468,7 @@ Public Class Obnovik
         '#														 #
         '#############################################
 
-        forV = ""
+        codeOptimum = ""
         reductionEp = False
 
         myPrism = New prism
@@ -488,8 +488,8 @@ Public Class Obnovik
         With RVerre
             If Not IsNothing(myLens.lens.lensright) Then
 
-                forV = f_getCodeLens(myLens, O, eCote.Right, sessionIdent)
-                .code = forV
+                codeOptimum = f_getCodeLens(myLens, O, eCote.Right, sessionIdent)
+                .code = codeOptimum
 
                 .codeEDIFournisseur = "HOY"
                 .oeil = optimumResponseVerreOeil.D
@@ -616,18 +616,18 @@ Public Class Obnovik
                 End Try
 
                 'coating
-                forV = ""
+                codeOptimum = ""
                 myCoating = New coatingType
-                ' A conversion error is swallowed, leaving forV empty, so no coating supplement is
+                ' A conversion error is swallowed, leaving codeOptimum empty, so no coating supplement is
                 ' added.
                 Try
-                    forV = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsright.coating, O, sessionIdent)
+                    codeOptimum = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsright.coating, O, sessionIdent)
                 Catch ex As Exception
                 End Try
 
-                If forV.Length > 0 Then
+                If codeOptimum.Length > 0 Then
                     monRVerre = New optimumResponseVerreSupplement
-                    monRVerre.code = forV
+                    monRVerre.code = codeOptimum
                     'ajout du supplement
                     monRVerre.nomSupplement = ""
                     ' Slot 0 of supplements holds the coating and slot 1 the colour. The array
@@ -636,15 +636,15 @@ Public Class Obnovik
                 End If
 
                 'couleur verre
-                forV = ""
+                codeOptimum = ""
                 Try
-                    forV = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsright.color, O, sessionIdent)
+                    codeOptimum = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsright.color, O, sessionIdent)
                 Catch ex As Exception
                 End Try
 
-                If forV.Length > 0 Then
+                If codeOptimum.Length > 0 Then
                     monRVerre = New optimumResponseVerreSupplement
-                    monRVerre.code = forV
+                    monRVerre.code = codeOptimum
                     'ajout du supplement
                     monRVerre.nomSupplement = ""
                     .supplements.SetValue(monRVerre, 1)
@@ -668,8 +668,8 @@ Public Class Obnovik
 
             'VERRE
             If Not IsNothing(myLens.lens.lensleft) Then
-                forV = f_getCodeLens(myLens, O, eCote.Left, sessionIdent)
-                .code = forV
+                codeOptimum = f_getCodeLens(myLens, O, eCote.Left, sessionIdent)
+                .code = codeOptimum
 
                 .codeEDIFournisseur = "HOY"
                 .oeil = optimumResponseVerreOeil.G
@@ -780,33 +780,33 @@ Public Class Obnovik
 
 
                 'coating
-                forV = ""
+                codeOptimum = ""
                 Try
-                    forV = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsleft.coating, O, sessionIdent)
+                    codeOptimum = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsleft.coating, O, sessionIdent)
                 Catch ex As Exception
                 End Try
 
-                If forV.Length > 0 Then
+                If codeOptimum.Length > 0 Then
                     monRVerre = New optimumResponseVerreSupplement
-                    monRVerre.code = forV
+                    monRVerre.code = codeOptimum
                     'ajout du supplement
                     monRVerre.nomSupplement = ""
                     .supplements.SetValue(monRVerre, 0)
                 End If
 
                 'couleur verre
-                forV = ""
+                codeOptimum = ""
 
 
                 Try
-                    forV = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsleft.color, O, sessionIdent)
+                    codeOptimum = f_getCodeSuppToOptimum(myLens.lenstreatments.lenstreatmentsleft.color, O, sessionIdent)
                 Catch ex As Exception
                 End Try
 
 
-                If forV.Length > 0 Then
+                If codeOptimum.Length > 0 Then
                     monRVerre = New optimumResponseVerreSupplement
-                    monRVerre.code = forV
+                    monRVerre.code = codeOptimum
                     'ajout du supplement
                     monRVerre.nomSupplement = ""
                     .supplements.SetValue(monRVerre, 1)
