@@ -86,7 +86,7 @@ namespace Optimum_EmuSign
             ImageCodecInfo myImageCodecInfo = null;
             try
             {
-                myImageCodecInfo = GestionEncode.TouverEncodageImage("png");
+                myImageCodecInfo = GestionEncode.TrouverEncodeurImage("png");
                 StreamWriter SW = File.AppendText(System.Windows.Forms.Application.StartupPath + @"\fichierLOG");
                 SW.WriteLine("Récurération des informations d'encodage...");
                 SW.Close();
@@ -118,13 +118,13 @@ namespace Optimum_EmuSign
 
             // Saving goes through a copy, so the Bitmap built on the memory stream is released
             // first.
-            Bitmap outpu = new Bitmap(input);
+            Bitmap sortie = new Bitmap(input);
             input.Dispose();
             try{
                 // The file name is always signCust.png in the startup folder, and an earlier one
                 // is overwritten.
-                outpu.Save(System.Windows.Forms.Application.StartupPath + "/signCust.png", myImageCodecInfo, myEncoderParameters);
-                outpu.Dispose();
+                sortie.Save(System.Windows.Forms.Application.StartupPath + "/signCust.png", myImageCodecInfo, myEncoderParameters);
+                sortie.Dispose();
                 StreamWriter SW = File.AppendText(System.Windows.Forms.Application.StartupPath + @"\fichierLOG");
                 SW.WriteLine("Sauvegarde de l'image Sign.png...");
                 SW.Close();

@@ -165,13 +165,13 @@ namespace WebServiceRCU
             };
 
             string methode = "/static/auth/j_spring_security_check";
-            var resulParam = MakeRequest(methode, requestParam, "application/x-www-form-urlencoded");
+            var requete = MakeRequest(methode, requestParam, "application/x-www-form-urlencoded");
 
             // The response must be fetched before the cookie container holds the session cookie.
             // Indexing the first cookie throws when the server sets none, and the run then ends
             // with code -1.
-            resulParam.GetResponse(); 
-            session = resulParam.CookieContainer.GetCookies(new Uri(host + methode))[0];
+            requete.GetResponse(); 
+            session = requete.CookieContainer.GetCookies(new Uri(host + methode))[0];
 
             this.status.Text = "Authentifié : " + session.Value; ;
         }
@@ -187,8 +187,8 @@ namespace WebServiceRCU
             };
 
             string methode = "/web/rcu";
-            var resulParam = MakeRequest(methode, requestParam, "application/json");
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam, "application/json");
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
             // Assumes a gzip-encoded reply.
             Stream stream1 = new GZipStream(webstream, CompressionMode.Decompress);
@@ -209,8 +209,8 @@ namespace WebServiceRCU
             };
 
             string methode = "/web/rcu";
-            var resulParam = MakeRequest(methode, requestParam, "application/json");
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam, "application/json");
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
             Stream stream1 = new GZipStream(webstream, CompressionMode.Decompress);
             StreamReader sr = new StreamReader(stream1, Encoding.UTF8);
@@ -230,8 +230,8 @@ namespace WebServiceRCU
             };
 
             string methode = "/web/rcu";
-            var resulParam = MakeRequest(methode, requestParam, "application/json");
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam, "application/json");
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
             Stream stream1 = new GZipStream(webstream, CompressionMode.Decompress);
             StreamReader sr = new StreamReader(stream1, Encoding.UTF8);
@@ -255,8 +255,8 @@ namespace WebServiceRCU
             requestParam.Add("wsDATA", "true");
 
             string methode = "/web/rcu";
-            var resulParam = MakeRequest(methode, requestParam, "application/json");
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam, "application/json");
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
             Stream stream1 = new GZipStream(webstream, CompressionMode.Decompress);
             StreamReader sr = new StreamReader(stream1, Encoding.UTF8);
@@ -279,8 +279,8 @@ namespace WebServiceRCU
             // returned by GetAllAchat is extended in place.
             List<Dictionary<string,string>> dataDictionary = db.GetAllAchat();
             dataDictionary.AddRange(db.GetAllLettrage());
-            var resulParam = MakeRequest(methode, requestParam,"application/json", dataDictionary);
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam,"application/json", dataDictionary);
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
 
             // A positive error count sets code 100, which stops Load from reporting success.
@@ -303,8 +303,8 @@ namespace WebServiceRCU
             
             var contentType = "application/json";
             string methode = "/web/rcu";
-            var resulParam = MakeRequest(methode, requestParam, contentType, db.GetAllIndiv());
-            HttpWebResponse webresp = (HttpWebResponse)resulParam.GetResponse();
+            var requete = MakeRequest(methode, requestParam, contentType, db.GetAllIndiv());
+            HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
             if (wsERR>0)
             {

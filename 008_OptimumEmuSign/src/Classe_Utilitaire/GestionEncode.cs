@@ -10,13 +10,13 @@ namespace Optimum_EmuSign.Classe_Utilitaire
         /// Returns the first GDI+ encoder whose MIME type is "image/" plus the argument, or null if
         /// there is none.
         /// </summary>
-        public static ImageCodecInfo TouverEncodageImage(string typeEncode)
+        public static ImageCodecInfo TrouverEncodeurImage(string typeEncode)
         {
-            string dispAvailable = "image/" + typeEncode;
-            foreach (ImageCodecInfo dispActual in ImageCodecInfo.GetImageEncoders())
+            string mimeType = "image/" + typeEncode;
+            foreach (ImageCodecInfo encodeur in ImageCodecInfo.GetImageEncoders())
             {
-                if (dispActual.MimeType == dispAvailable)
-                    return dispActual;
+                if (encodeur.MimeType == mimeType)
+                    return encodeur;
             }
             // This relative path depends on the current directory, while the other log writes use
             // the startup folder.

@@ -233,14 +233,14 @@ namespace PortabiliteRGPD.Classes_objets
             };
             accessCommand.Parameters["@idClient"].Value = idClient;
             accessConnection.Open();
-            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+            OleDbDataReader lecteur = accessCommand.ExecuteReader();
 
-            while (nwindReader.Read())
+            while (lecteur.Read())
             {
-                Attachement attachementCourant = new Attachement(nwindReader["nom"].ToString(),
-                    nwindReader["CATEGORIE"].ToString(),
-                    nwindReader["CHEMIN"].ToString(),
-                    Utilitaire.RemoveTemps(nwindReader["DATE"].ToString())
+                Attachement attachementCourant = new Attachement(lecteur["nom"].ToString(),
+                    lecteur["CATEGORIE"].ToString(),
+                    lecteur["CHEMIN"].ToString(),
+                    Utilitaire.RemoveTemps(lecteur["DATE"].ToString())
                 );
                 if (File.Exists(attachementCourant.Path))
                 {
@@ -248,7 +248,7 @@ namespace PortabiliteRGPD.Classes_objets
                 }
             }
 
-            nwindReader.Close();
+            lecteur.Close();
             accessConnection.Close();
             return attachements;
         }

@@ -32,17 +32,17 @@ namespace PortabiliteRGPD.Classes_utilitaire
 
             // Runs even when Open failed. The resulting exception reaches Main's catch with
             // codeErreur already set.
-            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+            OleDbDataReader lecteur = accessCommand.ExecuteReader();
 
-            while (nwindReader.Read())
+            while (lecteur.Read())
             {
-                monMag = new Magasin(nwindReader["RaisonSociale"].ToString(),
-                                       nwindReader["adr1"].ToString(), nwindReader["adr2"].ToString(),
-                                       nwindReader["Téléphone"].ToString(), nwindReader["Fax"].ToString(),
-                                       nwindReader["Adresse_Email"].ToString(), nwindReader["SIRET"].ToString());
+                monMag = new Magasin(lecteur["RaisonSociale"].ToString(),
+                                       lecteur["adr1"].ToString(), lecteur["adr2"].ToString(),
+                                       lecteur["Téléphone"].ToString(), lecteur["Fax"].ToString(),
+                                       lecteur["Adresse_Email"].ToString(), lecteur["SIRET"].ToString());
             }
 
-            nwindReader.Close();
+            lecteur.Close();
             accessConnection.Close();
             return monMag;
         }
@@ -66,25 +66,25 @@ namespace PortabiliteRGPD.Classes_utilitaire
             OleDbCommand accessCommand = new OleDbCommand("SELECT * FROM T_Cli_Port;", accessConnection);
 
 
-            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+            OleDbDataReader lecteur = accessCommand.ExecuteReader();
             
-            while (nwindReader.Read())
+            while (lecteur.Read())
             {
-                monClient = new Client(nwindReader["Civilite"].ToString(),
-                    nwindReader["Nom_Client"].ToString(), nwindReader["Prenom_Client"].ToString(),
-                    nwindReader["Adresse_1"].ToString(), nwindReader["Adresse_2"].ToString(),
-                    nwindReader["Code_Postal"].ToString(), nwindReader["Ville"].ToString(),
-                    RemoveTemps(nwindReader["Date_Naissance"].ToString()),
-                    nwindReader["Nir"].ToString(), nwindReader["Caisse_Ro"].ToString(),
-                    nwindReader["Numero_Mobile"].ToString(), nwindReader["Numero_Domicile"].ToString(),
-                    nwindReader["Numero_Professionnel"].ToString(), nwindReader["Email"].ToString(),
-                    nwindReader["Caisse_RC_1"].ToString(), nwindReader["Adherent_RC_1"].ToString(),
-                    nwindReader["Contrat_RC_1"].ToString(),
-                    nwindReader["Caisse_RC_2"].ToString(), nwindReader["Adherent_RC_2"].ToString(),
-                    nwindReader["Contrat_RC_2"].ToString());
+                monClient = new Client(lecteur["Civilite"].ToString(),
+                    lecteur["Nom_Client"].ToString(), lecteur["Prenom_Client"].ToString(),
+                    lecteur["Adresse_1"].ToString(), lecteur["Adresse_2"].ToString(),
+                    lecteur["Code_Postal"].ToString(), lecteur["Ville"].ToString(),
+                    RemoveTemps(lecteur["Date_Naissance"].ToString()),
+                    lecteur["Nir"].ToString(), lecteur["Caisse_Ro"].ToString(),
+                    lecteur["Numero_Mobile"].ToString(), lecteur["Numero_Domicile"].ToString(),
+                    lecteur["Numero_Professionnel"].ToString(), lecteur["Email"].ToString(),
+                    lecteur["Caisse_RC_1"].ToString(), lecteur["Adherent_RC_1"].ToString(),
+                    lecteur["Contrat_RC_1"].ToString(),
+                    lecteur["Caisse_RC_2"].ToString(), lecteur["Adherent_RC_2"].ToString(),
+                    lecteur["Contrat_RC_2"].ToString());
             }
 
-            nwindReader.Close();
+            lecteur.Close();
             accessConnection.Close();
             return monClient;
         }
@@ -106,28 +106,28 @@ namespace PortabiliteRGPD.Classes_utilitaire
             OleDbCommand accessCommand = new OleDbCommand("SELECT * FROM T_Visites_Port ORDER BY Date_Visite DESC;", accessConnection);
 
 
-            OleDbDataReader nwindReader = accessCommand.ExecuteReader();
+            OleDbDataReader lecteur = accessCommand.ExecuteReader();
 
-            while (nwindReader.Read())
+            while (lecteur.Read())
             {
-                Visite visiteCourante = new Visite(nwindReader["Id_Visite"].ToString(),
-                    RemoveTemps(nwindReader["Date_Visite"].ToString()),
-                    nwindReader["Typ_Visite"].ToString(),
-                    nwindReader["Id_Visite_Dossier"].ToString(), nwindReader["No_Facture"].ToString(),
-                    RemoveTemps(nwindReader["Date_Facture"].ToString()), nwindReader["No_Devis"].ToString(),
-                    nwindReader["Conseiller"].ToString(),
-                    RemoveTemps(nwindReader["Date_Ordonnance"].ToString()),
-                    nwindReader["Prescripteur"].ToString(), nwindReader["Acompte"].ToString(),
-                    nwindReader["Total_TTC"].ToString(), nwindReader["Total_TP_RO"].ToString(),
-                    nwindReader["Total_TP_RC"].ToString(),
-                    RemoveTemps(nwindReader["Date_Livraison"].ToString()),
-                    RemoveTemps(nwindReader["Date_Encaissement"].ToString()), nwindReader["Forfait_RC1"].ToString(),
-                    nwindReader["Forfait_RC2"].ToString());
+                Visite visiteCourante = new Visite(lecteur["Id_Visite"].ToString(),
+                    RemoveTemps(lecteur["Date_Visite"].ToString()),
+                    lecteur["Typ_Visite"].ToString(),
+                    lecteur["Id_Visite_Dossier"].ToString(), lecteur["No_Facture"].ToString(),
+                    RemoveTemps(lecteur["Date_Facture"].ToString()), lecteur["No_Devis"].ToString(),
+                    lecteur["Conseiller"].ToString(),
+                    RemoveTemps(lecteur["Date_Ordonnance"].ToString()),
+                    lecteur["Prescripteur"].ToString(), lecteur["Acompte"].ToString(),
+                    lecteur["Total_TTC"].ToString(), lecteur["Total_TP_RO"].ToString(),
+                    lecteur["Total_TP_RC"].ToString(),
+                    RemoveTemps(lecteur["Date_Livraison"].ToString()),
+                    RemoveTemps(lecteur["Date_Encaissement"].ToString()), lecteur["Forfait_RC1"].ToString(),
+                    lecteur["Forfait_RC2"].ToString());
                 try{visites.Add(visiteCourante);}
                 catch {}
 
             }
-            nwindReader.Close();
+            lecteur.Close();
             accessConnection.Close();
             return visites;
         }
