@@ -291,41 +291,41 @@ namespace TableauDeBordOptimum
 
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Nom")))
                 {
-                    client.Nom = (string)dataReader.GetString(dataReader.GetOrdinal("Nom"));
+                    client.Nom = dataReader.GetString(dataReader.GetOrdinal("Nom"));
                 }
 
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Prénom")))
                 {
-                    client.Prenom = (string)dataReader.GetString(dataReader.GetOrdinal("Prénom"));
+                    client.Prenom = dataReader.GetString(dataReader.GetOrdinal("Prénom"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Adresse1")))
                 {
-                    client.Adresse1 = (string)dataReader.GetString(dataReader.GetOrdinal("Adresse1"));
+                    client.Adresse1 = dataReader.GetString(dataReader.GetOrdinal("Adresse1"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Adresse2")))
                 {
-                    client.Adresse2 = (string)dataReader.GetString(dataReader.GetOrdinal("Adresse2"));
+                    client.Adresse2 = dataReader.GetString(dataReader.GetOrdinal("Adresse2"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Ville")))
                 {
-                    client.Ville = (string)dataReader.GetString(dataReader.GetOrdinal("Ville"));
+                    client.Ville = dataReader.GetString(dataReader.GetOrdinal("Ville"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("CodePostal")))
                 {
-                    client.CodePostal = (string)dataReader.GetString(dataReader.GetOrdinal("CodePostal"));
+                    client.CodePostal = dataReader.GetString(dataReader.GetOrdinal("CodePostal"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("E_Mail")))
                 {
-                    client.Email = (string)dataReader.GetString(dataReader.GetOrdinal("E_Mail")).ToString();
+                    client.Email = dataReader.GetString(dataReader.GetOrdinal("E_Mail"));
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Option")))
                 {
                     // Option is read as an integer and stored as text.
-                    client.Portable = (string)dataReader.GetInt32(dataReader.GetOrdinal("Option")).ToString();
+                    client.Portable = dataReader.GetInt32(dataReader.GetOrdinal("Option")).ToString();
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Date Première Visite")))
                 {
-                    client.DatePremièreVisite = (string)(dataReader.GetDateTime(dataReader.GetOrdinal("Date Première Visite"))).ToString("dd/MM/yyyy");
+                    client.DatePremièreVisite = dataReader.GetDateTime(dataReader.GetOrdinal("Date Première Visite")).ToString("dd/MM/yyyy");
                 }
                 // The last visit is the later of the two dates, or the only one that is not null.
                 // When both dates are equal, the lentille date is taken. When both are null, it is
@@ -334,21 +334,21 @@ namespace TableauDeBordOptimum
                 int numb2 = dataReader.GetOrdinal("Date Dernière Visite Lentille");
                 if (!dataReader.IsDBNull(numb1) && dataReader.IsDBNull(numb2))
                 {
-                    client.DateDernièreVisite = (string)(dataReader.GetDateTime(numb1)).ToString("dd/MM/yyyy");
+                    client.DateDernièreVisite = dataReader.GetDateTime(numb1).ToString("dd/MM/yyyy");
                 }
                 else if (!dataReader.IsDBNull(numb2) && dataReader.IsDBNull(numb1))
                 {
-                    client.DateDernièreVisite = (string)(dataReader.GetDateTime(numb2)).ToString("dd/MM/yyyy");
+                    client.DateDernièreVisite = dataReader.GetDateTime(numb2).ToString("dd/MM/yyyy");
                 }
                 else if (!dataReader.IsDBNull(numb1) && !dataReader.IsDBNull(numb2))
                 {
                     if (DateTime.Compare(dataReader.GetDateTime(numb1), dataReader.GetDateTime(numb2)) == 1)
                     {
-                        client.DateDernièreVisite = (string)(dataReader.GetDateTime(numb1)).ToString("dd/MM/yyyy");
+                        client.DateDernièreVisite = dataReader.GetDateTime(numb1).ToString("dd/MM/yyyy");
                     }
                     else
                     {
-                        client.DateDernièreVisite = (string)(dataReader.GetDateTime(numb2)).ToString("dd/MM/yyyy");
+                        client.DateDernièreVisite = dataReader.GetDateTime(numb2).ToString("dd/MM/yyyy");
                     }
                 }
                 else
@@ -357,7 +357,7 @@ namespace TableauDeBordOptimum
                 }
                 if (!dataReader.IsDBNull(dataReader.GetOrdinal("Date Naissance")))
                 {
-                    client.DateDeNaissance = (string)(dataReader.GetDateTime(dataReader.GetOrdinal("Date Naissance"))).ToString("dd/MM/yyyy");
+                    client.DateDeNaissance = dataReader.GetDateTime(dataReader.GetOrdinal("Date Naissance")).ToString("dd/MM/yyyy");
                 }
 
                 clients.Add(client);
