@@ -66,7 +66,7 @@ internal static class ConfigStringHelper
     }
 
     /// <summary>Position of the line that starts with KEY=, or -1.</summary>
-    private static int FindLine(string key, string oma)
+    internal static int FindLine(string key, string oma)
     {
         if (string.IsNullOrEmpty(oma))
         {

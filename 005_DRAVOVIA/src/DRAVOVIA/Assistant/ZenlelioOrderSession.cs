@@ -1027,7 +1027,7 @@ namespace DRAVOVIA.Assistant
                                     // removal length includes the CRLF (+2), so the tracer line
                                     // must end in CRLF. Otherwise end is -1, Remove throws, and
                                     // the result is an empty string.
-                                    var start = FindKeyLine(tracerText, keyList[keyIndex]);
+                                    var start = ConfigStringHelper.FindLine(keyList[keyIndex], tracerText);
                                     if (start >= 0)
                                     {
                                         var end = tracerText.IndexOf("\r\n", start);
@@ -2600,19 +2600,6 @@ namespace DRAVOVIA.Assistant
             }
         }
         
-        /// <summary>
-        /// Returns the start of the line whose key is exactly the given key, or -1.
-        /// </summary>
-        private static int FindKeyLine(string source, string key)
-        {
-            if (source.StartsWith(key + "="))
-            {
-                return 0;
-            }
-            var index = source.IndexOf("\r\n" + key + "=");
-            return index < 0 ? -1 : index + 2;
-        }
-
         /// <summary>
         /// The optic is parsed first, because parsing sets portalOrderId and BuildOpticRequest then
         /// reads it.
