@@ -134,8 +134,7 @@ sealed partial class ConfigForm : Form
         if (ValidateUpdate())
         {
             // nouvelle valeur
-            string url = this.txtUpdateHttpUrl.Text.Trim();
-            if (!url.ToLower().StartsWith("http://") && !url.ToLower().StartsWith("https://")) { url = "http://" + url; }
+            string url = WithHttpScheme(this.txtUpdateHttpUrl.Text.Trim());
             configuration.AppSettings.Settings["Update_Url"].Value = url + (url.EndsWith("/") ? string.Empty : "/");
             configuration.AppSettings.Settings["Update_User"].Value = this.txtUpdateLoginUser.Text.Trim();
             configuration.AppSettings.Settings["Update_Password"].Value = this.txtUpdateLoginPassword.Text.Trim();
@@ -445,6 +444,11 @@ sealed partial class ConfigForm : Form
         }
         catch (Exception ex) { Log.LogInfo(ex.Message); }
     }
+    // An update address without a scheme is taken as http.
+    static string WithHttpScheme(string url)
+    {
+        return url.ToLower().StartsWith("http://") || url.ToLower().StartsWith("https://") ? url : "http://" + url;
+    }
     // Control format du dossier ICOM
     void TxtIcomAddressTextChanged(object sender, EventArgs e)
     {
@@ -542,8 +546,7 @@ sealed partial class ConfigForm : Form
         // estceunuri ??
         Uri uri = null;
         // check protocole
-        string url = this.txtUpdateHttpUrl.Text;
-        if (!url.ToLower().StartsWith("http://") && !url.ToLower().StartsWith("https://")) { url = "http://" + url; }
+        string url = WithHttpScheme(this.txtUpdateHttpUrl.Text);
         // format pas null
         if (this.txtUpdateHttpUrl.Text.Trim().Length.Equals(0) || !Uri.TryCreate(url, UriKind.Absolute, out uri))
         {

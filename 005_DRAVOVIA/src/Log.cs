@@ -197,9 +197,7 @@ internal sealed class Log {
         // another method traces the same message.
         MethodBase caller = new System.Diagnostics.StackFrame(1).GetMethod();
         if (!LogKeys.ContainsKey(caller.DeclaringType.FullName + "." + caller.Name)) {
-            MethodBase m = new System.Diagnostics.StackFrame(1).GetMethod();
-
-            LogKeys[m.DeclaringType.FullName + "." + m.Name] = Message;
+            LogKeys[caller.DeclaringType.FullName + "." + caller.Name] = Message;
         }
 
         //Is initializeFlg?
