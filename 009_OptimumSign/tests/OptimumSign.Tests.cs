@@ -22,10 +22,7 @@ namespace OptimumSign.Tests
 
         public SignatureServerFixture()
         {
-            var probe = new TcpListener(IPAddress.Loopback, 0);
-            probe.Start();
-            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
-            probe.Stop();
+            int port = FreePort();
             Url = "ws://127.0.0.1:" + port + "/ID_LOGICIEL";
             string exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SignatureServer.exe");
             server = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" " + port + " 2")
@@ -37,6 +34,16 @@ namespace OptimumSign.Tests
                 try { using (new TcpClient("127.0.0.1", port)) break; }
                 catch (SocketException) when (i < 100) { Thread.Sleep(100); }
             }
+        }
+
+        /// <summary>A loopback port that nothing listens on.</summary>
+        public static int FreePort()
+        {
+            var probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+            return port;
         }
 
         public string Log { get { lock (log) return string.Join("\n", log); } }
@@ -112,10 +119,7 @@ namespace OptimumSign.Tests
         [Fact]
         public void SignatureRequest_ServerDown_ReturnsInsteadOfWaitingForever()
         {
-            var probe = new TcpListener(IPAddress.Loopback, 0);
-            probe.Start();
-            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
-            probe.Stop();
+            int port = SignatureServerFixture.FreePort();
             var call = System.Threading.Tasks.Task.Run(() => new Signature(Tablette, "ws://127.0.0.1:" + port + "/ID_LOGICIEL", "un devis"));
             Assert.Equal(0, System.Threading.Tasks.Task.WaitAny(new[] { call }, TimeSpan.FromSeconds(30)));
         }
