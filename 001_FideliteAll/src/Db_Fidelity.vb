@@ -109,10 +109,14 @@ Module Db_Fidelity
         Catch ex As Exception
 
             ' The update is tried once more. A second failure propagates to the caller.
-            Connection.Open()
-            reader = command.ExecuteReader()
-            reader.Close()
             Connection.Close()
+            Try
+                Connection.Open()
+                reader = command.ExecuteReader()
+                reader.Close()
+            Finally
+                Connection.Close()
+            End Try
 
             Update_Derniere_Date_Maj = False
 
@@ -166,11 +170,14 @@ Module Db_Fidelity
             Accueil.ZtLibelle.Text = ex.Message
 
             ' nouvelle tentative
-            reader = command.ExecuteReader()
-            reader.Close()
-
-
             Connection.Close()
+            Try
+                Connection.Open()
+                reader = command.ExecuteReader()
+                reader.Close()
+            Finally
+                Connection.Close()
+            End Try
 
             Update_Derniere_Date_Maj_Error = False
 
