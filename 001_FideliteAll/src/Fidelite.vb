@@ -16,7 +16,7 @@ Module Fidelite
         result = Db_Fidelity.Get_Derniere_Date_Maj(LAstDteMaj)
         result2 = CBool(result)
         ' Si aucun export de généré dans les paramètres ou si la requete a échouée
-        If IsNothing(LAstDteMaj) = True Then
+        If result2 = False OrElse LAstDteMaj = Date.MinValue Then
 
             Return False
 

@@ -217,6 +217,19 @@ Public Class FideliteAllTests
     End Sub
 
     <Fact>
+    Public Sub MissingLastSendDateExportsNothing()
+        MakeDatabases("2024-01-01 00:00:00",
+            Customer(1, "Ancien", "Anne", 2, Nothing, 0, 0) &
+            Optique(1, "2010-06-01 00:00:00", "2010-06-02 00:00:00"))
+        AccessEngine.Database.Run(Path.Combine(Dir, "Fidelity.mdb"), "DELETE FROM T_Parametres;")
+
+        Run(FreePort())
+
+        ' The local copy of the file that would be sent (Marketing.CSV) is not made.
+        Assert.False(File.Exists(Path.Combine(Dir, "Marketing.CSV")))
+    End Sub
+
+    <Fact>
     Public Sub Year2000MeansTheLastTwoYears()
         MakeDatabases("2000-01-01 00:00:00",
             Customer(1, "Recent", "Rose", 2, Nothing, 0, 0) &
