@@ -135,11 +135,12 @@ Module Tools
             request.Method = Net.WebRequestMethods.Ftp.UploadFile
 
             Dim bFile() As Byte = System.IO.File.ReadAllBytes(Nam_File)
-            Dim stream As Stream = request.GetRequestStream()
+            Using stream As Stream = request.GetRequestStream()
 
-            stream.Write(bFile, 0, bFile.Length)
-            stream.Close()
-            stream.Dispose()
+                stream.Write(bFile, 0, bFile.Length)
+                stream.Close()
+                stream.Dispose()
+            End Using
             Return True
 
         Catch ex As Exception
