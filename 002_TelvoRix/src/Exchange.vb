@@ -29,14 +29,12 @@ Public Class Exchange
         Dim xmlDocument As New System.Xml.XmlDocument
         ' External DTDs and entities are not resolved while the file loads.
         xmlDocument.XmlResolver = Nothing
-        ' ChildNodes(1) assumes the XML declaration comes first and the root element second.
-        ' Without a declaration, index 1 is missing or the wrong node, and the failure surfaces
-        ' through the Catch below.
+        ' The root element is taken directly, whatever declaration or comments come before it.
         Try
             ' 1) - Chargement du fichier XML
             xmlDocument.Load(fichier)
             ' 2) -  Recherche des balises racines de l'arbre du fichier XML
-            childNodeDocument = xmlDocument.ChildNodes(1)
+            childNodeDocument = xmlDocument.DocumentElement
             Dim yourNodeName As String
             ' Only direct children of the root are read. Comments and text nodes fall through the
             ' Select.
