@@ -153,7 +153,6 @@ Public Class frmMain
 
         Try
             clientOnline.DownloadFileAsync(New Uri(Echange.urlSetupFileToDownload), Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\" & Echange.localNameSetupFile)
-            createReturnFile(False)
         Catch ex As Exception
             createReturnFile(True, ex.Message)
 
@@ -172,7 +171,9 @@ Public Class frmMain
         pourcentage = (bytesDl / totalOctets) * 100
 
         lblTelechargement.Text = "Téléchargement : " & f_formatOctets(bytesDl) & " / " & f_formatOctets(totalOctets)
-        Progressbar1.Value = Integer.Parse(Math.Truncate(pourcentage).ToString())
+        If totalOctets > 0 Then
+            Progressbar1.Value = Integer.Parse(Math.Truncate(pourcentage).ToString())
+        End If
     End Sub
 
     Private Function f_formatOctets(ByVal nbOctets As Double) As String
@@ -194,6 +195,22 @@ Public Class frmMain
     End Function
 
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+
+        ' échec ou annulation du téléchargement
+        If e.Cancelled OrElse e.Error IsNot Nothing Then
+            Dim msgErr As String = "Le téléchargement a été annulé."
+            If e.Error IsNot Nothing Then
+                msgErr = e.Error.Message
+            End If
+            Progressbar1.Visible = False
+            createReturnFile(True, msgErr)
+            MessageBox.Show(msgErr, "Erreur lors du téléchargement", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+
+            Me.Dispose()
+            Exit Sub
+        End If
+
+        createReturnFile(False)
 
         ' on ajuste les objets en ligne
         lblTelechargement.Text = "Téléchargement Terminé"

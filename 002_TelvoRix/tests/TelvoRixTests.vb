@@ -85,7 +85,7 @@ Public Class TelvoRixTests
                     p.Kill()
                     Return False
                 End If
-                Xdotool("search --name ""^Erreur$"" windowfocus --sync key Return")
+                Xdotool("search --name ""^Erreur"" windowfocus --sync key Return")
                 If Not envoye AndAlso (attente Is Nothing OrElse attente()) AndAlso DateTime.Now - debut > TimeSpan.FromSeconds(2) Then
                     Xdotool("search --name ""^Optimum Classic$"" windowfocus --sync key " & touche)
                     envoye = True
@@ -118,6 +118,17 @@ Public Class TelvoRixTests
     End Sub
 
     <Fact>
+    Public Sub Download_Failing_ReportsErrorAndStartsNoInstaller()
+        ' a setup file left by an earlier update must not be started
+        File.Copy(Path.Combine(wwwDir, "setup.exe"), Path.Combine(homeDir, "setup.exe"))
+        Assert.True(Lancer("""" & Interface_("absent.exe", True, True) & """"))
+        Dim r = Retour(Path.Combine(appDir, "retour.xml"))
+        Assert.Equal("1", r(0))
+        Assert.Contains("404", r(1))
+        Assert.False(File.Exists(Path.Combine(homeDir, "installer_started.txt")))
+    End Sub
+
+    <Fact>
     Public Sub Install_EmptyDownload_ReportsError()
         Assert.True(Lancer("""" & Interface_("vide.exe", True, True) & """"))
         Dim r = Retour(Path.Combine(appDir, "retour.xml"))
@@ -140,6 +151,15 @@ Public Class TelvoRixTests
         Assert.True(Lancer("""" & Interface_("setup.exe", True, False) & """", "Escape"))
         Assert.Equal({"0", "RAS"}, Retour(Path.Combine(appDir, "retour.xml")))
         Assert.False(File.Exists(Path.Combine(homeDir, "setup.exe")))
+    End Sub
+
+    <Fact>
+    Public Sub Start_InterfaceWithoutDeclaration_IsRead()
+        Dim f As String = Interface_("setup.exe", True, False)
+        Dim texte As String = File.ReadAllText(f)
+        File.WriteAllText(f, texte.Substring(texte.IndexOf("<maj>")))
+        Assert.True(Lancer("""" & f & """", "Escape"))
+        Assert.Equal({"0", "RAS"}, Retour(Path.Combine(appDir, "retour.xml")))
     End Sub
 
     <Theory>
