@@ -355,7 +355,7 @@ Public Class Hoyailink2API
 
     <DllImport("hoyabus.dll", EntryPoint:="getRegisteredApplicationCommand", _
                CharSet:=CharSet.Unicode)> Public Shared Function getRegisteredApplicationCommand(ByVal ApplicationIdent As UInteger, _
-                                                                                                 ByVal CommandLine As String, _
+                                                                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef CommandLine As String, _
                                                                                                  ByVal Size As UInteger) As <MarshalAs(UnmanagedType.I1)> Boolean
     End Function
 
@@ -447,7 +447,7 @@ Public Class Hoyailink2API
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=11)> Public customer_number As String	'char customer_number[CUSTOMERNUMBER_LEN]
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=41)> Public order_number As String	'char order_number[ORDERNUMBER_LEN]
         Public order_date As OBNOVIK_DATETIME	'OtsDateTime order_date
-        Public order_type As Byte	'unsigned short order_type
+        Public order_type As UInt16	'unsigned short order_type
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=41)> Public station As String	'char station[STATION_LEN]
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=41)> Public logistic_station As String 'char logistic_station[STATION_LEN]
         Public delivery_date As OBNOVIK_DATETIME	'OtsDateTime delivery_date
@@ -500,7 +500,7 @@ Public Class Hoyailink2API
     End Sub
 
     <DllImport("hoyabus.dll", EntryPoint:="getSSO2", _
-             CharSet:=CharSet.Unicode)> Public Shared Function getSSO2(ByVal sso2 As String, ByVal size As UInteger) As UInteger
+             CharSet:=CharSet.Unicode)> Public Shared Function getSSO2(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef sso2 As String, ByVal size As UInteger) As UInteger
     End Function
 
     <DllImport("hoyabus.dll", EntryPoint:="setSSO2", _
@@ -522,10 +522,10 @@ Public Class Hoyailink2API
         Dim aArrayMem = Marshal.AllocHGlobal(aStructSize * array.Length)
 
         Try
-            Dim aCurrent = New IntPtr(aArrayMem.ToInt32())
+            Dim aCurrent = New IntPtr(aArrayMem.ToInt64())
             For i As Integer = 0 To array.Length - 1
                 Marshal.StructureToPtr(array(i), aCurrent, True)
-                aCurrent = New IntPtr(aCurrent.ToInt32() + aStructSize)
+                aCurrent = New IntPtr(aCurrent.ToInt64() + aStructSize)
             Next
         Catch
             ' On any failure while copying, the block is released before the exception is
