@@ -103,14 +103,14 @@ Public Class Parametre
                     p.Valeur = nc.InnerText
                     p.Nom = nc.Name
                     ' Examples: "logonURI" gives "logo" and maps to logon; "LORRONIX_Exchange"
-                    ' gives "lorronix" after ToLower; "feuilleStyleCSS" gives "feui" and falls
+                    ' gives "lorr" after ToLower and maps to lorronix; "feuilleStyleCSS" gives "feui" and falls
                     ' into divers. Names shorter than four characters are taken whole.
                     sValeur = Left(nc.Name, 4).ToLower
                     Select Case sValeur
-                        Case "obnovik" : p.Concerne = eConcerne.obnovik
+                        Case "obno" : p.Concerne = eConcerne.obnovik
                         Case "logo" : p.Concerne = eConcerne.logon
                         Case "acep" : p.Concerne = eConcerne.acep
-                        Case "lorronix" : p.Concerne = eConcerne.lorronix
+                        Case "lorr" : p.Concerne = eConcerne.lorronix
                         Case Else : p.Concerne = eConcerne.divers
                     End Select
                     rValeur.Add(p)
