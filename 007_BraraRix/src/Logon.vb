@@ -232,21 +232,21 @@ Public Class Logon
             B2B.f_getObject(S.b2bOpticFile)
         End If
         W = XmlTextWriter.Create(xmlFichier, xs_s)
-
-        W.WriteStartElement("optimumResponse")
-        Call f_ajouteTransaction(W, O, S)
-        ' Lens and frame sections are written only when a b2bOptic path was set, which happens
-        ' only after the assistant succeeded.
-        If rep.errorCode.Length = 0 AndAlso S.b2bOpticFile.Length > 0 Then
-            W.WriteStartElement("verres")
-            Call f_ajouteVerres(W, O, S, B2B)
+        Using W
+            W.WriteStartElement("optimumResponse")
+            Call f_ajouteTransaction(W, O, S)
+            ' Lens and frame sections are written only when a b2bOptic path was set, which happens
+            ' only after the assistant succeeded.
+            If rep.errorCode.Length = 0 AndAlso S.b2bOpticFile.Length > 0 Then
+                W.WriteStartElement("verres")
+                Call f_ajouteVerres(W, O, S, B2B)
+                W.WriteEndElement()
+                Call f_ajouteMonture(W, O, S, B2B)
+            End If
             W.WriteEndElement()
-            Call f_ajouteMonture(W, O, S, B2B)
-        End If
-        W.WriteEndElement()
-        W.Flush()
-        W.Close()
-
+            W.Flush()
+            W.Close()
+        End Using
 
         Return xmlFichier
 
@@ -433,9 +433,9 @@ Public Class Logon
     Friend Function f_createXmlFirstFile(ByVal Optimum As iOptimum) As String
         Dim valeurAttribut As String = ""
         Dim dtNow As DateTime = Now
-        ' The format is yyyy-MM-ddTHH:mm:ss.000 with a fixed +02:00 offset, whatever the machine's
-        ' time zone. Year formatted with "00" still gives all four digits.
-        Dim logdate As String = Format(Year(dtNow), "00") & "-" & Format(Month(dtNow), "00") & "-" & Format(Day(Now), "00") & "T" & Format(Hour(dtNow), "00") & ":" & Format(Minute(dtNow), "00") & ":" & Format(Second(dtNow), "00") & ".000+02:00"
+        ' The format is yyyy-MM-ddTHH:mm:ss.000 followed by the machine's current offset from UTC.
+        ' Year formatted with "00" still gives all four digits.
+        Dim logdate As String = Format(Year(dtNow), "00") & "-" & Format(Month(dtNow), "00") & "-" & Format(Day(dtNow), "00") & "T" & Format(Hour(dtNow), "00") & ":" & Format(Minute(dtNow), "00") & ":" & Format(Second(dtNow), "00") & ".000" & dtNow.ToString("zzz", System.Globalization.CultureInfo.InvariantCulture)
         Dim chemin As String = ""
         Dim xmlFichier As String = ""
         Dim W As XmlWriter
@@ -521,9 +521,8 @@ Public Class Logon
                 W.WriteElementString("commercialCode", V.Detail.codeCommande)
                 W.WriteStartElement("rxData")
                 W.WriteElementString("sphere", V.Prescription.Sphere)
-                ' The cylinder is sent only when both power and axis are non-zero, so a cylinder
-                ' with axis 0 is left out.
-                If V.Prescription.Cylindre <> 0 AndAlso V.Prescription.Axe <> 0 Then
+                ' The cylinder is sent whenever its power is non-zero, axis 0 included.
+                If V.Prescription.Cylindre <> 0 Then
                     W.WriteStartElement("cylinder")
                     W.WriteElementString("power", V.Prescription.Cylindre)
                     W.WriteElementString("axis", V.Prescription.Axe)
@@ -826,14 +825,16 @@ Public Class Logon
 
         nomFrFichier = cheminFr & "\" & Parametre.f_getParam(Parametre.eParam.logonFileResponse)
 
-        ' The response file is written only when a reply arrived. The path is returned either way,
-        ' so it can name a file left from an earlier call.
+        ' The response file is written only when a reply arrived. Otherwise a file left from an
+        ' earlier call is removed, so the returned path names no reply.
         If Not IsNothing(Reponse) Then
             ' StreamWriter with only a path writes UTF-8 without a byte order mark.
             Using SWriter As New StreamWriter(nomFrFichier)
                 SWriter.[Write](Reponse)
                 SWriter.Flush()
             End Using
+        ElseIf File.Exists(nomFrFichier) Then
+            File.Delete(nomFrFichier)
         End If
         Return nomFrFichier
     End Function
@@ -876,12 +877,15 @@ Public Class Logon
             readerSettings.ValidationType = ValidationType.Schema
 
             XmlValid = System.Xml.XmlReader.Create(docXml, readerSettings)
-            ' Reading to the end runs the schema checks. With no handler attached, the first
-            ' validation error throws and is shown in the catch.
-            While XmlValid.Read()
-            End While
+            Using XmlValid
+                ' Reading to the end runs the schema checks. With no handler attached, the first
+                ' validation error throws and is shown in the catch.
+                While XmlValid.Read()
+                End While
+            End Using
 
         Catch ex As Exception
+            errorEncountered = False
             MsgBox(ex.Message())
         End Try
 
