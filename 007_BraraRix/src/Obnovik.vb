@@ -52,6 +52,7 @@ Public Class Obnovik
 
             Case iInterface.eTypeCommande.CREATE
                 CreateOrderResult = f_newCommand(O)
+                service.Close()
 
             ' A failed lookup is only shown. A new order is built and launched either way.
             Case iInterface.eTypeCommande.LOAD
@@ -62,6 +63,7 @@ Public Class Obnovik
                 End Try
 
                 CreateOrderResult = f_newCommand(O)
+                service.Close()
             Case iInterface.eTypeCommande.STATUS
                 CreateOrderResult = f_getStatus(O.Commande.numCommande)
                 CreateOrderResult = f_createReturnFile(O, CreateOrderResult)
@@ -217,9 +219,8 @@ Public Class Obnovik
             Tmp_obnovikSupplement = New ObnovikXMLColorCodes
 
         Catch ex As Exception
-            ' This catch does not rethrow. The request file is still written from whatever codes
-            ' were filled in before the failure.
-            Debugger.Break()
+            ' This catch rethrows, so no request file is written from partial codes.
+            Throw
         End Try
 
         ' The constructor takes the left lens codes first and the right second. Swapping them
@@ -320,13 +321,15 @@ Public Class Obnovik
         Loop
 
         If sessionId = "" Then
+            Hoyailink2API.closeSessionList(SLH)
+            Hoyailink2API.finalizeApplication()
             Return ""
         End If
 
         Hoyailink2API.deleteSession(sessionId)
 
         ' Close session list handle and end connection to Hoyailink 2
-        Hoyailink2API.closeSession(SLH)
+        Hoyailink2API.closeSessionList(SLH)
         Hoyailink2API.finalizeApplication()
         Return ""
     End Function
@@ -393,9 +396,9 @@ Public Class Obnovik
             System.Console.WriteLine("fiOk --> " & FIOK.Name)
 
             If FIerreur.Name.ToLower() <> "session.meta" Then
-                ' Only a strictly later access time replaces the candidate, so on a tie the file
-                ' listed first is kept.
-                If FIOK.LastAccessTime < FIerreur.LastAccessTime Then
+                ' A "session.meta" candidate is always replaced. Otherwise only a strictly later
+                ' access time replaces the candidate, so on a tie the file listed first is kept.
+                If FIOK.Name.ToLower() = "session.meta" OrElse FIOK.LastAccessTime < FIerreur.LastAccessTime Then
                     FIOK = FIerreur
                 End If
             End If
@@ -452,9 +455,11 @@ Public Class Obnovik
         readFichier = New StreamReader(sessionFile)
 
         'lecture du fichier en format WS
-        myLens = Ser.Deserialize(readFichier)
-
-        readFichier.Close()
+        Try
+            myLens = Ser.Deserialize(readFichier)
+        Finally
+            readFichier.Close()
+        End Try
 
         'init
         monReponse = New optimumResponse
@@ -823,7 +828,7 @@ Public Class Obnovik
         End If
 
         monReponse.monture = RespOpt
-        ' The service opened in f_start is closed only here.
+        ' On the STATUS path, the service opened in f_start is closed here.
         service.Close()
 
         '#############################################
