@@ -1,7 +1,7 @@
 Imports System.Xml.Serialization
 
 ''' <summary>
-''' Root of the order document: serializes as &lt;Optimum&gt; with no namespace. Commande, client
+''' Root of the order document: serializes as &lt;optimum&gt; with no namespace. Commande, client
 ''' and interface are its child elements.
 ''' </summary>
 <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.17929"),  _
@@ -9,7 +9,7 @@ Imports System.Xml.Serialization
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
  System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True),  _
- System.Xml.Serialization.XmlRootAttribute([Namespace]:="", IsNullable:=false)>  _
+ System.Xml.Serialization.XmlRootAttribute("optimum", [Namespace]:="", IsNullable:=false)>  _
 Public Class Optimum
     
     ''' <summary>
