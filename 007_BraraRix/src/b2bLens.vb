@@ -70,29 +70,29 @@ Public Class b2bLens
                                 For Each Rx In child.ChildNodes
                                     Select Case Rx.Name
                                         Case "sphere"
-                                            ' CDec parses with the current culture, so the decimal
-                                            ' separator in the file must match it. Non-numeric or
-                                            ' empty text throws and aborts the whole parse.
-                                            newLens.sphere = CDec(Rx.InnerText)
+                                            ' Values are parsed with the invariant culture, so the
+                                            ' decimal separator in the file must be a dot. Non-numeric
+                                            ' or empty text throws and aborts the whole parse.
+                                            newLens.sphere = f_toDecimal(Rx.InnerText)
                                         Case "cylinder"
                                             Dim cc As Xml.XmlNode
                                             For Each cc In Rx.ChildNodes
                                                 Select Case cc.Name
                                                     Case "power"
-                                                        newLens.cylinderPower = CDec(cc.InnerText)
+                                                        newLens.cylinderPower = f_toDecimal(cc.InnerText)
                                                     Case "axis"
-                                                        newLens.cylinderAxis = CDec(cc.InnerText)
+                                                        newLens.cylinderAxis = f_toDecimal(cc.InnerText)
                                                 End Select
                                             Next
                                         Case "addition"
-                                            newLens.addition = CDec(Rx.InnerText)
+                                            newLens.addition = f_toDecimal(Rx.InnerText)
                                         Case "prism"
                                             For Each c As System.Xml.XmlNode In Rx.ChildNodes
                                                 Select Case c.Name
                                                     Case "power"
-                                                        newLens.prismPower = CDec(c.InnerText)
+                                                        newLens.prismPower = f_toDecimal(c.InnerText)
                                                     Case "base"
-                                                        newLens.prismBase = CDec(c.InnerText)
+                                                        newLens.prismBase = f_toDecimal(c.InnerText)
                                                 End Select
                                             Next
                                     End Select
@@ -120,7 +120,7 @@ Public Class b2bLens
                                                     newLens.monocularCentrationDistanceReference = eReference.AUCUN
                                             End Select
                                         Case "height"
-                                            newLens.height = CDec(cChild.InnerText)
+                                            newLens.height = f_toDecimal(cChild.InnerText)
                                             ' Attributes on height are optional. If "reference" is
                                             ' absent, heightReference keeps its default AUCUN.
                                             For Each subAttributes As Xml.XmlAttribute In cChild.Attributes
@@ -139,7 +139,7 @@ Public Class b2bLens
                                                 End Select
                                             Next
                                         Case "backVertexDistance"
-                                            newLens.backVertexDistance = CDec(cChild.InnerText)
+                                            newLens.backVertexDistance = f_toDecimal(cChild.InnerText)
                                     End Select
                                 Next
                             Case "geometry"
@@ -159,7 +159,7 @@ Public Class b2bLens
                                         Next
                                     End If
                                     If cChild.Name = "thickness" Then
-                                        newLens.thickness = CDec(cChild.InnerText)
+                                        newLens.thickness = f_toDecimal(cChild.InnerText)
                                         For Each att As Xml.XmlAttribute In cChild.Attributes
                                             If att.Name = "reference" Then
                                                 ' An unknown or missing reference leaves
@@ -183,7 +183,7 @@ Public Class b2bLens
                                     End If
                                 Next
                             Case "frameFit"
-                                newLens.frameFit = CDec(child.InnerText)
+                                newLens.frameFit = f_toDecimal(child.InnerText)
                         End Select
                     Next
                     ' A lens with no recognised children is still added, with every field at its
@@ -192,6 +192,10 @@ Public Class b2bLens
             End Select
         Next
         Return aLens
+    End Function
+
+    Private Shared Function f_toDecimal(ByVal text As String) As Decimal
+        Return Decimal.Parse(text, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture)
     End Function
 
 End Class
