@@ -36,7 +36,7 @@ Public Class b2bOptic
                                     Dim node As System.Xml.XmlNode = subchild.ChildNodes(2)
                                     ' referenceNo is taken only when the item's third child
                                     ' carries that name.
-                                    If node.Name = "referenceNo" Then
+                                    If node IsNot Nothing AndAlso node.Name = "referenceNo" Then
                                         referenceNo = node.InnerText
                                     End If
                                     For Each gc As System.Xml.XmlNode In subchild.ChildNodes
@@ -50,7 +50,7 @@ Public Class b2bOptic
                                         End If
                                     Next
                                 Case Else
-                                    Stop
+                                    ' Other nodes, such as comments, are skipped.
                             End Select
 
                         Next
