@@ -13,14 +13,14 @@ Public Class b2bPatient
                 For Each gc As System.Xml.XmlNode In child.ChildNodes
                     Select Case gc.Name
                         Case "interpupillaryDistanceRight"
-                            interpupillaryDistanceRight = CDec(gc.InnerText)
+                            interpupillaryDistanceRight = Decimal.Parse(gc.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         Case "interpupillaryDistanceLeft"
-                            interpupillaryDistanceLeft = CDec(gc.InnerText)
+                            interpupillaryDistanceLeft = Decimal.Parse(gc.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         Case "nearObjectDistance"
                             ' CInt rounds half to even: "400.5" gives 400 and "401.5" gives 402.
-                            nearObjectDistance = CInt(gc.InnerText)
+                            nearObjectDistance = CInt(Double.Parse(gc.InnerText, System.Globalization.CultureInfo.InvariantCulture))
                         Case "middleObjectDistance"
-                            middleObjectDistance = CInt(gc.InnerText)
+                            middleObjectDistance = CInt(Double.Parse(gc.InnerText, System.Globalization.CultureInfo.InvariantCulture))
                     End Select
                 Next
             End If
