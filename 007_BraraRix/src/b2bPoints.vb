@@ -14,10 +14,10 @@ Public Class b2bPoints
                     newPoints = New b2bPoints
                     For Each ggc As System.Xml.XmlNode In gc.ChildNodes
                         If ggc.Name = "angle" Then
-                            newPoints.angle = CDec(ggc.InnerText)
+                            newPoints.angle = Convert.ToDecimal(ggc.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If ggc.Name = "radius" Then
-                            newPoints.rayon = CDec(ggc.InnerText)
+                            newPoints.rayon = Convert.ToDecimal(ggc.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                     Next
                     aPoints.Add(newPoints)

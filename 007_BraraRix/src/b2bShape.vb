@@ -37,20 +37,20 @@ Public Class b2bShape
                             material = child.InnerText
                         End If
                         If child.Name = "boxWidth" Then
-                            boxWidth = CDec(child.InnerText)
+                            boxWidth = Convert.ToDecimal(child.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If child.Name = "boxHeight" Then
-                            boxHeight = CDec(child.InnerText)
+                            boxHeight = Convert.ToDecimal(child.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If child.Name = "distanceBetweenLenses" Then
                             ' distanceBetweenLenses is stored in Nez.
-                            Nez = CDec((child.InnerText))
+                            Nez = Convert.ToDecimal((child.InnerText), System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If child.Name = "pantoscopicAngle" Then
-                            anglePantoscopique = CDec(child.InnerText)
+                            anglePantoscopique = Convert.ToDecimal(child.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If child.Name = "frameBowAngle" Then
-                            angleCourbure = CDec(child.InnerText)
+                            angleCourbure = Convert.ToDecimal(child.InnerText, System.Globalization.CultureInfo.InvariantCulture)
                         End If
                         If child.Name = "shape" Then
                             For Each gc As System.Xml.XmlNode In child.ChildNodes
