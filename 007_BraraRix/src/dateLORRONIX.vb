@@ -19,7 +19,7 @@ Public Class dateLORRONIX
         Me.Min = uneDate.Minute
         Me.Sec = uneDate.Second
     End Sub
-    Public Overloads Function ToString() As String
+    Public Overrides Function ToString() As String
         ToString = Format(Annee, "0000") & "-" & Format(Mois, "00") & "-" & Format(Jour, "00") & " " & Format(Heure, "00") & ":" & Format(Min, "00") & ":" & Format(Sec, "00")
     End Function
 End Class
