@@ -63,8 +63,12 @@ Public Class frmEditeur
         sw.Flush()
         sw.Close()
         sw.Dispose()
+        Me.Tag = RTB.Text
 
-        RTB.SaveFile("c:\test.txt", RichTextBoxStreamType.PlainText)
+        Try
+            RTB.SaveFile("c:\test.txt", RichTextBoxStreamType.PlainText)
+        Catch ex As UnauthorizedAccessException
+        End Try
 
     End Sub
 
