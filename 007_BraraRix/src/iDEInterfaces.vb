@@ -256,7 +256,7 @@ Public Class iVerrePrescription
 
                 Case "sphere"
                     If oEnfant.InnerText.ToString = "" Then
-                        Sphere = False
+                        Sphere = ""
                     Else
                         Sphere = oEnfant.InnerText
                     End If
@@ -284,7 +284,7 @@ Public Class iVerrePrescription
 
                 Case "prisme1"
                     If oEnfant.InnerText.ToString = "" Then
-                        Prisme1 = False
+                        Prisme1 = "0"
                     Else
                         Prisme1 = oEnfant.InnerText
                     End If
@@ -305,7 +305,7 @@ Public Class iVerrePrescription
 
                 Case "base2"
                     If oEnfant.InnerText.ToString = "" Then
-                        Base2 = False
+                        Base2 = ""
                     Else
                         Base2 = oEnfant.InnerText
                     End If

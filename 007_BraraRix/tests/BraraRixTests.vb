@@ -254,6 +254,57 @@ Public Class BraraRixTests
         Assert.Equal("LOGON", t.Element("nomWS").Value)
     End Sub
 
+    ''' <summary>Runs BraraRix.exe like Run, pressing Return in its windows each second to close the message boxes it shows.</summary>
+    Private Sub RunPressingReturn(args As String, Optional seconds As Integer = 60)
+        Dim psi As New ProcessStartInfo("mono", "BraraRix.exe " & args) With {.WorkingDirectory = Dir, .UseShellExecute = False}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using p As Process = Process.Start(psi)
+            For i As Integer = 1 To seconds
+                If p.WaitForExit(1000) Then Exit Sub
+                ' each window is focused first: the keys go to the window under the pointer, which earlier tests moved
+                Process.Start(New ProcessStartInfo("sh", "-c ""for w in $(xdotool search --onlyvisible --name ''); do xdotool windowfocus $w key Return; done 2>/dev/null""") With {.UseShellExecute = False}).WaitForExit()
+            Next
+            p.Kill() : p.WaitForExit()
+            Throw New TimeoutException(args)
+        End Using
+    End Sub
+
+    ''' <summary>The service cannot be reached: a reply file left by an earlier call is not taken as this call's reply.</summary>
+    <Fact>
+    Public Sub LogonStatus_WithTheServiceDown_ReportsAnErrorNotAnEarlierReply()
+        WriteParams()
+        File.WriteAllText(Path.Combine(Dir, "LOGON", "logonResponse.xml"),
+            "<b2bOpticInfo><items><item><confirmedOrderId>555</confirmedOrderId><orderStatus>ORDERED</orderStatus></item></items></b2bOpticInfo>")
+        RunPressingReturn("-f:" & LogonExchange("STATUS", "T-5"))
+        Dim t As XElement = Response().Element("transaction")
+        Assert.NotEqual("555", t.Element("idTransaction").Value)
+        Assert.NotEqual("ORDERED", t.Element("status").Value)
+        Assert.Equal("INTERNALERROR", t.Element("onError").Element("errorCode").Value)
+    End Sub
+
+    ''' <summary>
+    ''' The Logon request carries the prescription as given (a cylinder at axis 0, an empty sphere and prism) and its
+    ''' creation time with the machine's offset from UTC.
+    ''' </summary>
+    <Fact>
+    Public Sub LogonIncomplete_RequestHoldsThePrescriptionAsGiven_AndTheLocalTimeOffset()
+        WriteParams()
+        Dim f As String = LogonExchange("INCOMPLETE", "")
+        Dim x As XElement = XElement.Load(f)
+        x.Descendants("verre").First().Add(New XElement("prescription", New XElement("sphere", ""),
+            New XElement("cylindre", "-1.25"), New XElement("axe", "0"), New XElement("prisme1", "")))
+        x.Save(f)
+        RunPressingReturn("-f:" & f)
+        Dim request As XElement = XElement.Load(Path.Combine(Dir, "LOGON", "logonRequest.xml"))
+        Assert.Equal({"RIGHT", "LEFT"}, request.Descendants("lens").Select(Function(l) l.Attribute("side").Value))
+        Dim rx As XElement = request.Descendants("rxData").First()
+        Assert.Equal("", rx.Element("sphere").Value)
+        Assert.Equal("-1.25", rx.Element("cylinder").Element("power").Value)
+        Assert.Equal("0", rx.Element("cylinder").Element("axis").Value)
+        Assert.Null(rx.Element("prism"))
+        Assert.EndsWith(DateTimeOffset.Now.ToString("zzz"), request.Descendants("dateTime").First().Value)
+    End Sub
+
     ''' <summary>
     ''' The request is written, posted and the reply saved; the Logon assistant (005) then stops at its hidden
     ''' settings, so the test ends the run once the reply is saved.
