@@ -154,6 +154,7 @@ Public Class iOptimum
                         End If
                     End While
                 End If
+                rd.Close()
             Next
         Catch ex As Exception
             ' Any error stops the remaining lenses but not the connection cleanup below.
