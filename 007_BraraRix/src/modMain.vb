@@ -44,7 +44,7 @@ Module modMain
             htmlText &= "</div>"
             htmlText &= "</body>"
             htmlText &= "</HTML>"
-            str.Write(SourceHTML)
+            str.Write(htmlText)
             str.Close()
         Catch ex As Exception
             Return ""
@@ -107,6 +107,7 @@ Module modMain
         form.Controls.Add(browser)
         ' This blocks until the window is closed.
         form.ShowDialog()
+        form.Dispose()
         Return fileName
     End Function
     ''' <summary>
