@@ -38,9 +38,10 @@ Public Class optimumResponse
 
     Dim oResponseSerial As XmlSerializer = New XmlSerializer(GetType(optimumResponse))
     Dim fichier As String = BraraRix.Parametre.f_getParam(Parametre.eParam.LORRONIX_Response)
-    Dim oStream As StreamWriter = New StreamWriter(fichier)
-    oResponseSerial.Serialize(oStream, Me)
-    oStream.Close()
+    Using oStream As StreamWriter = New StreamWriter(fichier)
+      oResponseSerial.Serialize(oStream, Me)
+      oStream.Close()
+    End Using
     Return fichier
 
   End Function
