@@ -24,26 +24,31 @@ Public Class Form1
 
         Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 0.0F, 0.0F, 0.0F, 0.0F)
         Dim writer1 As iTextSharp.text.pdf.PdfWriter
-        writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream("simple.pdf", FileMode.Create))
+        Dim fs As New FileStream("simple.pdf", FileMode.Create)
+        writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
+        Try
 
-        Dim image As iTextSharp.text.Image
-        Dim path As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
-        Dim imagePath As String
-        imagePath = System.IO.Path.Combine(Application.StartupPath, "Ordo_TALNEVEX.jpg")
+            Dim image As iTextSharp.text.Image
+            Dim path As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+            Dim imagePath As String
+            imagePath = System.IO.Path.Combine(Application.StartupPath, "Ordo_TALNEVEX.jpg")
 
-        Dim percentage1 As Single
-        doc.Open()
+            Dim percentage1 As Single
+            doc.Open()
 
-        image = iTextSharp.text.Image.GetInstance(imagePath)
+            image = iTextSharp.text.Image.GetInstance(imagePath)
 
-        ' 595 - 20 - 20 = 555 points of width, so an image 1110 px wide is scaled to 50 percent.
-        ' The image is drawn 30 points from the left edge.
-        percentage1 = ((page.Width - xMarg - yMarg) / image.Width) * 100
-        image.ScalePercent(percentage1)
-        image.SetAbsolutePosition(30, 0)
+            ' 595 - 20 - 20 = 555 points of width, so an image 1110 px wide is scaled to 50 percent.
+            ' The image is drawn 30 points from the left edge.
+            percentage1 = ((page.Width - xMarg - yMarg) / image.Width) * 100
+            image.ScalePercent(percentage1)
+            image.SetAbsolutePosition(30, 0)
 
-        doc.Add(image)
-        doc.Close()
+            doc.Add(image)
+            doc.Close()
+        Finally
+            fs.Close()
+        End Try
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -112,9 +117,6 @@ Public Class Form1
 
                 Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 0.0F, 0.0F, 0.0F, 0.0F)
                 Dim writer1 As iTextSharp.text.pdf.PdfWriter
-                ' The output name comes from the XML and is placed in the startup folder.
-                ' FileMode.Create replaces an existing file of that name.
-                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
                 Dim image As iTextSharp.text.Image
                 Dim path1 As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
                 Dim imagePath As String
@@ -123,6 +125,9 @@ Public Class Form1
                 Dim percentage1 As Single
 
                 image = iTextSharp.text.Image.GetInstance(imagePath)
+                ' The output name comes from the XML and is placed in the startup folder.
+                ' FileMode.Create replaces an existing file of that name.
+                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
 
                 ' Width left after both 20-point margins, as a percentage of the image width. For
                 ' example, 640 - 20 - 20 = 600 points, so an image 1200 px wide is scaled to 50
@@ -183,7 +188,6 @@ Public Class Form1
 
                 Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 0.0F, 0.0F, 0.0F, 0.0F)
                 Dim writer1 As iTextSharp.text.pdf.PdfWriter
-                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
                 Dim image As iTextSharp.text.Image
                 Dim path1 As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
                 Dim imagePath As String
@@ -192,6 +196,7 @@ Public Class Form1
                 Dim percentage1 As Single
 
                 image = iTextSharp.text.Image.GetInstance(imagePath)
+                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
 
                 percentage1 = ((page.Width - xMarg - yMarg) / image.Width) * 100
 
@@ -246,7 +251,6 @@ Public Class Form1
 
                 Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 0.0F, 0.0F, 0.0F, 0.0F)
                 Dim writer1 As iTextSharp.text.pdf.PdfWriter
-                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
                 Dim image As iTextSharp.text.Image
                 Dim path1 As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
                 Dim imagePath As String
@@ -255,6 +259,7 @@ Public Class Form1
                 Dim percentage1 As Single
 
                 image = iTextSharp.text.Image.GetInstance(imagePath)
+                writer1 = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(Application.StartupPath + "\" + pdf, FileMode.Create))
 
                 percentage1 = ((page.Width - xMarg - yMarg) / image.Width) * 100
 
