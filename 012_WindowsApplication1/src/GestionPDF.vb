@@ -31,6 +31,7 @@ Module GestionPDF
             strategy = parser.ProcessContent(CurrentPage, New SimpleTextExtractionStrategy())
             TexteRetour = TexteRetour + strategy.GetResultantText()
         Next
+        Fichier.Close()
         Return (TexteRetour)
     End Function
 
@@ -48,50 +49,59 @@ Module GestionPDF
         Dim pageorientation As Integer
         Dim pagecount As Integer
         Dim Fichier2 As New PdfReader(CheminPDF2)
-        Dim Fichier1 As New PdfReader(CheminPDF1)
-        Using ms As New MemoryStream()
-            Dim oPdfWriterNouveauFichier As PdfWriter = PdfWriter.GetInstance(oDocument, ms)
-            oDocument.Open()
-            oDocument.AddDocListener(oPdfWriterNouveauFichier)
-            numberofpages = Fichier1.NumberOfPages()
-            For pagecount = 1 To numberofpages
-                ' The size must be set before NewPage to apply to the page it starts, so each
-                ' output page keeps its source page size.
-                oDocument.SetPageSize(Fichier1.GetPageSize(pagecount))
-                oDocument.NewPage()
-                Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
-                Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier1, pagecount)
-                pageorientation = Fichier1.GetPageRotation(pagecount)
-                ' Pages rotated 90 or 270 degrees are drawn with a quarter-turn matrix, shifted up
-                ' by the rotated page height to keep the content on the page. Any other rotation,
-                ' 180 included, is copied as it stands.
-                If (pageorientation = 90 Or pageorientation = 270) Then
-                    cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier1.GetPageSizeWithRotation(pagecount).Height)
-                Else
-                    cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
-                End If
-            Next
-            numberofpages = Fichier2.NumberOfPages()
-            For pagecount = 1 To numberofpages
-                oDocument.SetPageSize(Fichier2.GetPageSize(pagecount))
-                oDocument.NewPage()
-                Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
-                Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier2, pagecount)
-                pageorientation = Fichier2.GetPageRotation(pagecount)
-                If (pageorientation = 90 Or pageorientation = 270) Then
-                    cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier2.GetPageSizeWithRotation(pagecount).Height)
-                Else
-                    cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
-                End If
-            Next
-            ' Closing the document flushes the whole PDF into ms, and ToArray still returns the
-            ' bytes after the writer has closed the stream.
-            oDocument.Close()
-            Fichier2.Close()
-            Fichier1.Close()
+        Dim Fichier1 As PdfReader = Nothing
+        Try
+            Fichier1 = New PdfReader(CheminPDF1)
+            Using ms As New MemoryStream()
+                Dim oPdfWriterNouveauFichier As PdfWriter = PdfWriter.GetInstance(oDocument, ms)
+                oDocument.Open()
+                oDocument.AddDocListener(oPdfWriterNouveauFichier)
+                numberofpages = Fichier1.NumberOfPages()
+                For pagecount = 1 To numberofpages
+                    ' The size must be set before NewPage to apply to the page it starts, so each
+                    ' output page keeps its source page size.
+                    oDocument.SetPageSize(Fichier1.GetPageSizeWithRotation(pagecount))
+                    oDocument.NewPage()
+                    Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
+                    Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier1, pagecount)
+                    pageorientation = Fichier1.GetPageRotation(pagecount)
+                    ' Pages rotated 90 degrees are drawn with a quarter-turn matrix shifted up by the
+                    ' rotated page height, and pages rotated 270 degrees with the opposite quarter
+                    ' turn shifted right by the rotated page width, to keep the content on the page.
+                    ' Any other rotation, 180 included, is copied as it stands.
+                    If (pageorientation = 90) Then
+                        cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier1.GetPageSizeWithRotation(pagecount).Height)
+                    ElseIf (pageorientation = 270) Then
+                        cb.AddTemplate(page, 0, 1F, -1F, 0, Fichier1.GetPageSizeWithRotation(pagecount).Width, 0)
+                    Else
+                        cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
+                    End If
+                Next
+                numberofpages = Fichier2.NumberOfPages()
+                For pagecount = 1 To numberofpages
+                    oDocument.SetPageSize(Fichier2.GetPageSizeWithRotation(pagecount))
+                    oDocument.NewPage()
+                    Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
+                    Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier2, pagecount)
+                    pageorientation = Fichier2.GetPageRotation(pagecount)
+                    If (pageorientation = 90) Then
+                        cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier2.GetPageSizeWithRotation(pagecount).Height)
+                    ElseIf (pageorientation = 270) Then
+                        cb.AddTemplate(page, 0, 1F, -1F, 0, Fichier2.GetPageSizeWithRotation(pagecount).Width, 0)
+                    Else
+                        cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
+                    End If
+                Next
+                ' Closing the document flushes the whole PDF into ms, and ToArray still returns the
+                ' bytes after the writer has closed the stream.
+                oDocument.Close()
 
-            File.WriteAllBytes(CheminPDFResultat, ms.ToArray())
-        End Using
+                File.WriteAllBytes(CheminPDFResultat, ms.ToArray())
+            End Using
+        Finally
+            Fichier2.Close()
+            If Fichier1 IsNot Nothing Then Fichier1.Close()
+        End Try
         oDocument.Close()
     End Sub
 
@@ -110,28 +120,33 @@ Module GestionPDF
         Dim Fichier1 As New PdfReader(CheminFichier)
         Dim numberofpages As Integer
         Dim pageorientation As Integer
-        Using ms1 As New MemoryStream()
-            Dim oPdfWriterNouveauFichier As PdfWriter = PdfWriter.GetInstance(oDocument, ms1)
-            oDocument.Open()
-            oDocument.AddDocListener(oPdfWriterNouveauFichier)
+        Try
+            Using ms1 As New MemoryStream()
+                Dim oPdfWriterNouveauFichier As PdfWriter = PdfWriter.GetInstance(oDocument, ms1)
+                oDocument.Open()
+                oDocument.AddDocListener(oPdfWriterNouveauFichier)
 
-            For numberofpages = PageDebut To PageFin
-                oDocument.SetPageSize(Fichier1.GetPageSize(numberofpages))
-                oDocument.NewPage()
-                Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
-                Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier1, numberofpages)
-                pageorientation = Fichier1.GetPageRotation(numberofpages)
-                If (pageorientation = 90 Or pageorientation = 270) Then
-                    ' Same rotation handling as in PDFConcatPage.
-                    cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier1.GetPageSizeWithRotation(numberofpages).Height)
-                Else
-                    cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
-                End If
-            Next
-            oDocument.Close()
+                For numberofpages = PageDebut To PageFin
+                    oDocument.SetPageSize(Fichier1.GetPageSizeWithRotation(numberofpages))
+                    oDocument.NewPage()
+                    Dim cb As PdfContentByte = oPdfWriterNouveauFichier.DirectContent
+                    Dim page As PdfImportedPage = oPdfWriterNouveauFichier.GetImportedPage(Fichier1, numberofpages)
+                    pageorientation = Fichier1.GetPageRotation(numberofpages)
+                    If (pageorientation = 90) Then
+                        ' Same rotation handling as in PDFConcatPage.
+                        cb.AddTemplate(page, 0, -1F, 1F, 0, 0, Fichier1.GetPageSizeWithRotation(numberofpages).Height)
+                    ElseIf (pageorientation = 270) Then
+                        cb.AddTemplate(page, 0, 1F, -1F, 0, Fichier1.GetPageSizeWithRotation(numberofpages).Width, 0)
+                    Else
+                        cb.AddTemplate(page, 1F, 0, 0, 1F, 0, 0)
+                    End If
+                Next
+                oDocument.Close()
+                File.WriteAllBytes(CheminPDFResultat, ms1.ToArray())
+            End Using
+        Finally
             Fichier1.Close()
-            File.WriteAllBytes(CheminPDFResultat, ms1.ToArray())
-        End Using
+        End Try
         oDocument.Close()
     End Sub
 End Module

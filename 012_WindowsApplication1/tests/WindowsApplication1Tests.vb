@@ -93,6 +93,53 @@ Public Class WindowsApplication1Tests
         Return chemin
     End Function
 
+    ' A 200 x 400 page with "Haut" near its top-left corner, shown turned by the given /Rotate.
+    Private Function PdfTourne(ByVal nom As String, ByVal rotation As Integer) As String
+        Dim brut As String = Path.Combine(dossier, "brut_" & nom)
+        Dim chemin As String = Path.Combine(dossier, nom)
+        Dim doc As New Document(New iTextSharp.text.Rectangle(200, 400))
+        Dim w As PdfWriter = PdfWriter.GetInstance(doc, New FileStream(brut, FileMode.Create))
+        doc.Open()
+        Dim cb As PdfContentByte = w.DirectContent
+        cb.BeginText()
+        cb.SetFontAndSize(BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.WINANSI, False), 12)
+        cb.SetTextMatrix(10, 380)
+        cb.ShowText("Haut")
+        cb.EndText()
+        doc.Close()
+        Dim r As New PdfReader(brut)
+        r.GetPageN(1).Put(PdfName.ROTATE, New PdfNumber(rotation))
+        Using fs As New FileStream(chemin, FileMode.Create)
+            Dim st As New PdfStamper(r, fs)
+            st.Close()
+        End Using
+        Return chemin
+    End Function
+
+    ' Size of each page, and where the first letter of "Haut" starts on it.
+    Private Shared Function Pages(ByVal pdf As String) As String()
+        Using doc = UglyToad.PdfPig.PdfDocument.Open(pdf)
+            Return Enumerable.Range(1, doc.NumberOfPages).Select(Function(n)
+                Dim p = doc.GetPage(n)
+                Dim l = p.Letters.First()
+                Return p.Width & "x" & p.Height & (If(l.StartBaseLine.X < 100, " gauche", " droite")) & (If(l.StartBaseLine.Y < 100, " bas", " haut"))
+            End Function).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub RotatedPages_AreCopiedUprightOnTheirShownSize()
+        Dim p90 As String = PdfTourne("r90.pdf", 90)
+        Dim p270 As String = PdfTourne("r270.pdf", 270)
+        Dim concat As String = Path.Combine(dossier, "concat.pdf")
+        Dim sel As String = Path.Combine(dossier, "sel.pdf")
+        Appeler("PDFConcatPage", p90, p270, concat)
+        Appeler("PDFSelectPage", p270, 1, 1, sel)
+        ' Turned a quarter clockwise, the top-left corner is shown top right; anticlockwise, bottom left.
+        Assert.Equal({"400x200 droite haut", "400x200 gauche bas"}, Pages(concat))
+        Assert.Equal({"400x200 gauche bas"}, Pages(sel))
+    End Sub
+
     <Fact>
     Public Sub Start_EachCategory_WritesOnePagePdfWithItsTemplate()
         Dim app As String = Lancer("Ordo_Talnevex.jpg", "Cerfa_Talnevex.jpg", "Autre_Talnevex.jpg")
