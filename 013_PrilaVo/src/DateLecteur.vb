@@ -23,6 +23,9 @@ Public Class DateLecteur
             ' The dialog closes only when both update calls return True; otherwise it stays open.
             If R_Update_DateLecteur(str_Date, str_Heure, msg) Then
                 Me.Close()
+            Else
+                ' R_Update_DateLecteur returns its code and label in the first two arguments.
+                MessageBox.Show(str_Heure)
             End If
         End If
     End Sub
