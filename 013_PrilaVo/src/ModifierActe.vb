@@ -469,7 +469,7 @@ Public Class ModifierActe
 
         ' automatisation du renseignement pour la case ExécutantPrescripteur
         Try
-            If Chb_ForceEX.Checked = True Then
+            If Chb_ForceEX.Checked = True And Chb_ALD.Checked = True Then
                 ' Chb_ForceJU must be checked before the value is set. Otherwise the justification
                 ' handler would return early without accepting the code.
                 Chb_ForceJU.Checked = True
@@ -507,7 +507,7 @@ Public Class ModifierActe
             ' The rate box is disabled while it is written so that its own TextChanged handler
             ' exits at once. Without this, the rate and Part RO handlers would keep triggering
             ' each other.
-            Me.Tb_TauxExoneration.Text = Format(dbl_tauxEx * 100, "##.##")
+            Me.Tb_TauxExoneration.Text = Format(dbl_tauxEx * 100, "0.##")
             Tb_TauxExoneration.Enabled = True
 
         Catch ex As Exception
@@ -536,7 +536,7 @@ Public Class ModifierActe
             ' Part RO is base × rate / 100. For example, a base of 20 at a rate of 70 gives 14.
             ' Part RO is disabled during the write so that its handler does not recompute the
             ' rate.
-            Me.Tb_PartRO.Text = Format(dbl_baseRo * dbl_tauxEx / 100, "##.##")
+            Me.Tb_PartRO.Text = Format(dbl_baseRo * dbl_tauxEx / 100, "0.##")
             Tb_PartRO.Enabled = True
 
 
