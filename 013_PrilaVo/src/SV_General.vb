@@ -25,12 +25,13 @@ Module SV_General
                 Return True
             Else
                 ' The session has expired, so flag that the coming ouvrirSession reply must be
-                ' parsed by R_InitSession. If the check request itself fails, this flag is left as
-                ' it was.
+                ' parsed by R_InitSession. The flag is also set below when the check request itself
+                ' fails.
                 Accueil.cb_newsession.Checked = True
             End If
 
         End If
+        Accueil.cb_newsession.Checked = True
 
         Dim noFact As String = ""
         Dim login As String = ""
@@ -77,15 +78,16 @@ Module SV_General
             Flux.Write(Data, 0, Data.Length)
             Flux.Close()
 
+            Dim ReponseWS As System.Net.WebResponse = Nothing
+            Dim LectureFlux As StreamReader = Nothing
+            Dim objWriter As StreamWriter = Nothing
             Try
-
-                Dim ReponseWS As System.Net.WebResponse
 
                 ' GetResponse throws a WebException for error statuses, so those land in the Catch
                 ' below. The Else branch only sees other non-error codes.
                 ReponseWS = requete.GetResponse
                 Flux = ReponseWS.GetResponseStream
-                Dim LectureFlux As New StreamReader(Flux)
+                LectureFlux = New StreamReader(Flux)
 
                 Dim ResfluxWS As String
                 ResfluxWS = LectureFlux.ReadToEnd
@@ -101,7 +103,7 @@ Module SV_General
                 Accueil.ZtDescription.Text = ResfluxWS
 
                 'permet d'enregistrer la réponse xml dans le fichier Ws_response.xml de l'application
-                Dim objWriter As New StreamWriter(Application.StartupPath & "\Ws_response.xml")
+                objWriter = New StreamWriter(Application.StartupPath & "\Ws_response.xml")
                 ' The reply overwrites the file on every call. R_Verifier_Session and
                 ' R_InitSession read whichever reply was written last.
                 objWriter.WriteLine(ResfluxWS)
@@ -122,6 +124,10 @@ Module SV_General
                 MsgBox(e.Message, MsgBoxStyle.Critical, "InitSession")
                 Accueil.ZtDescription.Text = e.Message
                 Return False
+            Finally
+                If objWriter IsNot Nothing Then objWriter.Close()
+                If LectureFlux IsNot Nothing Then LectureFlux.Close()
+                If ReponseWS IsNot Nothing Then ReponseWS.Close()
             End Try
 
         Catch e As Exception
