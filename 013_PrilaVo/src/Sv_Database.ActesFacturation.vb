@@ -35,7 +35,12 @@ Partial Module Sv_Database
         Cmd.Parameters.AddWithValue("@TypeDossier", typDossier)
         Cmd.Parameters.AddWithValue("@Id_Dossier", idDossier)
         Connection.Open()
-        objReader = Cmd.ExecuteReader
+        Try
+            objReader = Cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' These defaults hold when no row matches. The other outputs keep whatever values the
         ' caller passed in.
         forceActe_F = False
@@ -201,7 +206,12 @@ Partial Module Sv_Database
         ' Exceptions from Open and ExecuteReader are raised outside the Try below, so they reach
         ' the caller.
         ConnectionTer.Open()
-        objReader = Cmd.ExecuteReader
+        Try
+            objReader = Cmd.ExecuteReader
+        Catch
+            ConnectionTer.Close()
+            Throw
+        End Try
 
         logs_prilavo("Count_Actes_Dossiers - Lecture Collection" & objReader.FieldCount)
         Try
