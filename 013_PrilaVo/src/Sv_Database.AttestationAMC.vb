@@ -49,7 +49,7 @@ Partial Module Sv_Database
                             mutnum = "55555551"
                         End If
                 End Select
-                If mutnum = "" And numAMC = "" Then Return False
+                If mutnum = "" And numAMC = "" Then lec.Close() : Connection.Close() : Return False
 
 
                 Select mutnum
@@ -150,7 +150,7 @@ Partial Module Sv_Database
                         Try
                             lib_flx = Nzdbnull(lec("Info_CV_TRT_AMC"), "")
                         Catch ex As Exception
-                            lib_flx = "Null"
+                            lib_flx = ""
                         End Try
                         If Len(lib_flx) > 0 Then
                             indicTrait = CInt(Val(Nzdbnull(lec("Info_CV_TRT_AMC"), 0)))
@@ -280,11 +280,6 @@ Partial Module Sv_Database
             Return True
         Catch ex As Exception
             MsgBox(ex.Message)
-            ' The same command is retried once. A second failure is not caught here and reaches
-            ' the caller.
-            Connection.Open()
-            Dim lec As OleDbDataReader = cmd.ExecuteReader
-            lec.Close()
             Connection.Close()
             Return False
         End Try
