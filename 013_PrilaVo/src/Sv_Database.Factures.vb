@@ -159,7 +159,13 @@ Partial Module Sv_Database
 
         cmd1.CommandText = sql
         Connection.Open()
-        Dim reader As OleDbDataReader = cmd1.ExecuteReader
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd1.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' Every branch returns on the first row, so only the first matching invoice is used.
         While reader.Read
             Try
@@ -200,7 +206,13 @@ Partial Module Sv_Database
         cmd.CommandText = sql
         Connection.Open()
 
-        Dim reader As OleDbDataReader = cmd.ExecuteReader
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         While reader.Read
             Try
                 IdFacture = Tools.nzdbnull(reader.Item("Info_Facture_ID"), 0)
@@ -340,7 +352,13 @@ Partial Module Sv_Database
         cmd.CommandText = SQL
         Connection.Open()
 
-        Dim reader As OleDbDataReader = cmd.ExecuteReader
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         While reader.Read
             Try
 
@@ -407,9 +425,6 @@ Partial Module Sv_Database
             Update_Statut_Securiser = True
 
         Catch ex As Exception
-            Connection.Open()
-            Dim Rd As OleDbDataReader = cmdUpd.ExecuteReader
-            Rd.Close()
             Connection.Close()
             Update_Statut_Securiser = False
         End Try
