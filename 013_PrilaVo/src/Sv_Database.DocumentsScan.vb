@@ -223,6 +223,12 @@ Partial Module Sv_Database
 
         End While
 
+        Try
+            myReader.Close()
+            Connection.Close()
+        Catch ex As Exception
+        End Try
+
         Return False
     End Function
 
@@ -309,9 +315,6 @@ Partial Module Sv_Database
             Return True
         Catch ex As Exception
             MsgBox(ex.Message)
-            Connection.Open()
-            myReader = Command.ExecuteReader()
-            myReader.Close()
             Connection.Close()
 
             Return False
