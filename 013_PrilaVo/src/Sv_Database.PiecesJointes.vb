@@ -69,10 +69,10 @@ Partial Module Sv_Database
                 IdDossier = nzdbnull(Reader("idDossier"), 0)
                 Nature = nzdbnull(Reader("InfosTalneVex_Nature"), "")
                 Mode = nzdbnull(Reader("InfosTalneVex_Mode"), "")
-                numfact = nzdbnull(Reader("InfosTalneVex_NUMFAC"), "")
+                numfact = nzdbnull(Reader("InfosTalneVex_NUMFAC"), 0)
                 posInStr = InStr(Chemin, "Sv140Talnevex\")
                 Id_docTalnevex = nzdbnull(Reader("InfosTalneVex_ID"), 0)
-                DateAction = nzdbnull(Reader("InfosTalneVex_DateGeneration"), 0)
+                DateAction = nzdbnull(Reader("InfosTalneVex_DateGeneration"), Date.MinValue)
                 HreAction = nzdbnull(Reader("InfosTalneVex_HreGeneration"), 0)
 
 
@@ -88,6 +88,7 @@ Partial Module Sv_Database
                         confirm = Delete_docTalnevex(Id_docTalnevex)
                     Else
 
+                        DateFacture = Date.MinValue
                         facture_Lunettes = search_facture_Lunettes_byid_nofact(numfact, IdDossier, DateFacture, TP)
                         If facture_Lunettes = False Then
                             ' The lenses invoice is looked up only when no glasses invoice
@@ -95,7 +96,7 @@ Partial Module Sv_Database
                             Facture_Lentilles = search_facture_Lentilles_byid_nofact(numfact, IdDossier, DateFacture, TP)
                         End If
 
-                        If IsDate(DateFacture) Then
+                        If DateFacture <> Date.MinValue Then
                             debourTP = Format(DateFacture, "yyyyMMdd")
                         Else
                             debourTP = "00000000"
@@ -193,10 +194,10 @@ Partial Module Sv_Database
                 IdDossier = nzdbnull(Reader("idDossier"), 0)
                 Nature = nzdbnull(Reader("InfosTalneVex_Nature"), "")
                 Mode = nzdbnull(Reader("InfosTalneVex_Mode"), "")
-                numfact = nzdbnull(Reader("InfosTalneVex_NUMFAC"), "")
+                numfact = nzdbnull(Reader("InfosTalneVex_NUMFAC"), 0)
                 posInStr = InStr(Chemin, "Sv140Talnevex\")
                 Id_docTalnevex = nzdbnull(Reader("InfosTalneVex_ID"), 0)
-                DateAction = nzdbnull(Reader("InfosTalneVex_DateGeneration"), 0)
+                DateAction = nzdbnull(Reader("InfosTalneVex_DateGeneration"), Date.MinValue)
                 HreAction = nzdbnull(Reader("InfosTalneVex_HreGeneration"), 0)
 
 
@@ -206,12 +207,13 @@ Partial Module Sv_Database
                     If controle_fileExist(chemin_archivage_temp) = False Then
                         confirm = Delete_docTalnevex(Id_docTalnevex)
                     Else
+                        DateFacture = Date.MinValue
                         facture_Lunettes = search_facture_Lunettes_byid_nofact(numfact, IdDossier, DateFacture, TP)
                         If facture_Lunettes = False Then
                             Facture_Lentilles = search_facture_Lentilles_byid_nofact(numfact, IdDossier, DateFacture, TP)
                         End If
 
-                        If IsDate(DateFacture) Then
+                        If DateFacture <> Date.MinValue Then
                             debourTP = Format(DateFacture, "yyyyMMdd")
                         Else
                             debourTP = "00000000"
@@ -253,18 +255,12 @@ Partial Module Sv_Database
         Dim req As String = ""
         Dim cmd As System.Data.OleDb.OleDbCommand = Connection.CreateCommand
         cmd.CommandText = Sql
-        ' Expects Connection to be open already, as it is inside the send loops. If the first
-        ' attempt throws, the DELETE is rerun on a freshly opened connection. The result is then
-        ' False even when the rerun succeeds. Open throws, and the exception leaves this function,
-        ' if Connection was already open.
+        ' Expects Connection to be open already, as it is inside the send loops. A failure
+        ' returns False and the row stays pending for the next run.
         Try
             Dim rederX As OleDbDataReader = cmd.ExecuteReader
             Return True
         Catch ex As Exception
-            Connection.Open()
-            Dim reder As OleDbDataReader = cmd.ExecuteReader
-            reder.Close()
-            Connection.Close()
             Return False
         End Try
     End Function
@@ -308,16 +304,17 @@ Partial Module Sv_Database
 
         Dim cmd As OleDbCommand = Conne.CreateCommand
         cmd.CommandText = Sql
-        ' Open and ExecuteReader sit outside the Try. Their exceptions reach the caller, and in
-        ' the send loops that stops the batch.
-        Conne.Open()
-        Dim reder As OleDbDataReader = cmd.ExecuteReader
+        ' Open and ExecuteReader sit inside the Try. A failure closes the connection and returns
+        ' False, and the row stays pending.
+        Dim reder As OleDbDataReader = Nothing
         Try
+            Conne.Open()
+            reder = cmd.ExecuteReader
             reder.Close()
             Conne.Close()
             Return True
         Catch ex As Exception
-            reder.Close()
+            If reder IsNot Nothing Then reder.Close()
             Conne.Close()
             Return False
         End Try
