@@ -139,18 +139,19 @@ Partial Module Sv_Database
             cmd_exe.Parameters.AddWithValue("@p5", Convert.ToString(result))
             cmd_exe.Parameters.AddWithValue("@p6", Convert.ToString(diagnostic))
             cmd_exe.Parameters.AddWithValue("@p7", idpj)
-            Sv_Database.Connection.Open()
-            ' Used for a statement that returns no rows; the reader is closed right away to
-            ' release the connection.
-            Dim cmd_dtr As OleDbDataReader = cmd_exe.ExecuteReader
+            Dim cmd_dtr As OleDbDataReader = Nothing
 
             Try
+                Sv_Database.Connection.Open()
+                ' Used for a statement that returns no rows; the reader is closed right away to
+                ' release the connection.
+                cmd_dtr = cmd_exe.ExecuteReader
                 cmd_dtr.Close()
                 Sv_Database.Connection.Close()
                 update_etat_Dossier = True
             Catch Ex As Exception
                 MsgBox(Ex.Message)
-                cmd_dtr.Close()
+                If cmd_dtr IsNot Nothing Then cmd_dtr.Close()
                 Sv_Database.Connection.Close()
                 update_etat_Dossier = False
             End Try
@@ -163,7 +164,7 @@ Partial Module Sv_Database
 
 
         ' Anything but Yes returns False before the database is touched.
-        Dim confirm As Integer = MsgBox("Souhaitez-vous supprimer la PJ", vbQuestion & vbYesNo, "Suppression PJ")
+        Dim confirm As Integer = MsgBox("Souhaitez-vous supprimer la PJ", vbQuestion + vbYesNo, "Suppression PJ")
         If confirm <> vbYes Then
             deletePJ = False
             Exit Function
@@ -192,11 +193,6 @@ Partial Module Sv_Database
             Sv_Database.Connection.Close()
             deletePJ = True
         Catch ex As Exception
-
-            Sv_Database.Connection.Open()
-            Dim cmd_dtr As OleDbDataReader
-            cmd_dtr = cmd_exe.ExecuteReader
-            cmd_dtr.Close()
 
             Sv_Database.Connection.Close()
 
@@ -227,8 +223,13 @@ Partial Module Sv_Database
         cmd_exe.CommandText = cmd
         cmd_exe.Parameters.AddWithValue("@p1", Convert.ToString(ref_pj))
 
-        Sv_Database.Connection.Open()
-        cmd_dtr = cmd_exe.ExecuteReader
+        Try
+            Sv_Database.Connection.Open()
+            cmd_dtr = cmd_exe.ExecuteReader
+        Catch
+            Sv_Database.Connection.Close()
+            Throw
+        End Try
 
         ' The body always exits after the first row, so with several matches only the first one
         ' read is used; without ORDER BY that order is not fixed.
@@ -285,8 +286,13 @@ Partial Module Sv_Database
         cmd_exe.Parameters.AddWithValue("@p1", Convert.ToString(refLot))
         cmd_exe.Parameters.AddWithValue("@p2", Convert.ToString(dateLot))
 
-        Sv_Database.Connection.Open()
-        cmd_dtr = cmd_exe.ExecuteReader
+        Try
+            Sv_Database.Connection.Open()
+            cmd_dtr = cmd_exe.ExecuteReader
+        Catch
+            Sv_Database.Connection.Close()
+            Throw
+        End Try
 
         While cmd_dtr.Read()
 
@@ -371,12 +377,8 @@ Partial Module Sv_Database
             Sv_Database.Connection.Close()
             Insert_infos_Lots = True
         Catch ex As Exception
-            Dim cmd_dtr As OleDbDataReader
-            cmd_dtr = cmd_exe.ExecuteReader
-
             MsgBox(ex.Message)
 
-            cmd_dtr.Close()
             Sv_Database.Connection.Close()
             Insert_infos_Lots = False
         End Try
@@ -425,10 +427,7 @@ Partial Module Sv_Database
             Update_infos_Lots = True
         Catch ex As Exception
 
-            Dim cmd_dtr_exe_upd_interco As OleDbDataReader
-            cmd_dtr_exe_upd_interco = cmd_exe.ExecuteReader
             MsgBox(ex.Message, vbCritical, "Update_infos_Lots")
-            cmd_dtr_exe_upd_interco.Close()
             Sv_Database.Connection.Close()
 
             Update_infos_Lots = False
@@ -468,8 +467,13 @@ Partial Module Sv_Database
         cmd_exe.Parameters.AddWithValue("@p2", Convert.ToString(codeCaisse))
         cmd_exe.Parameters.AddWithValue("@p3", Convert.ToString(codeCentre))
 
-        Sv_Database.Connection.Open()
-        cmd_dtr = cmd_exe.ExecuteReader
+        Try
+            Sv_Database.Connection.Open()
+            cmd_dtr = cmd_exe.ExecuteReader
+        Catch
+            Sv_Database.Connection.Close()
+            Throw
+        End Try
 
         While cmd_dtr.Read()
             Try
@@ -543,10 +547,7 @@ Partial Module Sv_Database
             Sv_Database.Connection.Close()
             Insert_infos_adresses_amo = True
         Catch ex As Exception
-            Dim cmd_dtr As OleDbDataReader
-            cmd_dtr = cmd_exe.ExecuteReader
             MsgBox(ex.Message)
-            cmd_dtr.Close()
             Sv_Database.Connection.Close()
             Insert_infos_adresses_amo = False
         End Try
