@@ -100,10 +100,15 @@ Partial Module Sv_Database
         command = Connection.CreateCommand()
         command.CommandText = SQL
 
-        ' Errors while opening or running the query are not caught here and reach the caller.
-        Connection.Open()
-
-        Dim dataset_cmd As OleDbDataReader = command.ExecuteReader()
+        ' Errors while opening or running the query close the connection and reach the caller.
+        Dim dataset_cmd As OleDbDataReader = Nothing
+        Try
+            Connection.Open()
+            dataset_cmd = command.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
 
         ' Only the first matching row is used. The function returns inside the loop.
         Do While dataset_cmd.Read
