@@ -176,10 +176,15 @@ Partial Module Sv_Database
         cmd.Parameters.AddWithValue("?", numfacbis)
         cmd.Parameters.AddWithValue("?", CStr(typeRetour))
         cmd.Parameters.Add("?", OleDbType.Double).Value = totalAutre
-        ' Open and ExecuteReader are outside any Try, so their exceptions reach the caller with
-        ' the connection possibly left open.
-        Connection.Open()
-        dt1 = cmd.ExecuteReader()
+        ' If Open or ExecuteReader fails, the connection is closed and the exception still reaches
+        ' the caller.
+        Try
+            Connection.Open()
+            dt1 = cmd.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' Only the first matching row is used. Any further matches are ignored.
         While dt1.Read
             Try
