@@ -260,8 +260,13 @@ Partial Module Sv_Database
 
         command = Connection.CreateCommand()
         command.CommandText = stringSQL
-        Connection.Open()
-        Reader = command.ExecuteReader()
+        Try
+            Connection.Open()
+            Reader = command.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' Only the first matching row is read. With duplicate number and date, the first row the
         ' query returns wins.
         Do While Reader.Read
