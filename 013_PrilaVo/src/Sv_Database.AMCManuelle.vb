@@ -160,6 +160,21 @@ Partial Module Sv_Database
                     End If
                 End If
 
+                Pièce_Justif_AMC = Replace(Pièce_Justif_AMC, "'", "''")
+                Num_AMC = Replace(Num_AMC, "'", "''")
+                Num_MUT_FINESS = Replace(Num_MUT_FINESS, "'", "''")
+                Edi = Replace(Edi, "'", "''")
+                typeConv = Replace(typeConv, "'", "''")
+                critere3 = Replace(critere3, "'", "''")
+                T_Attestation_AMC = Replace(T_Attestation_AMC, "'", "''")
+                AMC_Adhérent = Replace(AMC_Adhérent, "'", "''")
+                STS_pour_MAJ = Replace(STS_pour_MAJ, "'", "''")
+                Code_Rout_pour_MAJ = Replace(Code_Rout_pour_MAJ, "'", "''")
+                idhote = Replace(idhote, "'", "''")
+                Domaine = Replace(Domaine, "'", "''")
+                Dtdb = Replace(Dtdb, "'", "''")
+                Dtfn = Replace(Dtfn, "'", "''")
+
                 Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = '" & Pièce_Justif_AMC & "', " &
                     "T_AttestationAMC.topGestionSeparee = " & Topmutnum & ", " &
                     "T_AttestationAMC.typeAttestationParticuliere = '" & typeAttestationParticuliere & "', " &
@@ -221,7 +236,13 @@ Partial Module Sv_Database
                 cnt = Connection.CreateCommand()
                 cnt.CommandText = Update_Query
                 Connection.Open()
-                reader1 = cnt.ExecuteReader()
+                Try
+                    reader1 = cnt.ExecuteReader()
+                Catch exc As Exception
+                    Connection.Close()
+                    Update_Infos_AMC_Manuelle = False
+                    Exit Function
+                End Try
                 While reader1.Read
                     Try
                         Connection.Close()
@@ -234,9 +255,10 @@ Partial Module Sv_Database
                     End Try
                     Exit Function
                 End While
+                Dim nbMaj As Integer = reader1.RecordsAffected
                 reader1.Close()
                 Connection.Close()
-                Update_Infos_AMC_Manuelle = False
+                Update_Infos_AMC_Manuelle = (nbMaj > 0)
             End If
         End If
     End Function
@@ -316,11 +338,11 @@ Partial Module Sv_Database
 
             Topmutnum = True
 
-            Num_AMC = Num_AMC_Lu
+            If Val(Accueil.Zt_Option4.Text) <> 4 Then Num_AMC = Num_AMC_Lu
         Else
 
             Topmutnum = False
-            Num_MUT_FINESS = Num_AMC_Lu
+            If Val(Accueil.Zt_Option4.Text) <> 4 Then Num_MUT_FINESS = Num_AMC_Lu
         End If
 
         Connection.ConnectionString = "provider=Microsoft.ACE.OLEDB.12.0 ; data source = " & Accueil.ZtSvDb.Text & ";"
@@ -399,6 +421,24 @@ Partial Module Sv_Database
             End If
 
         End If
+
+        If indicTrait = "" Then
+            indicTrait = "0"
+        End If
+        Pièce_Justif_AMC = Replace(Pièce_Justif_AMC, "'", "''")
+        Num_AMC = Replace(Num_AMC, "'", "''")
+        Num_MUT_FINESS = Replace(Num_MUT_FINESS, "'", "''")
+        Edi = Replace(Edi, "'", "''")
+        typeConv = Replace(typeConv, "'", "''")
+        critere3 = Replace(critere3, "'", "''")
+        T_Attestation_AMC = Replace(T_Attestation_AMC, "'", "''")
+        AMC_Adhérent = Replace(AMC_Adhérent, "'", "''")
+        STS_pour_MAJ = Replace(STS_pour_MAJ, "'", "''")
+        Code_Rout_pour_MAJ = Replace(Code_Rout_pour_MAJ, "'", "''")
+        idhote = Replace(idhote, "'", "''")
+        Domaine = Replace(Domaine, "'", "''")
+        Dtdb = Replace(Dtdb, "'", "''")
+        Dtfn = Replace(Dtfn, "'", "''")
 
         Query = "INSERT INTO T_AttestationAMC ( ETC_ID_FK, pieceJustifAMC, topGestionSeparee, typeAttestationParticuliere, numAMC, mutnum, " &
                 "numEDI, typeConv, critSecondaire, garanties, numAdherent, idAssure, typeContrat, refusAMO, indicTrait, aiguillageSTS, codeRoutage, " &
