@@ -131,8 +131,14 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = sql
         cmd.Parameters.AddWithValue("@refDette", "" & refDette)
-        Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            Connection.Open()
+            reader = cmd.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         While reader.Read()
             Try
                 IdFacture = nzdbnull(reader("Id_InfosFact"), 0)
@@ -166,8 +172,14 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = sql
         cmd.Parameters.AddWithValue("@idfacture", SqlNumber(idfacture))
-        Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            Connection.Open()
+            reader = cmd.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         While reader.Read()
             Try
 
@@ -228,8 +240,14 @@ Partial Module Sv_Database
         cmd.Parameters.AddWithValue("@id_Rsp", SqlNumber(id_Rsp))
         cmd.Parameters.AddWithValue("@code", "" & code)
         cmd.Parameters.AddWithValue("@montantPaiement", SqlNumber(montantPaiement))
-        Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            Connection.Open()
+            reader = cmd.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         While reader.Read()
             Try
                 id_Paiement = nzdbnull(reader("ID"), 0)
