@@ -235,15 +235,15 @@ Partial Module Sv_Database
             Else
                 strsql = "UPDATE T_InfosFacture SET T_InfosFacture.Statut = ?, T_InfosFacture.typeRetour = ?, T_InfosFacture.MontantPayeAMC = [MontantPayeAMC]+?, T_InfosFacture.dateComptable = " & dte & ", T_InfosFacture.traitementPartAMC = ?, T_InfosFacture.traitementAMC = ? WHERE (((T_InfosFacture.Info_Facture_ID)=?));"
             End If
-            strsql = "UPDATE T_InfosFacture SET T_InfosFacture.Statut = ?, T_InfosFacture.typeRetour = ?, T_InfosFacture.MontantPayeAMO = [MontantPayeAMO]+?, T_InfosFacture.MontantPayeAMC = [MontantPayeAMC]+?, T_InfosFacture.dateComptable = " & dte & ", T_InfosFacture.traitementPartAMC = ?, T_InfosFacture.traitementAMC = ? WHERE (((T_InfosFacture.Info_Facture_ID)=?));"
-            ' These parameters follow the placeholder order of the statement assigned just above.
+            ' These parameters follow the placeholder order of the statement chosen just above.
             cmd.Parameters.AddWithValue("@Statut", statutAMC)
             cmd.Parameters.AddWithValue("@typeRetour", Convert.ToString(typeRetour))
-            cmd.Parameters.AddWithValue("@MontantPayeAMO", montantPaiementAMO)
-            cmd.Parameters.AddWithValue("@MontantPayeAMC", montantPaiementAMC)
+            If TraitementAMC <> "A" Then cmd.Parameters.AddWithValue("@MontantPayeAMC", montantPaiementAMC)
             If dte = "?" Then cmd.Parameters.AddWithValue("@dateComptable", dateCompta)
-            cmd.Parameters.AddWithValue("@traitementPartAMC", Convert.ToString(traitementPartAMC))
-            cmd.Parameters.AddWithValue("@traitementAMC", Convert.ToString(TraitementAMC))
+            If TraitementAMC <> "A" Then
+                cmd.Parameters.AddWithValue("@traitementPartAMC", Convert.ToString(traitementPartAMC))
+                cmd.Parameters.AddWithValue("@traitementAMC", Convert.ToString(TraitementAMC))
+            End If
             cmd.Parameters.AddWithValue("@IdFacture", IdFacture)
         Else
             ' When the complementary code is A, the complementary amount and traitementAMC are
