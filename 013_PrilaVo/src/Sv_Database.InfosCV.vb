@@ -785,6 +785,12 @@ Partial Module Sv_Database
         cleNumSecuCarte = ""
         ' _NumSecu must hold at least two characters; the last two are stored as the key and
         ' the rest as the number. For example, 15 characters become 13 plus 2.
+        If Len(_NumSecu) < 2 Then
+            Accueil.ZtCode.Text = "103"
+            Accueil.ZtLibelle.Text = "Create_Update_InfosCV"
+            Accueil.ZtDescription.Text = "numSecu absent"
+            Return False
+        End If
         cleNumSecu = _NumSecu.Substring(_NumSecu.Length - 2, 2)
         _NumSecu = _NumSecu.Substring(0, _NumSecu.Length - 2)
         ' A certified number of two characters or fewer is dropped along with its key, so both
@@ -950,7 +956,7 @@ Partial Module Sv_Database
 "Info_CV_SER_CRT, " &
 "Info_CV_RUF_COMP )"
 
-            initSQL = initSQL & "SELECT '" & Tools.Protected_Quote(_TypeCarte) & "' AS TYP_CART, " & Val(Accueil.Zt_Option1.Text) & " AS Info_ETC_ID_FK, '" & Tools.Protected_Quote(_NumSerieCarte) & " ' AS VIT_NSER, '" & Tools.Protected_Quote(_DateValidite) & "' AS FDV_CRT, '" & Tools.Protected_Quote(_empreinteCV) & "' AS RUF1_ADM, '" & Tools.Protected_Quote(complement) & "' AS RUF2_ADM, '" & Rupfladmin & "' AS RUF_ADM, '" & Tools.Protected_Quote(_TypeCarteSrv) & "' AS TYP_IDEN, '" & Tools.Protected_Quote(_NumSecu) & "' AS NIR_ASS, '" & Tools.Protected_Quote(cleNumSecu) & "' AS CLE_ASS, '" & Tools.Protected_Quote(_codeInR) & "' AS RGG_COD, '"
+            initSQL = initSQL & "SELECT '" & Tools.Protected_Quote(_TypeCarte) & "' AS TYP_CART, " & Val(Accueil.Zt_Option1.Text) & " AS Info_ETC_ID_FK, '" & Tools.Protected_Quote(_NumSerieCarte) & "' AS VIT_NSER, '" & Tools.Protected_Quote(_DateValidite) & "' AS FDV_CRT, '" & Tools.Protected_Quote(_empreinteCV) & "' AS RUF1_ADM, '" & Tools.Protected_Quote(complement) & "' AS RUF2_ADM, '" & Rupfladmin & "' AS RUF_ADM, '" & Tools.Protected_Quote(_TypeCarteSrv) & "' AS TYP_IDEN, '" & Tools.Protected_Quote(_NumSecu) & "' AS NIR_ASS, '" & Tools.Protected_Quote(cleNumSecu) & "' AS CLE_ASS, '" & Tools.Protected_Quote(_codeInR) & "' AS RGG_COD, '"
             initSQL = initSQL & Tools.Protected_Quote(CaisseGestionnaire) & "' AS RTT_CAI, '" &
 Tools.Protected_Quote(centreGestionnaire) & "' AS RTT_UGE, '" &
 Tools.Protected_Quote(_codeGestion) & "' AS COD_GES, '" &
@@ -1024,14 +1030,12 @@ Rupfladmin & "' AS RUF_COMP "
             rsc.Close()
 
         Catch ex As Exception
-            rsc = cmd.ExecuteReader
             ' Failure is reported through Accueil's code, label and description fields with
             ' code 103 and a critical message box, and the caller receives False.
             Accueil.ZtCode.Text = "103"
             Accueil.ZtLibelle.Text = "Create_Update_InfosCV"
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Create_Update_InfosCV")
             Accueil.ZtDescription.Text = ex.Message
-            rsc.Close()
             Connection.Close()
             Return False
         End Try
@@ -1125,13 +1129,10 @@ Rupfladmin & "' AS RUF_COMP "
             rsc = cmd.ExecuteReader
             rsc.Close()
         Catch ex As Exception
-            Dim rsc1 As OleDbDataReader
-            rsc1 = cmd.ExecuteReader
             Accueil.ZtCode.Text = "103"
             Accueil.ZtLibelle.Text = "Create_Update_InfosCV"
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Create_Update_InfosCV")
             Accueil.ZtDescription.Text = ex.Message
-            rsc1.Close()
             Connection.Close()
             Return False
         End Try
@@ -1555,13 +1556,10 @@ Rupfladmin & "' AS RUF_COMP "
             Return True
 
         Catch ex As Exception
-            Dim rsc1 As OleDbDataReader
-            rsc1 = cmd.ExecuteReader
             Accueil.ZtCode.Text = "103"
             Accueil.ZtLibelle.Text = "Create_Update_InfosCV"
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Create_Update_InfosCV")
             Accueil.ZtDescription.Text = ex.Message
-            rsc1.Close()
             Connection.Close()
             Return False
         End Try
