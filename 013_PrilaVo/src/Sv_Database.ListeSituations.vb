@@ -30,36 +30,42 @@ Partial Module Sv_Database
         cmd.CommandText = sql
         Connection.Open()
 
-        dr = cmd.ExecuteReader
+        Try
+            dr = cmd.ExecuteReader
 
-        While dr.Read
-            ' Each column is read in its own Try, so one unreadable or null column falls back to
-            ' its default and the row is still listed.
-            Try : wNumSituation = dr.Item("InfoSituation_CPS_NUM_SIT") : Catch : wNumSituation = "0" : End Try
-            Try : wLibSituation = dr.Item("InfoSituation_RAIS_STR") : Catch : wLibSituation = "N/A" : End Try
-            Try : wNumIdfaCps = dr.Item("InfoSituation_NUM_IDFACPS") : Catch : wNumIdfaCps = "" : End Try
-            Try : wCleIdfaCps = dr.Item("InfoSituation_CLE_IDFACPS") : Catch : wCleIdfaCps = "" : End Try
-            Try : wDateFse = dr.Item("InfoSituation_H_SIGN_FSE") : Catch : wDateFse = "" : End Try
-            Try : wDateLot = dr.Item("InfoSituation_H_SIGN_LOT") : Catch : wDateLot = "" : End Try
-            Try : wId_Emetteur = dr.Item("Info_CPS_ID_FK") : Catch : wId_Emetteur = "" : End Try
-            Try : wInfoSituationId = dr.Item("InfoSituation_CPS_ID") : Catch : wInfoSituationId = CLng("") : End Try
+            While dr.Read
+                ' Each column is read in its own Try, so one unreadable or null column falls back to
+                ' its default and the row is still listed.
+                Try : wNumSituation = dr.Item("InfoSituation_CPS_NUM_SIT") : Catch : wNumSituation = "0" : End Try
+                Try : wLibSituation = dr.Item("InfoSituation_RAIS_STR") : Catch : wLibSituation = "N/A" : End Try
+                Try : wNumIdfaCps = dr.Item("InfoSituation_NUM_IDFACPS") : Catch : wNumIdfaCps = "" : End Try
+                Try : wCleIdfaCps = dr.Item("InfoSituation_CLE_IDFACPS") : Catch : wCleIdfaCps = "" : End Try
+                Try : wDateFse = dr.Item("InfoSituation_H_SIGN_FSE") : Catch : wDateFse = "" : End Try
+                Try : wDateLot = dr.Item("InfoSituation_H_SIGN_LOT") : Catch : wDateLot = "" : End Try
+                Try : wId_Emetteur = dr.Item("Info_CPS_ID_FK") : Catch : wId_Emetteur = "" : End Try
+                Try : wInfoSituationId = dr.Item("InfoSituation_CPS_ID") : Catch : wInfoSituationId = 0 : End Try
 
-            Dim listViewItem As ListViewItem
-            ' The subitem order sets the list columns: situation number, label, IDFA number, IDFA
-            ' key, FSE signing time, lot signing time, issuer id (index 6), situation id (index
-            ' 7).
-            listViewItem = New ListViewItem(wNumSituation)
-            listViewItem.SubItems.Add(wLibSituation)
-            listViewItem.SubItems.Add(wNumIdfaCps)
-            listViewItem.SubItems.Add(wCleIdfaCps)
-            listViewItem.SubItems.Add(wDateFse)
-            listViewItem.SubItems.Add(wDateLot)
-            listViewItem.SubItems.Add(wId_Emetteur)
-            listViewItem.SubItems.Add(wInfoSituationId)
+                Dim listViewItem As ListViewItem
+                ' The subitem order sets the list columns: situation number, label, IDFA number, IDFA
+                ' key, FSE signing time, lot signing time, issuer id (index 6), situation id (index
+                ' 7).
+                listViewItem = New ListViewItem(wNumSituation)
+                listViewItem.SubItems.Add(wLibSituation)
+                listViewItem.SubItems.Add(wNumIdfaCps)
+                listViewItem.SubItems.Add(wCleIdfaCps)
+                listViewItem.SubItems.Add(wDateFse)
+                listViewItem.SubItems.Add(wDateLot)
+                listViewItem.SubItems.Add(wId_Emetteur)
+                listViewItem.SubItems.Add(wInfoSituationId)
 
-            creerParamPS.Lb_ListSituations.Items.Add(listViewItem)
+                creerParamPS.Lb_ListSituations.Items.Add(listViewItem)
 
-        End While
+            End While
+        Catch
+            If dr IsNot Nothing Then dr.Close()
+            Connection.Close()
+            Throw
+        End Try
 
         dr.Close()
         Connection.Close()
@@ -105,7 +111,12 @@ Partial Module Sv_Database
         cmd.CommandText = sql
         Connection.Open()
 
-        dr = cmd.ExecuteReader
+        Try
+            dr = cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
 
         wInfoCps_NUM_IDN = ""
         wInfoCps_CLE_IDN = ""
@@ -225,7 +236,12 @@ Partial Module Sv_Database
         cmd = Connection.CreateCommand
         cmd.CommandText = sql
         Connection.Open()
-        dr = cmd.ExecuteReader
+        Try
+            dr = cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
 
         While dr.Read
             ' topGestionSeparee and refusAMO have no null fallback. A null there lands in the
