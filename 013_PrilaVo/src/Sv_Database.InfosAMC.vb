@@ -310,13 +310,7 @@ Partial Module Sv_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            ' The same update is run once more on a reopened connection. A failure here is not
-            ' caught by this function.
-            Connection.Open()
-            Dim OleDblecteur2 As OleDbDataReader
-            OleDblecteur2 = OleDbCommande.ExecuteReader()
             MsgBox("Erreur Activation Situation", 16, "Activation")
-            OleDblecteur2.Close()
             Connection.Close()
             Return False
         End Try
@@ -338,10 +332,15 @@ Partial Module Sv_Database
         OleDbCommande.CommandText = sql
 
         'Connexion
-        Connection.Open()
+        Try
+            Connection.Open()
 
-        'Lancer l'execution de la requete SELECT
-        OleDbLecteur = OleDbCommande.ExecuteReader()
+            'Lancer l'execution de la requete SELECT
+            OleDbLecteur = OleDbCommande.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
 
 
         'lire les resultats de la requete
@@ -404,10 +403,15 @@ Partial Module Sv_Database
 
 
         'Connexion
-        Connection.Open()
+        Try
+            Connection.Open()
 
-        'Lancer l'execution de la requete SELECT
-        OleDbLecteur = OleDbCommande.ExecuteReader()
+            'Lancer l'execution de la requete SELECT
+            OleDbLecteur = OleDbCommande.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
 
         'lire les resultats de la requete
         If OleDbLecteur.Read() Then
