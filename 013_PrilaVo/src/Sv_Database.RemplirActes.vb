@@ -17,7 +17,12 @@ Partial Module Sv_Database
         ' parameter.
         Cmd.Parameters.AddWithValue("TypeDossier", Accueil.Zt_Option7.Text)
         Connection.Open()
-        Reader = Cmd.ExecuteReader
+        Try
+            Reader = Cmd.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' Only the first matching row is used: every path inside the loop returns, so any further
         ' rows for the same file, line and type are ignored.
         While Reader.Read
