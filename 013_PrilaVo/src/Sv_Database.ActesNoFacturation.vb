@@ -37,7 +37,12 @@ Partial Module Sv_Database
 
         Dim objfield As XmlNode
         Dim objvoLigne As XmlNode
-        myReader1 = myCommand.ExecuteReader()
+        Try
+            myReader1 = myCommand.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Do While myReader1.Read()
             Try
                 InfosActe_ID = nzdbnull(myReader1("InfosActe_ID"), "0")
@@ -100,10 +105,6 @@ Partial Module Sv_Database
             MsgBox_Ok = True
             Return MsgBox_Ok 'Accès à la base de données réussi
         Catch ex As Exception
-            Connection.Open()
-            Dim myReader As OleDbDataReader
-            myReader = myCommand.ExecuteReader
-            myReader.Close()
             Connection.Close()
             Dim MsgBox_Ok
             MsgBox_Ok = False
@@ -132,10 +133,6 @@ Partial Module Sv_Database
             MsgBox_Ok = True
             Return MsgBox_Ok 'Accès à la base de données réussi
         Catch ex As Exception
-            Connection.Open()
-            Dim myReader As OleDbDataReader
-            myReader = myCommand.ExecuteReader
-            myReader.Close()
             Connection.Close()
             Dim MsgBox_Ok
             MsgBox_Ok = False
@@ -223,7 +220,12 @@ Partial Module Sv_Database
         myCommand.CommandText = Mysql_AllInterv ' Appel de notre chaine SQL
         Dim myReader As OleDbDataReader  'Variable utiliser pour stocker les données retourner par une requete SQL
         Connection.Open()
-        myReader = myCommand.ExecuteReader
+        Try
+            myReader = myCommand.ExecuteReader
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Do While myReader.Read()
             Try
                 ' A null column gives False.
@@ -273,10 +275,6 @@ Partial Module Sv_Database
             MsgBox_Ok = True
             Return MsgBox_Ok 'Accès à la base de données réussi
         Catch ex As Exception
-            Connection.Open()
-            Dim myReader As OleDbDataReader
-            myReader = myCommand.ExecuteReader
-            myReader.Close()
             Connection.Close()
             Dim MsgBox_Ok
             MsgBox_Ok = False
@@ -295,7 +293,12 @@ Partial Module Sv_Database
         myCommand.CommandText = Mysql_AllInterv ' Appel de notre chaine SQL
         Dim myReader As OleDbDataReader  'Variable utiliser pour stocker les données retourner par une requete SQL
         Connection.Open()
-        myReader = myCommand.ExecuteReader
+        Try
+            myReader = myCommand.ExecuteReader
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Dim Caisse_Gest_At = ""
         Dim Caisse_Gest_At_D = ""
         Dim Caisse_Gest_At_U = ""
