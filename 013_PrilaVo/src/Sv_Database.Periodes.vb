@@ -29,7 +29,12 @@ Partial Module Sv_Database
         ' caller.
         Connection.Open()
         Dim reader_Search_P_AMO As OleDbDataReader
-        reader_Search_P_AMO = cmd_Search_P_AMO.ExecuteReader
+        Try
+            reader_Search_P_AMO = cmd_Search_P_AMO.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
         ' A Byte, so a stored count above 255 throws on assignment and is caught as False.
         Dim NBR_DRt As Byte = 0
 
@@ -141,7 +146,12 @@ Partial Module Sv_Database
         cmd_Search_P_AMC.Parameters.AddWithValue("@IdAssure", IdAssure)
         Connection.Open()
         Dim reader_Search_P_AMC As OleDbDataReader
-        reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
+        Try
+            reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
 
         Dim NBR_DRt As Byte = 0
         Dim Info_CV_MUT_NUM As String = ""
@@ -254,7 +264,12 @@ Partial Module Sv_Database
         cmd_Search_P_AMC.Parameters.AddWithValue("@IdAssure", IdAssure)
         Connection.Open()
         Dim reader_Search_P_AMC As OleDbDataReader
-        reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
+        Try
+            reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
+        Catch
+            Connection.Close()
+            Throw
+        End Try
 
         Dim Info_CV_MUT_NUM As String = ""
         Dim NumAMC As String = ""
