@@ -38,9 +38,6 @@ Partial Module Sv_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Connection.Open()
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
-            reader.Close()
             Connection.Close()
 
             Return False
@@ -83,9 +80,7 @@ Partial Module Sv_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
             MsgBox(ex.Message)
-            reader.Close()
             Connection.Close()
             Return False
         End Try
@@ -109,9 +104,6 @@ Partial Module Sv_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Connection.Open()
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
-            reader.Close()
             Connection.Close()
             Return False
         End Try
@@ -170,9 +162,7 @@ Partial Module Sv_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
             MsgBox(ex.Message)
-            reader.Close()
             Connection.Close()
             Return True
         End Try
@@ -195,7 +185,13 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = req
         Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Do While reader.Read()
             Try
                 Connection.Close()
@@ -229,7 +225,13 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = req
         Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Do While reader.Read()
             Try
                 ' A null dateUpdate or ID fails the cast and goes to the Catch, which returns
@@ -277,7 +279,13 @@ Partial Module Sv_Database
         cmd.Parameters.AddWithValue("@Id_Dossier", Accueil.Zt_Option1.Text)
         cmd.Parameters.AddWithValue("@TypeDossier", Accueil.Zt_Option2.Text)
         Connection.Open()
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Nothing
+        Try
+            reader = cmd.ExecuteReader()
+        Catch ex As Exception
+            Connection.Close()
+            Throw
+        End Try
         Do While reader.Read()
 
             Try
