@@ -386,7 +386,7 @@ Partial Module Sv_Facturation
 
             ' This lookup decides whether this RSP is already recorded. When it is found, none of
             ' the act, invoice-return, MFI, other-payment, rejection or comment inserts below run.
-            ' The slip amount updates still run on every pass, found or not.
+            ' The slip amount updates also run only when the RSP is first recorded.
             If Not rspPaiementTrouve Then
                 ' Insert les informations de Paiement
                 Search_Succes = Insert_Infos_rspPaiements(dateHeureGeneration, typeEmetFic, numEmetFic, typeDestFic, norme, nomFicRSP, dateFicRSP, normeRSP, numMandat, numDestRegl, topRSPDRE, dateComptable, refLot, dateLot, numFacture, dateSaisieFacture, numSecu, dateNaissBenef, rangNaiss, nomBenef, prenomBenef, typeRetour, risque, numOC, lienArchiv, libVirement1, libVirement2, opReglementAMC, traitementPartAMC, totalPaiement, totalAMO, totalAMC, totalMFI, totalAutrePaiement, premierRejet, rangAutrePaiement, topPremRejet, topDiffere, int_ID_FACTURE)
@@ -478,16 +478,17 @@ Partial Module Sv_Facturation
                 montantDejaPaye = 0
                 ' The slip total is the amount already paid plus this return's reimbursement, for
                 ' example 20.00 + 15.50 = 35.50. montantDejaPaye is zeroed first so a failed read
-                ' never adds a stale amount, and the update runs only when the read succeeds.
+                ' never adds a stale amount, and the update runs only when the read succeeds
+                ' and the RSP is first recorded.
                 Search_Succes = getMontant_AMO(numFacture, montantDejaPaye)
-                If Search_Succes Then
+                If Search_Succes And Not rspPaiementTrouve Then
                     montant_compl = montantDejaPaye + montantRemboursementAMO
                     Search_Succes = Update_Bordereau_AMO(numFacture, montant_compl, priseEnChargeAMO, typeRetour, normeRSP, libelleRejet)
                 End If
 
                 montantDejaPaye = 0
                 Search_Succes = getMontant_AMC(numFacture, montantDejaPaye)
-                If Search_Succes Then
+                If Search_Succes And Not rspPaiementTrouve Then
                     montant_compl = montantDejaPaye + montantRemboursementAMC
                     Search_Succes = Update_Bordereau_AMC(numFacture, montant_compl, priseEnChargeAMC, typeRetour, normeRSP, libelleRejet)
                 End If
@@ -547,14 +548,14 @@ Partial Module Sv_Facturation
                     ' acts on one invoice, the amounts accumulate one after another on the same
                     ' slip.
                     Search_Succes = getMontant_AMO(numFacture, montantDejaPaye)
-                    If Search_Succes Then
+                    If Search_Succes And Not rspPaiementTrouve Then
                         montant_compl = montantDejaPaye + montantRemboursementAMO
                         Search_Succes = Update_Bordereau_AMO(numFacture, montant_compl, priseEnChargeAMO, typeRetour, normeRSP, libelleRejet)
                     End If
 
                     montantDejaPaye = 0
                     Search_Succes = getMontant_AMC(numFacture, montantDejaPaye)
-                    If Search_Succes Then
+                    If Search_Succes And Not rspPaiementTrouve Then
                         montant_compl = montantDejaPaye + montantRemboursementAMC
                         Search_Succes = Update_Bordereau_AMC(numFacture, montant_compl, priseEnChargeAMC, typeRetour, normeRSP, libelleRejet)
                     End If
@@ -563,7 +564,7 @@ Partial Module Sv_Facturation
 
             ' Remboursement MFI
             If Not rspPaiementTrouve Then
-                refDette = "" : dateDette = "" : natureDette = "" : natureOperation = "" : montantMFIRSP = 0 : montantSolde = 0
+                refDette = "" : dateDette = "" : natureDette = "" : natureOperation = "" : montantMFIRSP = 0 : montantSolde = 0 : int_ID_FACTURE_MFI = 0
                 For Each rspMFI As Xml.XmlNode In xmlDoc.DocumentElement.SelectNodes("/HTTPResponse/extractRSPs/fichierRSP[nomFic='" & nomFicRSP & "']/RSP[dateComptable='" & dateComptable & "'][dateLot='" & dateLot & "'][numFacture='" & numFacture & "'][typeRetour='" & typeRetour & "']/MFI")
 
                     Try
@@ -612,10 +613,9 @@ Partial Module Sv_Facturation
                     ' Insert MFI
                     Search_Succes = Insert_Infos_rspMFI(int_ID_RSPPAIEMENTS, refDette, dateDette, natureDette, natureOperation, montantMFIRSP, montantSolde, int_ID_FACTURE, montantVirementMFI)
 
-                    ' A non-empty numFacture compares greater than "". int_ID_FACTURE_MFI is never
-                    ' reset between RSP nodes, so the other-payment detail rows at the end of this
-                    ' RSP take the last invoice set here, which may come from an earlier RSP in
-                    ' the file.
+                    ' A non-empty numFacture compares greater than "". int_ID_FACTURE_MFI is reset
+                    ' for each RSP, so the other-payment detail rows at the end of this RSP take
+                    ' the last invoice set here, or 0 when this RSP has no MFI.
                     If int_ID_FACTURE > 0 And numFacture > "" Then int_ID_FACTURE_MFI = int_ID_FACTURE
                 Next
             End If
@@ -650,9 +650,8 @@ Partial Module Sv_Facturation
                     ' detail rows below are keyed on.
                     Search_Succes = Search_Infos_rspautPAiements(libCode, Montant_AUT_Paiement, int_ID_RSPPAIEMENTS, int_ID_RSPAUTPAIEMENTS)
 
-                    ' Details are filtered by code. If one RSP has two autrePaiement elements with
-                    ' the same code, each one picks up the details of both.
-                    For Each rspautPaiementsdetail As Xml.XmlNode In xmlDoc.DocumentElement.SelectNodes("/HTTPResponse/extractRSPs/fichierRSP[nomFic='" & nomFicRSP & "']/RSP[dateComptable='" & dateComptable & "'][dateLot='" & dateLot & "'][numFacture='" & numFacture & "'][typeRetour='" & typeRetour & "'][totalAutrePaiement='" & totalAutrePaiementRSP & "']/autrePaiement[code='" & libCode & "']/detailAutrePaiement")
+                    ' Details are read from this autrePaiement element only.
+                    For Each rspautPaiementsdetail As Xml.XmlNode In rspAutPaiements.SelectNodes("detailAutrePaiement")
 
                         Try
                             libLibelle = rspautPaiementsdetail.SelectSingleNode("libelle").InnerText
