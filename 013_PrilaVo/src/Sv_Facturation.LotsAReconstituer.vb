@@ -82,12 +82,12 @@ Partial Module Sv_Facturation
         header = request.Headers
         header.Add("Pragma", "no-cache")
 
-        'Get Response
-        requestStream = request.GetRequestStream()
-        requestStream.Write(postdata, 0, postdata.Length)
-        requestStream.Close()
-
         Try
+
+            'Get Response
+            requestStream = request.GetRequestStream()
+            requestStream.Write(postdata, 0, postdata.Length)
+            requestStream.Close()
 
             ' GetResponse throws a WebException for 4xx and 5xx statuses, so those reach the
             ' Catch, not the Else branch.
@@ -121,7 +121,7 @@ Partial Module Sv_Facturation
 
             Dim insert_request_response As Boolean
             ' Runs after the writer is closed, so the archived file is complete.
-            insert_request_response = Tools.Archivage_Request_Response("RSP", "extraireRsps", Application.StartupPath + "\Ws_response_traiterLotAReconstituer.xml")
+            insert_request_response = Tools.Archivage_Request_Response("RSP", "traiterLotAReconstituer", Application.StartupPath + "\Ws_response_traiterLotAReconstituer.xml")
 
             ws_traiterLotAReconstituer = True
 
@@ -132,7 +132,11 @@ Partial Module Sv_Facturation
             Accueil.ZtLibelle.Text = "Erreur ws_ExtraireRsps"
             MsgBox(exc.Message, MsgBoxStyle.Critical, "Ws_traiterLotAReconstituer")
             Accueil.ZtDescription.Text = exc.Message
+            If TypeOf exc Is WebException AndAlso DirectCast(exc, WebException).Response IsNot Nothing Then DirectCast(exc, WebException).Response.Close()
             ws_traiterLotAReconstituer = False
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
 
 
@@ -265,12 +269,12 @@ Partial Module Sv_Facturation
         header = request.Headers
         header.Add("Pragma", "no-cache")
 
-        'Get Response
-        requestStream = request.GetRequestStream()
-        requestStream.Write(postdata, 0, postdata.Length)
-        requestStream.Close()
-
         Try
+
+            'Get Response
+            requestStream = request.GetRequestStream()
+            requestStream.Write(postdata, 0, postdata.Length)
+            requestStream.Close()
 
             response = request.GetResponse()
             responseStream = response.GetResponseStream()
