@@ -71,16 +71,16 @@ Partial Module Sv_Facturation
         '   *****************************************************************************************
         '                      ecriture des données en mode POST
         '   *****************************************************************************************
-        ReqStream = req.GetRequestStream()
-        ReqStream.Write(PostBytes, 0, PostBytes.Length)
-        ReqStream.Close()
+        Try
+            ReqStream = req.GetRequestStream()
+            ReqStream.Write(PostBytes, 0, PostBytes.Length)
+            ReqStream.Close()
 
 
         '   ***********************************************************************************************************
         '                                      reception des données en mode WEB
         '   *****************************************************************************************
         'On obtient la réponse
-        Try
             ' GetResponse throws a WebException on an HTTP error status, so those cases land in
             ' the Catch with code 102.
             objResponse = req.GetResponse
