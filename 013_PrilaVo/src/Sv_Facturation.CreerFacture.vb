@@ -436,9 +436,8 @@ Partial Module Sv_Facturation
 
         ' Controle Prescripteur
         Tools.logs_prilavo("Ws_creerFacture - Controle Prescripteur")
-        ' An empty prescriber aborts before any file is written, but the invoice number may
-        ' already have been requested further up only for later checks; this check itself comes
-        ' first.
+        ' An empty prescriber aborts before any file is written and before the invoice number is
+        ' requested.
         If tmp_Prescription_Prescripteur = "" Then
             MsgBox("Aucun Prescripteur n'a été renseigné", MsgBoxStyle.Critical, "Prescripteur")
             Return False
@@ -548,12 +547,8 @@ Partial Module Sv_Facturation
         NumFactureAlpha = "000000000"
         Select Case PrilaVo.Accueil.LFunction.Text
             Case "Facturer"
-                Dim Code_Retour As String = ""
-                ' The invoice number is requested before several later checks that can return
-                ' False. A rejected invoice has already made this call. Nine-digit padding turns
-                ' 4217 into "000004217".
-                Db_Database.Insert_Numero_Facture(Code_Retour, numeroFacture)
-                NumFactureAlpha = Format(numeroFacture, "000000000")
+                ' The invoice number is only requested once every later check has passed, just
+                ' before the request is saved. Nine-digit padding turns 4217 into "000004217".
 
             Case Else
                 ' Simulations never request a number and always send nine nines.
@@ -1062,7 +1057,7 @@ Partial Module Sv_Facturation
         MMarge_Omega.InnerText = tmp_Prescription_numero_identification
 
         ' The prescription date is formatted below from tmp_Date, which this branch sets.
-        If IsDate(tmp_Prescription_DateEntree) Then
+        If Year(tmp_Prescription_DateEntree) > 1 Then
             tmp_Date = Convert.ToDateTime(tmp_Prescription_DateEntree)
             MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("datePresc"))
         Else
@@ -1137,7 +1132,7 @@ Partial Module Sv_Facturation
                 MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("orgaAT"))
 
                 MMarge_Omega.InnerText = tmp_OrigineAT
-                If IsDate(tmp_DateAT) Then
+                If Year(tmp_DateAT) > 1 Then
                     tmp_Date = Convert.ToDateTime(tmp_DateAT)
                     MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("dateAT"))
                     MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
@@ -1177,7 +1172,7 @@ Partial Module Sv_Facturation
                 If tmp_AccidentDroitCommun = True Then
                     MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("topAccidentDroitCommun"))
                     MMarge_Omega.InnerText = "1"
-                    If IsDate(tmp_DateAT) Then
+                    If Year(tmp_DateAT) > 1 Then
                         tmp_Date = Convert.ToDateTime(tmp_DateAT)
                         MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("dateAccidentDroitCommun"))
                         MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
@@ -1395,6 +1390,7 @@ Partial Module Sv_Facturation
                 CodeLPP = node.SelectSingleNode("codeLPP").InnerText
                 tmp_CMU_TMA_11 = ""
                 tmp_Mode_Calcul_Tarif = ""
+                tmp_CMU_TMA_19 = 0
 
                 ' An invoice dated before Date_Jour uses the plain nomenclature lookup. Invoices
                 ' dated on or after it use the RAC0 lookup, which also takes DateFacture and
@@ -1416,8 +1412,8 @@ Partial Module Sv_Facturation
                     tmp_Prestation_qualitatif = "N"
                 End If
 
-                ' Converts the nomenclature price from euros to cents. tmp_CMU_TMA_19 is not
-                ' cleared inside the loop, so it only changes when the lookup sets it. CInt rounds
+                ' Converts the nomenclature price from euros to cents. tmp_CMU_TMA_19 is cleared
+                ' for each act before the lookup, so a code not found gives 0. CInt rounds
                 ' halves to even, so 0.125 × 100 = 12.5 gives 12.
                 tmp_Prestation_cout_unitaire = CInt(tmp_CMU_TMA_19 * 100)
 
@@ -1826,6 +1822,10 @@ Partial Module Sv_Facturation
         ' invoicing request.
         Select Case PrilaVo.Accueil.LFunction.Text
             Case "Facturer"
+                Dim Code_Retour As String = ""
+                Db_Database.Insert_Numero_Facture(Code_Retour, numeroFacture)
+                NumFactureAlpha = Format(numeroFacture, "000000000")
+                MFacture.SelectSingleNode("numFacture").InnerText = NumFactureAlpha
                 FichiersXML = "ws_Request_fCreerFacture.xml"
 
             Case Else
