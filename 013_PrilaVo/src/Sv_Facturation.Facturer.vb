@@ -71,13 +71,13 @@ Partial Module Sv_Facturation
 
         reqst.ContentLength = SendBytes.Length
 
+        Dim Response As HttpWebResponse = Nothing
+        Dim fichierLits As StreamWriter = Nothing
         Try
 
             Dim RequestStream As Stream = reqst.GetRequestStream()
             RequestStream.Write(SendBytes, 0, SendBytes.Length)
             RequestStream.Close()
-
-            Dim Response As HttpWebResponse
 
             Response = DirectCast(reqst.GetResponse(), HttpWebResponse)
             myCookieJar.Add(Response.Cookies)
@@ -107,7 +107,6 @@ Partial Module Sv_Facturation
 
             Dim responseReader As New StreamReader(resStream)
             reponse_ws = responseReader.ReadToEnd()
-            Dim fichierLits As StreamWriter
             ' Simuler and assistance both write the "simuler" file. R_fFacturer picks its file
             ' with the same label test, so both must stay in step.
             If Accueil.LFunction.Text = "Facturer" Then
@@ -133,6 +132,8 @@ Partial Module Sv_Facturation
             Return True
 
         Catch ex As Exception
+            If fichierLits IsNot Nothing Then fichierLits.Close()
+            If Response IsNot Nothing Then Response.Close()
             Accueil.ZtCode.Text = "102"
             Accueil.ZtLibelle.Text = "Erreur facturer"
             MsgBox(ex.Message, MsgBoxStyle.Critical, "facturer")
@@ -148,9 +149,9 @@ Partial Module Sv_Facturation
     ''' </summary>
     Public Function R_fFacturer(codeRetour, libRetour, idSession)
         Dim docxml_reponse As New XmlDocument
-        ' This load throws if the lireCV file is absent, even though the next load replaces its
+        ' This load is skipped if the lireCV file is absent, since the next load replaces its
         ' content.
-        docxml_reponse.Load(Application.StartupPath & "\Ws_response_lireCV.xml")
+        If File.Exists(Application.StartupPath & "\Ws_response_lireCV.xml") Then docxml_reponse.Load(Application.StartupPath & "\Ws_response_lireCV.xml")
         Dim Code_retour As String = ""
         Dim MyNodesList As XmlNodeList
         If Accueil.LFunction.Text = "Facturer" Then
