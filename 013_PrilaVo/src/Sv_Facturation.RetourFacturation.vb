@@ -239,7 +239,7 @@ Partial Module Sv_Facturation
         Next
 
         lNomPrenom = nz(lnom, "") & " " & nz(lprenom, "")
-        If Len(lNomPrenom) > 255 Then
+        If Len(lNomPrenom) > 60 Then
             lNomPrenom = lNomPrenom.Substring(0, 60)
         End If
 
