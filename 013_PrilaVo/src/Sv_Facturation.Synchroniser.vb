@@ -256,10 +256,11 @@ Partial Module Sv_Facturation
         dataStream.Write(byteArray, 0, byteArray.Length)
         dataStream.Close()
 
+        Dim response As WebResponse = Nothing
         Try
             ' HttpWebRequest raises WebException for error status codes, and that goes to the
             ' Catch. The else branch therefore only sees other non-error codes.
-            Dim response As WebResponse = request.GetResponse()
+            response = request.GetResponse()
 
             dataStream = response.GetResponseStream()
             Dim reader As New StreamReader(dataStream)
@@ -295,6 +296,7 @@ Partial Module Sv_Facturation
             Return True
 
         Catch ex As Exception
+            If response IsNot Nothing Then response.Close()
             Accueil.ZtCode.Text = "100"
             Accueil.ZtLibelle.Text = "Erreur f_Synchroniser"
             MsgBox(ex.Message, MsgBoxStyle.Critical, "f_Synchroniser")
@@ -321,8 +323,8 @@ Partial Module Sv_Facturation
             Try
                 codeRetour = xn.SelectSingleNode("codeRetour").InnerText
             Catch ex As Exception
-                ' "101" is positive, so a missing codeRetour is not treated as a failure by the
-                ' check below.
+                ' "101" is positive, so a missing codeRetour is tested on its own by the check
+                ' below.
                 codeRetour = "101"
             End Try
             Try
@@ -338,8 +340,8 @@ Partial Module Sv_Facturation
             Accueil.ZtCode.Text = codeRetour
             Accueil.ZtLibelle.Text = libRetour
             Accueil.ZtDescription.Text = idSession
-            ' Only a negative code fails; Val gives 0 for non-numeric text, and that passes.
-            If Val(codeRetour) < 0 Then
+            ' A negative or missing code fails; Val gives 0 for non-numeric text, and that passes.
+            If Val(codeRetour) < 0 Or xn.SelectSingleNode("codeRetour") Is Nothing Then
                 MsgBox(libRetour, MsgBoxStyle.Critical, "R_f_Synchroniser")
                 Return False
             End If
@@ -417,8 +419,9 @@ Partial Module Sv_Facturation
         dataStream.Write(byteArray, 0, byteArray.Length)
         dataStream.Close()
 
+        Dim response As WebResponse = Nothing
         Try
-            Dim response As WebResponse = request.GetResponse()
+            response = request.GetResponse()
 
             dataStream = response.GetResponseStream()
             Dim reader As New StreamReader(dataStream)
@@ -452,6 +455,7 @@ Partial Module Sv_Facturation
             Return True
 
         Catch ex As Exception
+            If response IsNot Nothing Then response.Close()
             Accueil.ZtCode.Text = "100"
             Accueil.ZtLibelle.Text = "Erreur ws_Emettre_Lots"
             MsgBox(ex.Message, MsgBoxStyle.Critical, "ws_Emettre_Lots")
@@ -476,7 +480,7 @@ Partial Module Sv_Facturation
             Try
                 codeRetour = xn.SelectSingleNode("codeRetour").InnerText
             Catch ex As Exception
-                ' "101" is positive, so a missing codeRetour does not count as a failure.
+                ' "101" is positive, so a missing codeRetour is tested on its own below.
                 codeRetour = "101"
             End Try
             Try
@@ -492,8 +496,8 @@ Partial Module Sv_Facturation
             Accueil.ZtCode.Text = codeRetour
             Accueil.ZtLibelle.Text = libRetour
             Accueil.ZtDescription.Text = idSession
-            ' Only a negative code fails; non-numeric text gives 0 and passes.
-            If Val(codeRetour) < 0 Then
+            ' A negative or missing code fails; non-numeric text gives 0 and passes.
+            If Val(codeRetour) < 0 Or xn.SelectSingleNode("codeRetour") Is Nothing Then
                 MsgBox(libRetour, MsgBoxStyle.Critical, "R_ws_Emettre_Lots")
                 Return False
             End If
