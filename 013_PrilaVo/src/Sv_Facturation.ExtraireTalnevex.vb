@@ -65,39 +65,39 @@ Partial Module Sv_Facturation
         Dim WS_header As WebHeaderCollection = WS_request.Headers
         WS_header.Add("Pragma", "no-cache")
 
-        Dim webpageStream As Stream = WS_request.GetRequestStream()
-        ' Write the Byte Array to the Webservers
-        webpageStream.Write(ParamByte, 0, ParamByte.Length)
-        webpageStream.Close()
-
         Try
-
-
-            Dim webpageResponse As WebResponse = WS_request.GetResponse()
-            webpageStream = webpageResponse.GetResponseStream()
-
-            Dim WS_response As StreamReader = New StreamReader(webpageStream)
-            Dim returnValue As String = WS_response.ReadToEnd
-
-
-            If CType(webpageResponse, HttpWebResponse).StatusCode = HttpStatusCode.OK Then
-                Accueil.ZtCode.Text = "0"
-                Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
-            Else
-                Accueil.ZtCode.Text = CType(webpageResponse, HttpWebResponse).StatusCode
-                Accueil.ZtLibelle.Text = "Problème d'Appel du Web Service lireCPS"
-            End If
-            Accueil.ZtDescription.Text = returnValue
-
-            Dim Sw1 As New System.IO.StreamWriter(Application.StartupPath & "\Ws_response_extraireTalnevex.xml")
-            Sw1.WriteLine(returnValue)
-            Sw1.Close()
-
-
-
-            WS_response.Close()
+            Dim webpageStream As Stream = WS_request.GetRequestStream()
+            ' Write the Byte Array to the Webservers
+            webpageStream.Write(ParamByte, 0, ParamByte.Length)
             webpageStream.Close()
-            webpageResponse.Close()
+
+
+            Using webpageResponse As WebResponse = WS_request.GetResponse()
+                webpageStream = webpageResponse.GetResponseStream()
+
+                Dim WS_response As StreamReader = New StreamReader(webpageStream)
+                Dim returnValue As String = WS_response.ReadToEnd
+
+
+                If CType(webpageResponse, HttpWebResponse).StatusCode = HttpStatusCode.OK Then
+                    Accueil.ZtCode.Text = "0"
+                    Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
+                Else
+                    Accueil.ZtCode.Text = CType(webpageResponse, HttpWebResponse).StatusCode
+                    Accueil.ZtLibelle.Text = "Problème d'Appel du Web Service lireCPS"
+                End If
+                Accueil.ZtDescription.Text = returnValue
+
+                Dim Sw1 As New System.IO.StreamWriter(Application.StartupPath & "\Ws_response_extraireTalnevex.xml")
+                Sw1.WriteLine(returnValue)
+                Sw1.Close()
+
+
+
+                WS_response.Close()
+                webpageStream.Close()
+                webpageResponse.Close()
+            End Using
 
             Dim resultat As Boolean
             resultat = Archivage_Request_Response("RSP", "extraireTalnevex", Application.StartupPath & "\Ws_response_extraireTalnevex.xml")
@@ -271,6 +271,7 @@ Partial Module Sv_Facturation
             End Try
 
             Try
+                compteur = 0
                 numDoc = nod_PJ.SelectSingleNode("idPJ").InnerText
                 etat = Search_Document_TALNEVEX_byref(numDoc, compteur)
             Catch ex As Exception
@@ -330,12 +331,11 @@ Partial Module Sv_Facturation
         Dim WS_header As WebHeaderCollection = WS_request.Headers
         WS_header.Add("Pragma", "no-cache")
 
-        Dim webpageStream As Stream = WS_request.GetRequestStream()
-        ' Write the Byte Array to the Webservers
-        webpageStream.Write(ParamByte, 0, ParamByte.Length)
-        webpageStream.Close()
-
         Try
+            Dim webpageStream As Stream = WS_request.GetRequestStream()
+            ' Write the Byte Array to the Webservers
+            webpageStream.Write(ParamByte, 0, ParamByte.Length)
+            webpageStream.Close()
 
 
             Dim webpageResponse As WebResponse = WS_request.GetResponse()
