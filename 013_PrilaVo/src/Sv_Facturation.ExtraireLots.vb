@@ -169,7 +169,7 @@ Partial Module Sv_Facturation
                     topAvoir = get_infos_adresses_amo(SiretEmetteur, idFacture)
                     If topAvoir = False Then
                         Call Insert_infos_adresses_amo(SiretEmetteur)
-                        If topAvoir Then
+                        If topAvoir = False Then
                             topAvoir = get_infos_adresses_amo(SiretEmetteur, idFacture)
                             If topAvoir = False Then idFacture = Nothing
                         End If
@@ -339,11 +339,10 @@ Partial Module Sv_Facturation
         headers = request.Headers
         headers.Add("Pragma", "no-cache")
 
-        stream = request.GetRequestStream()
-        stream.Write(data, 0, data.Length)
-        stream.Close()
-
         Try
+            stream = request.GetRequestStream()
+            stream.Write(data, 0, data.Length)
+            stream.Close()
             ' HttpWebRequest throws a WebException for 4xx and 5xx replies, so those land in the
             ' Catch with code "100" and not in the Else branch below.
             response = request.GetResponse()
@@ -365,15 +364,15 @@ Partial Module Sv_Facturation
             End If
             Accueil.ZtDescription.Text = resultStr
 
+            reader3.Close()
+            stream.Close()
+            response.Close()
+
             ' The file is overwritten on every call and closed before archiving so the archived
             ' copy is complete.
             writer = New StreamWriter(Application.StartupPath + "\Ws_response_extraireRsps.xml")
             writer.WriteLine(resultStr)
             writer.Close()
-
-            reader3.Close()
-            stream.Close()
-            response.Close()
 
             ' The archive result is not checked; the call still returns True.
             Dim val1 As Boolean = Archivage_Request_Response("RSP", "extraireRsps", Application.StartupPath + "\Ws_response_extraireRsps.xml")
