@@ -54,13 +54,13 @@ Partial Module Sv_Facturation
         request.ContentLength = byteArray.Length
         Dim headers = request.Headers
         headers.Add("Pragma", "no-cache")
-        ' GetRequestStream opens the connection outside the Try. A failure to connect therefore
-        ' throws to the caller instead of setting the error code.
-        datastream = request.GetRequestStream()
-        datastream.Write(byteArray, 0, byteArray.Length)
-        datastream.Close()
+        ' GetRequestStream opens the connection inside the Try. A failure to connect therefore
+        ' sets the error code.
 
         Try
+            datastream = request.GetRequestStream()
+            datastream.Write(byteArray, 0, byteArray.Length)
+            datastream.Close()
             ' GetResponse throws a WebException for error statuses, so these cases go to the
             ' Catch. The Else below is only reached for other success codes.
             webResponse = request.GetResponse()
@@ -94,6 +94,9 @@ Partial Module Sv_Facturation
             ' the two errors apart.
             Accueil.ZtCode.Text = "100"
             Accueil.ZtLibelle.Text = "Erreur flireCPS"
+            If strmReader IsNot Nothing Then strmReader.Close()
+            If webResponse IsNot Nothing Then webResponse.Close()
+            If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then DirectCast(ex, WebException).Response.Close()
             MsgBox(ex.Message, vbCritical, "flireCPS")
             Accueil.ZtDescription.Text = ex.Message
             flireCPS = False
@@ -397,11 +400,11 @@ Partial Module Sv_Facturation
         request.ContentLength = byteArray.Length
         Dim headers = request.Headers
         headers.Add("Pragma", "no-cache")
-        datastream = request.GetRequestStream()
-        datastream.Write(byteArray, 0, byteArray.Length)
-        datastream.Close()
 
         Try
+            datastream = request.GetRequestStream()
+            datastream.Write(byteArray, 0, byteArray.Length)
+            datastream.Close()
             webResponse = request.GetResponse()
             datastream = webResponse.GetResponseStream()
             strmReader = New StreamReader(datastream)
