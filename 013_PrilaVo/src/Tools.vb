@@ -44,7 +44,7 @@ Module Tools
 
         Dim textReader As XmlTextReader = New XmlTextReader(XMLFromFile)
         Dim laValeur As String = ""
-        Dim Xml As String = My.Computer.FileSystem.ReadAllText(XMLFromFile, System.Text.Encoding.UTF32)
+        Dim Xml As String = My.Computer.FileSystem.ReadAllText(XMLFromFile, System.Text.Encoding.UTF8)
         ' An unmatched refForm changes no control but still returns True.
         Select Case refForm
             Case "creerParamPS"
