@@ -94,8 +94,8 @@ Public Class envoyerLots
         '
         bln_Trouve = search_InfosMagasins(pmss, bln_VidageBal, dte_Debut)
         '
-        ' Si vidage de la Bal exclusivement (bln_VidageBal = True) pas de miseenotes de factures
-        If bln_VidageBal Then
+        ' Si vidage de la Bal exclusivement (bln_VidageBal = True ou case cochée) pas de miseenotes de factures
+        If bln_VidageBal OrElse Cb_VidageBAL.Checked Then
             Call ws_Teletransmettre()
             If R_ws_Teletransmettre(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
                 Bt_Teletranmettre.Enabled = False
@@ -138,7 +138,7 @@ Public Class envoyerLots
         Else
             Bt_MettreEnLots.Enabled = True
             Bt_MettreEnFichiers.Enabled = False
-            Bt_Teletranmettre.Enabled = False
+            Bt_Teletranmettre.Enabled = Not Bt_MettreEnLots.Visible
         End If
     End Sub
 End Class
