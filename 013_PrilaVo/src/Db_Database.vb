@@ -500,9 +500,6 @@ Module Db_Database
             Connection.Close()
             Update_NatureAssuranceAT = True
         Catch ex As Exception
-            Connection.Open()
-            Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
-            LPPReader.Close()
             Connection.Close()
             Update_NatureAssuranceAT = False
         End Try
@@ -686,9 +683,6 @@ Module Db_Database
             Connection.Close()
             Update_NatureAssurance = True
         Catch ex As Exception
-            Connection.Open()
-            Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
-            LPPReader.Close()
             Connection.Close()
             Update_NatureAssurance = False
         End Try
@@ -1017,9 +1011,6 @@ Module Db_Database
             logs_prilavo("Update_Nature_AssuranceFacture - Sortie OK")
             Update_Nature_AssuranceFacture = True
         Catch ex As Exception
-            Connection.Open()
-            Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
-            LPPReader.Close()
             Connection.Close()
             logs_prilavo("Update_Nature_AssuranceFacture - Sortie Erreur")
             Update_Nature_AssuranceFacture = False
@@ -1099,9 +1090,6 @@ Module Db_Database
             Connection.Close()
             Insert_Numero_Facture = True
         Catch ex As Exception
-            Connection.Open()
-            Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
-            LPPReader.Close()
             Connection.Close()
             Insert_Numero_Facture = False
         End Try
@@ -1415,9 +1403,6 @@ Module Db_Database
             Connection.Close()
             Update_NatureAssurance_Retour_Facture = True
         Catch ex As Exception
-            Connection.Open()
-            Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
-            LPPReader.Close()
             Connection.Close()
             Update_NatureAssurance_Retour_Facture = False
         End Try

@@ -61,11 +61,9 @@ Module tmp_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim r As OleDbDataReader = cmd.ExecuteReader
             MsgBox(ex.Message)
-            r.Close()
             Connection.Close()
-            Return True
+            Return False
         End Try
     End Function
 
@@ -536,11 +534,9 @@ Module tmp_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim r As OleDbDataReader = cmd.ExecuteReader
             MsgBox(ex.Message)
-            r.Close()
             Connection.Close()
-            Return True
+            Return False
         End Try
     End Function
 
@@ -609,9 +605,6 @@ Module tmp_Database
             Return True
         Catch ex As Exception
             MsgBox(ex.Message)
-            Connection.Open()
-            Dim r As OleDbDataReader = cmd.ExecuteReader
-            r.Close()
             Connection.Close()
             Return False
         End Try
@@ -699,11 +692,9 @@ Module tmp_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim r As OleDbDataReader = cmd.ExecuteReader
             MsgBox(ex.Message)
-            r.Close()
             Connection.Close()
-            Return True
+            Return False
         End Try
     End Function
 
@@ -945,11 +936,9 @@ Module tmp_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim r As OleDbDataReader = cmd.ExecuteReader
             MsgBox(ex.Message)
-            r.Close()
             Connection.Close()
-            Return True
+            Return False
         End Try
     End Function
 
@@ -976,11 +965,9 @@ Module tmp_Database
             Connection.Close()
             Return True
         Catch ex As Exception
-            Dim r As OleDbDataReader = cmd.ExecuteReader
             MsgBox(ex.Message)
-            r.Close()
             Connection.Close()
-            Return True
+            Return False
         End Try
     End Function
 

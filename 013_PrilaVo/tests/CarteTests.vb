@@ -28,6 +28,19 @@ Public Class CarteTests
         End Using
     End Sub
 
+    ' From the card (option4 = 4): a mutual number without treatment indicator is inserted, and an AMC number is kept.
+    <Fact>
+    Public Sub AttestationAmcInsertFromTheCardKeepsItsNumbers()
+        Using shop As New Shop()
+            shop.Exec(shop.Donnees, "INSERT INTO [Contrat Mutuelles] ([N°], Lien, Contrat_Cmu) VALUES (3, 10, 0);")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosCarteVitale (Info_ETC_ID_FK, Info_CV_MUT_NUM) VALUES (8, '12345678');" &
+                      "INSERT INTO T_InfosCarteVitale (Info_ETC_ID_FK, Info_CV_CPL_NU2) VALUES (9, '87654321');")
+            shop.Run("AttestationAMCInsert", Opts("option1", "8", "option2", "3", "option4", "4"))
+            shop.Run("AttestationAMCInsert", Opts("option1", "9", "option2", "3", "option4", "4"))
+            Assert.Equal("|12345678;87654321|", String.Join(";", From id In {8, 9} Select shop.Scalar(shop.Sv, "SELECT numAMC || '|' || mutnum FROM T_AttestationAMC WHERE ETC_ID_FK = " & id)))
+        End Using
+    End Sub
+
     ' After a Vitale card read, the beneficiary chosen in T_Etat_Civil (born 20/06/2010, rank 1) is stored for record 7.
     <Fact>
     Public Sub MettreAJourIdEtcStoresTheChosenBeneficiary()
@@ -39,6 +52,8 @@ Public Class CarteTests
             shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil (Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation) VALUES ('DURAND', 'LEA', '1800175123456', '2010-06-20 00:00:00', '1', '017510001');")
             shop.Run("MettreAJourIdEtc", Opts("option1", "7"))
             Assert.Equal("LEA", shop.Scalar(shop.Sv, "SELECT Info_CV_PRM_USG FROM T_InfosCarteVitale WHERE Info_ETC_ID_FK = 7"))
+            ' A new card row keeps the serial number as read, as the update of a known card does.
+            Assert.Equal("0123456789", shop.Scalar(shop.Sv, "SELECT Info_CV_VIT_NSER FROM T_InfosCarteVitale WHERE Info_ETC_ID_FK = 7"))
             Assert.Equal("12345678", shop.Scalar(shop.Sv, "SELECT numAMC FROM T_AttestationAMC WHERE ETC_ID_FK = 7"))
         End Using
     End Sub

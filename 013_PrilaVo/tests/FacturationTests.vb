@@ -139,6 +139,24 @@ Public Class FacturationTests
         End Using
     End Sub
 
+    ' A norme 580 return accepting invoice 42 on both parts (codes A): its status and accounting date are stored, the
+    ' amounts already paid and the complementary code stay as they were.
+    <Fact>
+    Public Sub ExtraireRspsKeepsThePaidAmountsOfAnAcceptedReturn()
+        Using shop = ShopWithService()
+            Call <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
+                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0002</nomFic><dateFic>190324</dateFic><norme>580</norme>
+                         <RSP><dateComptable>190324</dateComptable><numFacture>000000042</numFacture><dateFacture>050324</dateFacture><typeRetour>02</typeRetour>
+                             <partAMO><traitement>A</traitement><montantPaiement>1500</montantPaiement></partAMO>
+                             <partAMC><traitement>A</traitement><montantPaiement>700</montantPaiement></partAMC></RSP>
+                     </fichierRSP>
+                 </extractRSPs>.Save(Path.Combine(shop.Cards, "rsps.xml"))
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC, MontantPayeAMO, MontantPayeAMC, traitementAMC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350, 10, 5, 'R');")
+            shop.Run("extraireRsps", Situation)
+            Assert.Equal("E|10.0|5.0|R", shop.Scalar(shop.Sv, "SELECT Statut || '|' || MontantPayeAMO || '|' || MontantPayeAMC || '|' || traitementAMC FROM T_InfosFacture"))
+        End Using
+    End Sub
+
     ' The record 12 (beneficiary, rights, prescription, one forced act of the dossier) after a card read:
     ' Simuler only answers the priced invoice; Facturer posts it with the next number and stores it against the act.
     <Fact>
@@ -227,11 +245,11 @@ Public Class FacturationTests
             shop.Run("transmettrePJUnique", Situation.Concat({New XElement("option1", shop.Dir), New XElement("option2", "6")}).ToArray())
             shop.Run("extraireTalnevex", Situation)
             Assert.Equal("ARCHIVE|0|EMIS|3", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_LibelError || '|' || C_Erreur, '|') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
-            ' The same keys say "Oui" to the confirmation (it opens on "Non") and close the refusal.
+            ' The same key says "Oui" to the confirmation (it opens on "Oui") and closes the refusal.
             For Each id As String In {"5", "6"}
                 Dim idPj = CStr(shop.Scalar(shop.Sv, "SELECT idPJ FROM T_InfosTalnevex WHERE InfosTalneVex_ID = " & id))
                 shop.Run("deletePJ", Situation.Concat({New XElement("option5", id), New XElement("option7", "20100101000000"), New XElement("option8", idPj)}).ToArray(),
-                         Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key shift+Tab", "key Return"))
+                         Sub(p) Shop.Window("^Suppression PJ$", 300, 80, "key Return"))
             Next
             Assert.Equal("5", CStr(shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_ID) FROM T_InfosTalnevex")))
         End Using
@@ -277,6 +295,21 @@ Public Class FacturationTests
         End Using
     End Sub
 
+    ' A flagged row without invoice number does not stop the batch, and an attachment whose invoice is in neither
+    ' table (43) is not posted, alone or after a found one: it stays pending.
+    <Fact>
+    Public Sub TransmettrePjSkipsTheAttachmentsWithoutInvoice()
+        Using shop = ShopWithService()
+            ArchivedPdf(shop)
+            shop.Exec(shop.Sv, Talnevex(5, "a.pdf", -1) & Talnevex(6, "a.pdf", -1) & Talnevex(7, "a.pdf", -1) &
+                      "UPDATE T_InfosTalnevex SET InfosTalneVex_NUMFAC = '43' WHERE InfosTalneVex_ID = 6;UPDATE T_InfosTalnevex SET InfosTalneVex_NUMFAC = NULL WHERE InfosTalneVex_ID = 7;")
+            shop.Run("transmettrePJ", Situation.Concat({New XElement("option1", shop.Dir)}).ToArray())
+            shop.Run("transmettrePJUnique", Situation.Concat({New XElement("option1", shop.Dir), New XElement("option2", "6")}).ToArray())
+            Assert.Equal({"000000042"}, shop.Calls().Where(Function(c) c.StartsWith("ajouterPJ?")).Select(Function(c) Text.RegularExpressions.Regex.Match(c, "numFacture=(\d*)").Groups(1).Value).ToArray())
+            Assert.Equal("5|0;6|-1;7|-1", shop.Scalar(shop.Sv, "SELECT group_concat(InfosTalneVex_ID || '|' || Pointage, ';') FROM (SELECT * FROM T_InfosTalnevex ORDER BY InfosTalneVex_ID)"))
+        End Using
+    End Sub
+
     ' The single attachment of option2 is posted even though it is not flagged and was sent before; the others wait.
     <Fact>
     Public Sub TransmettrePjUniquePostsTheChosenAttachmentThenTransmits()
@@ -296,6 +329,76 @@ Public Class FacturationTests
             Dim response = shop.Run("inconnu", Situation)
             Assert.Equal("inconnu", Shop.Field(response, "title"))
             Assert.Equal("123456789", Shop.Field(response, "noFacturation"))
+        End Using
+    End Sub
+
+
+    ' The same payment returns extracted twice, a norme 580 one paying 20.00 on invoice 42 and a norme 576 one whose
+    ' act pays 10.00 on invoice 43: each slip is paid once.
+    <Fact>
+    Public Sub ExtraireRspsTwicePaysEachSlipOnce()
+        Using shop As New Shop()
+            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+            Call <extractFactures><facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture></facture>
+                     <facture><numFacture>000000043</numFacture><dateFacture>20240305</dateFacture></facture></extractFactures>.Save(Path.Combine(shop.Cards, "factures.xml"))
+            shop.StartAreaFse()
+            Call <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
+                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0001</nomFic><dateFic>190324</dateFic><norme>580</norme>
+                         <RSP><dateComptable>190324</dateComptable><dateLot>060324</dateLot><numFacture>000000042</numFacture><dateFacture>050324</dateFacture><typeRetour>01</typeRetour>
+                             <totalAutrePaiement>0</totalAutrePaiement><partAMO><traitement>P</traitement><montantPaiement>2000</montantPaiement></partAMO></RSP>
+                     </fichierRSP>
+                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0002</nomFic><dateFic>190324</dateFic><norme>576</norme>
+                         <RSP><dateComptable>190324</dateComptable><dateLot>060324</dateLot><numFacture>000000043</numFacture><dateFacture>050324</dateFacture><typeRetour>RP</typeRetour>
+                             <totalAutrePaiement>0</totalAutrePaiement><acte><dateExec>050324</dateExec><codePresta>PAD</codePresta><montantRemboursementAMO>1000</montantRemboursementAMO></acte></RSP>
+                     </fichierRSP>
+                 </extractRSPs>.Save(Path.Combine(shop.Cards, "rsps.xml"))
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350), ('43', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350);")
+            shop.Exec(shop.Donnees, "INSERT INTO [Bordereau Mutuelle] (NumFacture, TotalCPAM, TotalTmoCPAM, TotalMutuelle, Paiement_RO, Paiement_RC) VALUES ('42', 60, 0, 0, 0, 0), ('43', 60, 0, 0, 0, 0);")
+            shop.Run("extraireRsps", Situation)
+            shop.Run("extraireRsps", Situation)
+            Assert.Equal("42:20.0|43:10.0", shop.Scalar(shop.Donnees, "SELECT group_concat(NumFacture || ':' || Paiement_RO, '|') FROM (SELECT * FROM [Bordereau Mutuelle] ORDER BY NumFacture)"))
+        End Using
+    End Sub
+
+    ' Mailbox only, ticked without the advanced mode: the transmit button only teletransmits.
+    <Fact>
+    Public Sub EmettreLotsWithTheMailboxBoxOnlyTransmits()
+        Using shop = ShopWithService()
+            shop.Exec(shop.Donnees, "INSERT INTO Paramètres (nu, ModeAvance) VALUES (1, 0);")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_CODREG, Info_Facture_CODCAI, Info_Facture_CODCEN, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', '01', '751', '0001', 60, 350);")
+            Dim response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 714 403", "click 794 170"))
+            Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Equal("teletransmettre", String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre")))
+        End Using
+    End Sub
+
+    ' Record 12 as in FacturerPostsTheInvoiceAndStoresItsTotals, but its prescriber is not in Prescripteurs: the invoice
+    ' is refused and takes no number.
+    <Fact>
+    Public Sub FacturerRefusedTakesNoInvoiceNumber()
+        Using shop As New Shop()
+            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+            VitaleCard.Cv().Save(Path.Combine(shop.Cards, "cv.xml"))
+            shop.StartAreaFse()
+            shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil ([N°], Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation, Mutuelle) VALUES (12, 'DURAND', 'JEAN', '1800175123456', '1980-01-15 00:00:00', '1', '017510001', '0');" &
+                           "INSERT INTO T_Lunettes ([N°], Prescripteur, [Date Ordonnance], [Facture Editée le], [NUMERO FACTURE], PXTOTALTTC, CPAMTP, MutuelleTP, TiersPayant) VALUES (12, 'DR HOUSE', '2024-02-01 00:00:00', '2024-03-05 00:00:00', 'F000000042', 150, 7.22, 0, -1);")
+            shop.Exec(shop.Donnees, "INSERT INTO T_NumFacture (NumeroFacture) VALUES (41);" &
+                      "INSERT INTO Paramètres (nu, RaisonSociale, [PlafondSécu], ModeAvance) VALUES (1, 'OPTIQUE MARTIN', 3864, -1);" &
+                      "INSERT INTO Sesam_Vitale (Type_Dossier, Lien, modeSecur, natureAssurance, dateDebutDroitAMO, dateFinDroitAMO, pieceJustifAMO, pieceJustifAMC) VALUES ('O', 12, '1', '10', '2024-01-01 00:00:00', '2024-12-31 00:00:00', '4', '0');")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage) VALUES (12, 1, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1);")
+            Call <OptimumClassicII><donneesActe><Acte><refLiaison>1</refLiaison><codeActe>VRT</codeActe><codeLPP>2203240</codeLPP><qualificatifDepense></qualificatifDepense>
+                                                       <montantNet>150</montantNet><MontantAMC>0</MontantAMC><nombreUnite>1</nombreUnite></Acte></donneesActe>
+                     <donneesTP><numeroMutuelle></numeroMutuelle><TPtotalAMC>0</TPtotalAMC></donneesTP></OptimumClassicII>.Save(Path.Combine(shop.Dir, "LORRONIX_facturer.XML"))
+            shop.Run("lireCV", Situation.Concat({New XElement("option1", "20240305")}).ToArray())
+            shop.Run("MettreAJourIdEtc", Situation.Concat({New XElement("option1", "12")}).ToArray())
+            Dim opts = Situation.Concat({New XElement("option1", "12"), New XElement("option2", "O"), New XElement("option3", "1"), New XElement("option5", "1"), New XElement("modeSecur", "1")}).ToArray()
+            shop.Run("Facturer", opts, Sub(p)
+                                           Shop.Window("^Facturer$", 984, 517, "click 51 487")
+                                           Shop.Window("^Prescripteur$", 200, 80, "key Return")
+                                           Shop.Window("^&Annuler$", 89, 23, "click 44 11")
+                                       End Sub)
+            Assert.DoesNotContain(shop.Calls(), Function(c) c.StartsWith("facturer?"))
+            Assert.Equal("41", CStr(shop.Scalar(shop.Donnees, "SELECT NumeroFacture FROM T_NumFacture")))
         End Using
     End Sub
 
