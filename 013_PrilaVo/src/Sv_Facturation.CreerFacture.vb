@@ -234,7 +234,7 @@ Partial Module Sv_Facturation
         Dim noeudFacture As XmlNode
         Dim PS As XmlNode
         Dim MBenef As XmlNode
-        Dim MMarge_Omega As XmlNode
+        Dim MElement As XmlNode
         Dim MAMO As XmlNode
         Dim MAMC As XmlNode
         Dim MPresc As XmlNode
@@ -565,8 +565,8 @@ Partial Module Sv_Facturation
         ' Professionnel de sante
         PS = MFacture.AppendChild(FichierXML.CreateElement("PS"))
 
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("numSituation"))
-        MMarge_Omega.InnerText = PrilaVo.Accueil.Zt_Option5.Text
+        MElement = PS.AppendChild(FichierXML.CreateElement("numSituation"))
+        MElement.InnerText = PrilaVo.Accueil.Zt_Option5.Text
 
         idcallFact = ""
         Tools.logs_prilavo("Ws_creerFacture - Appel Numero Facturation")
@@ -578,8 +578,8 @@ Partial Module Sv_Facturation
         ' This call fills idcallFact, the key for the active situation lookup below, so it must
         ' run before get_SituationActive.
         Sv_Database.Get_noFacturation(idcallFact, RO_cleservice, i_Resultat_PartialRedo, RO_Va_date_de_partial_tp, RO_Va_date_de_final_tp, init_Situation_Immatriculation)
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("numIdentFact"))
-        MMarge_Omega.InnerText = idcallFact
+        MElement = PS.AppendChild(FichierXML.CreateElement("numIdentFact"))
+        MElement.InnerText = idcallFact
 
         Prestation_Delegue_NoTarification = 0
 
@@ -588,10 +588,10 @@ Partial Module Sv_Facturation
         tmp_Emetteur_Nom = ""
         tmp_Emetteur_Prenom = ""
         Sv_Database.Get_Emetteur(1, tmp_Emetteur_Id, tmp_Emetteur_Nom, tmp_Emetteur_Prenom)
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("nom"))
-        MMarge_Omega.InnerText = tmp_Emetteur_Nom
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("prenom"))
-        MMarge_Omega.InnerText = tmp_Emetteur_Prenom
+        MElement = PS.AppendChild(FichierXML.CreateElement("nom"))
+        MElement.InnerText = tmp_Emetteur_Nom
+        MElement = PS.AppendChild(FichierXML.CreateElement("prenom"))
+        MElement.InnerText = tmp_Emetteur_Prenom
 
         ' Situation active
         tmp_CodeConvention = ""
@@ -620,33 +620,33 @@ Partial Module Sv_Facturation
                             tmp_Facturation_RaisonSociale
                             )
 
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("codeConv"))
-        MMarge_Omega.InnerText = tmp_CodeConvention
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("spec"))
-        MMarge_Omega.InnerText = tmp_CodeSpecialite
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("zoneTarif"))
-        MMarge_Omega.InnerText = tmp_ActeZoneTarif
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("zoneIK"))
-        MMarge_Omega.InnerText = tmp_Facturation_Zone_IK
+        MElement = PS.AppendChild(FichierXML.CreateElement("codeConv"))
+        MElement.InnerText = tmp_CodeConvention
+        MElement = PS.AppendChild(FichierXML.CreateElement("spec"))
+        MElement.InnerText = tmp_CodeSpecialite
+        MElement = PS.AppendChild(FichierXML.CreateElement("zoneTarif"))
+        MElement.InnerText = tmp_ActeZoneTarif
+        MElement = PS.AppendChild(FichierXML.CreateElement("zoneIK"))
+        MElement.InnerText = tmp_Facturation_Zone_IK
 
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("agr1"))
-        MMarge_Omega.InnerText = tmp_AffectAgregD1
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("agr2"))
-        MMarge_Omega.InnerText = tmp_AffectAgregD2
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("agr3"))
-        MMarge_Omega.InnerText = tmp_AffectAgregD3
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("condExercice"))
-        MMarge_Omega.InnerText = tmp_Facturation_TypeExercice
+        MElement = PS.AppendChild(FichierXML.CreateElement("agr1"))
+        MElement.InnerText = tmp_AffectAgregD1
+        MElement = PS.AppendChild(FichierXML.CreateElement("agr2"))
+        MElement.InnerText = tmp_AffectAgregD2
+        MElement = PS.AppendChild(FichierXML.CreateElement("agr3"))
+        MElement.InnerText = tmp_AffectAgregD3
+        MElement = PS.AppendChild(FichierXML.CreateElement("condExercice"))
+        MElement.InnerText = tmp_Facturation_TypeExercice
 
         ' code structure
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("typeIdentStruct"))
-        MMarge_Omega.InnerText = tmp_Facturation_Type_Structure
+        MElement = PS.AppendChild(FichierXML.CreateElement("typeIdentStruct"))
+        MElement.InnerText = tmp_Facturation_Type_Structure
         ' No Siret
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("numIdentStruct"))
-        MMarge_Omega.InnerText = tmp_Facturation_NumeroStructure
+        MElement = PS.AppendChild(FichierXML.CreateElement("numIdentStruct"))
+        MElement.InnerText = tmp_Facturation_NumeroStructure
         ' raison Sociale
-        MMarge_Omega = PS.AppendChild(FichierXML.CreateElement("nomStruct"))
-        MMarge_Omega.InnerText = tmp_Facturation_RaisonSociale
+        MElement = PS.AppendChild(FichierXML.CreateElement("nomStruct"))
+        MElement.InnerText = tmp_Facturation_RaisonSociale
 
         Tools.logs_prilavo("Ws_creerFacture - Ecriture Beneficiaire")
         MBenef = MFacture.AppendChild(FichierXML.CreateElement("beneficiaire"))
@@ -679,12 +679,12 @@ Partial Module Sv_Facturation
         End Select
 
         ' Code type identification Beneficiaire
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("typeIdentBenef"))
-        MMarge_Omega.InnerText = tmp_iAffectationCle
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("typeIdentBenef"))
+        MElement.InnerText = tmp_iAffectationCle
 
         ' nom du beneficiaire
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("nom"))
-        MMarge_Omega.InnerText = tmp_AffectationNom
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("nom"))
+        MElement.InnerText = tmp_AffectationNom
 
         ' prenom du beneficiaire, sans caracteres accentues
         tmp_AffectationPrenom = tmp_AffectationPrenom.Replace("é", "e")
@@ -694,29 +694,29 @@ Partial Module Sv_Facturation
         tmp_AffectationPrenom = tmp_AffectationPrenom.Replace("ê", "e")
         tmp_AffectationPrenom = tmp_AffectationPrenom.Replace("ô", "o")
         tmp_AffectationPrenom = tmp_AffectationPrenom.Replace("ô", "o")
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("prenom"))
-        MMarge_Omega.InnerText = tmp_AffectationPrenom
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("prenom"))
+        MElement.InnerText = tmp_AffectationPrenom
 
         ' numero securite sociale du beneficiaire
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("numSecu"))
-        MMarge_Omega.InnerText = tmp_Immatriculation
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("numSecu"))
+        MElement.InnerText = tmp_Immatriculation
 
         ' date de naissance du beneficiaire
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("dateNaissBenef"))
-        MMarge_Omega.InnerText = tmp_date_naissance
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("rangNaiss"))
-        MMarge_Omega.InnerText = tmp_rangNaiss
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("dateNaissBenef"))
+        MElement.InnerText = tmp_date_naissance
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("rangNaiss"))
+        MElement.InnerText = tmp_rangNaiss
 
         ' qualite du beneficiaire
-        MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("qualite"))
-        MMarge_Omega.InnerText = tmp_AffectPosition
+        MElement = MBenef.AppendChild(FichierXML.CreateElement("qualite"))
+        MElement.InnerText = tmp_AffectPosition
 
         str_serviceAMO = ""
         str_serviceAMO = PrilaVo.Facturer.Cb_ServiceAMO.SelectedValue
         ' Codes of one character or less are left out, as is an empty or unset selection.
         If Len(str_serviceAMO) > 1 Then
-            MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("codeServiceAMO"))
-            MMarge_Omega.InnerText = str_serviceAMO
+            MElement = MBenef.AppendChild(FichierXML.CreateElement("codeServiceAMO"))
+            MElement.InnerText = str_serviceAMO
         End If
 
         tmp_NatureAssurance = 0
@@ -766,20 +766,20 @@ Partial Module Sv_Facturation
                                )
         ' Ajout ALD
         If tmp_OD > 0 Then
-            MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("codeALD"))
-            MMarge_Omega.InnerText = tmp_OD
+            MElement = MBenef.AppendChild(FichierXML.CreateElement("codeALD"))
+            MElement.InnerText = tmp_OD
 
         End If
 
         If tmp_Mat_TopForcee = True Then
             tmp_Date = Convert.ToDateTime(tmp_Mat_FinDroits_Theorique)
 
-            MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("dateFinMaterTheo"))
-            MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+            MElement = MBenef.AppendChild(FichierXML.CreateElement("dateFinMaterTheo"))
+            MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
             tmp_Date = Convert.ToDateTime(tmp_Mat_FinDroits_Forcee)
 
-            MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("dateFinMaterForcee"))
-            MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+            MElement = MBenef.AppendChild(FichierXML.CreateElement("dateFinMaterForcee"))
+            MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
         End If
 
         ' Attestation papier a joindre si pas de carte vitale
@@ -791,8 +791,8 @@ Partial Module Sv_Facturation
             Case "4", "A"
             Case Else
                 If PrilaVo.Facturer.Cb_Exonerations.SelectedValue > "" Then
-                    MMarge_Omega = MBenef.AppendChild(FichierXML.CreateElement("cleLibelleTaux"))
-                    MMarge_Omega.InnerText = PrilaVo.Facturer.Cb_Exonerations.SelectedValue
+                    MElement = MBenef.AppendChild(FichierXML.CreateElement("cleLibelleTaux"))
+                    MElement.InnerText = PrilaVo.Facturer.Cb_Exonerations.SelectedValue
                 End If
         End Select
 
@@ -810,17 +810,17 @@ Partial Module Sv_Facturation
 
         MAMO = MBenef.AppendChild(FichierXML.CreateElement("attestationAMO"))
 
-        MMarge_Omega = MAMO.AppendChild(FichierXML.CreateElement("regime"))
-        MMarge_Omega.InnerText = tmp_Esmp_Regime_code
+        MElement = MAMO.AppendChild(FichierXML.CreateElement("regime"))
+        MElement.InnerText = tmp_Esmp_Regime_code
 
-        MMarge_Omega = MAMO.AppendChild(FichierXML.CreateElement("caisseGest"))
-        MMarge_Omega.InnerText = tmp_Esmp_CG_code
+        MElement = MAMO.AppendChild(FichierXML.CreateElement("caisseGest"))
+        MElement.InnerText = tmp_Esmp_CG_code
 
-        MMarge_Omega = MAMO.AppendChild(FichierXML.CreateElement("centreGest"))
-        MMarge_Omega.InnerText = tmp_Esmp_Centre_Gestion_code
+        MElement = MAMO.AppendChild(FichierXML.CreateElement("centreGest"))
+        MElement.InnerText = tmp_Esmp_Centre_Gestion_code
 
-        MMarge_Omega = MAMO.AppendChild(FichierXML.CreateElement("pieceJustifAMO"))
-        MMarge_Omega.InnerText = str_attestationAMO
+        MElement = MAMO.AppendChild(FichierXML.CreateElement("pieceJustifAMO"))
+        MElement.InnerText = str_attestationAMO
 
         NumIdentAssure = CLng(Val(PrilaVo.Facturer.Tb_IdAssure.Text))
 
@@ -885,22 +885,22 @@ Partial Module Sv_Facturation
                 tmp_AMC_CritSecondaire = tmp_CodeCcamc
             End If
 
-            MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("pieceJustifAMC"))
-            MMarge_Omega.InnerText = tmp_Config_code_organisme
+            MElement = MAMC.AppendChild(FichierXML.CreateElement("pieceJustifAMC"))
+            MElement.InnerText = tmp_Config_code_organisme
 
-            MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("topGestionSeparee"))
+            MElement = MAMC.AppendChild(FichierXML.CreateElement("topGestionSeparee"))
             ' Only -1, the Visual Basic True value, maps to "1". Any other value, including 1,
             ' gives "0". The same rule applies to refusAMO below.
             Select Case tmp_Config_Facture_TopGestionSeparee
                 Case Is = -1
-                    MMarge_Omega.InnerText = "1"
+                    MElement.InnerText = "1"
                 Case Else
-                    MMarge_Omega.InnerText = "0"
+                    MElement.InnerText = "0"
             End Select
 
             If tmp_AMC_Effectuant_NumMutuelle > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("typeAttestationParticuliere"))
-                MMarge_Omega.InnerText = UCase(tmp_AMC_Effectuant_NumMutuelle)
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("typeAttestationParticuliere"))
+                MElement.InnerText = UCase(tmp_AMC_Effectuant_NumMutuelle)
             End If
             If UCase(tmp_AMC_Effectuant_NumMutuelle) = "AME_BASE" Then tmp_forceamemere = True
 
@@ -916,42 +916,42 @@ Partial Module Sv_Facturation
             End Select
 
             If tmp_AMC_Effectuant_NumADH > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("numAMC"))
-                MMarge_Omega.InnerText = tmp_AMC_Effectuant_NumADH
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("numAMC"))
+                MElement.InnerText = tmp_AMC_Effectuant_NumADH
             End If
 
             If tmp_AMC_NoAdherant > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("mutnum"))
-                MMarge_Omega.InnerText = tmp_AMC_NoAdherant
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("mutnum"))
+                MElement.InnerText = tmp_AMC_NoAdherant
             End If
 
             If tmp_AMC_IdPFELibelle > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("numEDI"))
-                MMarge_Omega.InnerText = tmp_AMC_IdPFELibelle
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("numEDI"))
+                MElement.InnerText = tmp_AMC_IdPFELibelle
 
             End If
 
             Select Case tmp_Config_Facture_TopGestionSeparee
                 Case Is = -1
                     If tmp_AMC_PFELibelleST > "" Then
-                        MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("typeConv"))
-                        MMarge_Omega.InnerText = tmp_AMC_PFELibelleST
+                        MElement = MAMC.AppendChild(FichierXML.CreateElement("typeConv"))
+                        MElement.InnerText = tmp_AMC_PFELibelleST
                     End If
                 Case Else
                     ' Without separate management, typeConv is always "RO", whatever the database
                     ' holds.
-                    MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("typeConv"))
-                    MMarge_Omega.InnerText = "RO"
+                    MElement = MAMC.AppendChild(FichierXML.CreateElement("typeConv"))
+                    MElement.InnerText = "RO"
             End Select
 
             If tmp_AMC_CritSecondaire > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("critSecondaire"))
-                MMarge_Omega.InnerText = tmp_AMC_CritSecondaire
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("critSecondaire"))
+                MElement.InnerText = tmp_AMC_CritSecondaire
             End If
 
             If tmp_AMC_Effectuant_Num_contrat_individuel > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("garanties"))
-                MMarge_Omega.InnerText = tmp_AMC_Effectuant_Num_contrat_individuel
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("garanties"))
+                MElement.InnerText = tmp_AMC_Effectuant_Num_contrat_individuel
             End If
 
             ' When the AMC record has no adherent number, the one from the civil-state record is
@@ -961,56 +961,56 @@ Partial Module Sv_Facturation
             End If
 
             If tmp_AMC_Effectuant_numero_adherent_mutuelle > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("numAdherent"))
-                MMarge_Omega.InnerText = tmp_AMC_Effectuant_numero_adherent_mutuelle
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("numAdherent"))
+                MElement.InnerText = tmp_AMC_Effectuant_numero_adherent_mutuelle
             End If
 
             If tmp_AMC_effectuant_identifiant_Fichier > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("idAssure"))
-                MMarge_Omega.InnerText = tmp_AMC_effectuant_identifiant_Fichier
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("idAssure"))
+                MElement.InnerText = tmp_AMC_effectuant_identifiant_Fichier
             End If
 
             If Val(tmp_AMC_TypeContrat) > 0 Then
                 ' Type de contrat
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("typeContrat"))
-                MMarge_Omega.InnerText = tmp_AMC_TypeContrat
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("typeContrat"))
+                MElement.InnerText = tmp_AMC_TypeContrat
             End If
 
-            MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("refusAMO"))
+            MElement = MAMC.AppendChild(FichierXML.CreateElement("refusAMO"))
             Select Case tmp_AMC_IM_RefusTPSS_Code_Prestation
                 Case -1
-                    MMarge_Omega.InnerText = "1"
+                    MElement.InnerText = "1"
                 Case Else
-                    MMarge_Omega.InnerText = "0"
+                    MElement.InnerText = "0"
             End Select
 
             ' In Visual Basic an empty string equals Nothing, so empty values are skipped as well.
             ' Val then "00" formatting turns "3" into "03" and non-numeric text into "00".
             If Not tmp_AMC_IMM_AMC_Reseau_Gestion_Code_Traitement = Nothing Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("indicTrait"))
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("indicTrait"))
 
-                MMarge_Omega.InnerText = Format(Val(tmp_AMC_IMM_AMC_Reseau_Gestion_Code_Traitement), "00")
+                MElement.InnerText = Format(Val(tmp_AMC_IMM_AMC_Reseau_Gestion_Code_Traitement), "00")
 
             End If
 
             If Not tmp_AMC_IMM_AMC_Reseau_Gestion_Client = Nothing Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("aiguillageSTS"))
-                MMarge_Omega.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_Client
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("aiguillageSTS"))
+                MElement.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_Client
             End If
 
             If tmp_AMC_IMM_AMC_Reseau_Gestion_Service_STS > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("codeRoutage"))
-                MMarge_Omega.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_Service_STS
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("codeRoutage"))
+                MElement.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_Service_STS
             End If
 
             If tmp_AMC_IMM_AMC_Reseau_Gestion_acheminement > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("idHote"))
-                MMarge_Omega.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_acheminement
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("idHote"))
+                MElement.InnerText = tmp_AMC_IMM_AMC_Reseau_Gestion_acheminement
             End If
 
             If tmp_AMC_Tp_AMC_Identifiant_Client_Gestionaire_IM > "" Then
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("domaine"))
-                MMarge_Omega.InnerText = tmp_AMC_Tp_AMC_Identifiant_Client_Gestionaire_IM
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("domaine"))
+                MElement.InnerText = tmp_AMC_Tp_AMC_Identifiant_Client_Gestionaire_IM
 
             End If
 
@@ -1018,16 +1018,16 @@ Partial Module Sv_Facturation
             If IsDate(tmp_IM_DebutValidite) Then
 
                 tmp_Date = Convert.ToDateTime(tmp_IM_DebutValidite)
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("dateDebut"))
-                MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("dateDebut"))
+                MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
 
             End If
 
             If IsDate(tmp_IM_FinValidite) Then
 
                 tmp_Date = Convert.ToDateTime(tmp_IM_FinValidite)
-                MMarge_Omega = MAMC.AppendChild(FichierXML.CreateElement("dateFin"))
-                MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+                MElement = MAMC.AppendChild(FichierXML.CreateElement("dateFin"))
+                MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
 
             End If
 
@@ -1053,38 +1053,38 @@ Partial Module Sv_Facturation
 
         MPresc = MFacture.AppendChild(FichierXML.CreateElement("prescription"))
 
-        MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("numIdentPresc"))
-        MMarge_Omega.InnerText = tmp_Prescription_numero_identification
+        MElement = MPresc.AppendChild(FichierXML.CreateElement("numIdentPresc"))
+        MElement.InnerText = tmp_Prescription_numero_identification
 
         ' The prescription date is formatted below from tmp_Date, which this branch sets.
         If Year(tmp_Prescription_DateEntree) > 1 Then
             tmp_Date = Convert.ToDateTime(tmp_Prescription_DateEntree)
-            MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("datePresc"))
+            MElement = MPresc.AppendChild(FichierXML.CreateElement("datePresc"))
         Else
             MsgBox("La date de Presdcription n'est pas renseignée", MsgBoxStyle.Critical, "Prescripteur")
             Return False
         End If
 
-        MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+        MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
 
-        MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("codeSpecPresc"))
-        MMarge_Omega.InnerText = tmp_Prescription_code_specialite
+        MElement = MPresc.AppendChild(FichierXML.CreateElement("codeSpecPresc"))
+        MElement.InnerText = tmp_Prescription_code_specialite
 
         If tmp_Prescription_Rpps > "" Then
-            MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("RPPSPresc"))
-            MMarge_Omega.InnerText = tmp_Prescription_Rpps
+            MElement = MPresc.AppendChild(FichierXML.CreateElement("RPPSPresc"))
+            MElement.InnerText = tmp_Prescription_Rpps
         End If
 
-        MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("typePresc"))
-        MMarge_Omega.InnerText = tmp_Prescription_type_identification
+        MElement = MPresc.AppendChild(FichierXML.CreateElement("typePresc"))
+        MElement.InnerText = tmp_Prescription_type_identification
 
         ' topPrescSNCF is always written, as "1" or "0".
         If tmp_Prescription_SNCF = True Then
-            MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("topPrescSNCF"))
-            MMarge_Omega.InnerText = "1"
+            MElement = MPresc.AppendChild(FichierXML.CreateElement("topPrescSNCF"))
+            MElement.InnerText = "1"
         Else
-            MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("topPrescSNCF"))
-            MMarge_Omega.InnerText = "0"
+            MElement = MPresc.AppendChild(FichierXML.CreateElement("topPrescSNCF"))
+            MElement.InnerText = "0"
         End If
 
         PrescriptionRenouvelableNombreDeFois = 1
@@ -1100,12 +1100,12 @@ Partial Module Sv_Facturation
 
         Select Case PrescriptionRenouvelableNombreDeFois
             Case 2
-                MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("originePrescription"))
-                MMarge_Omega.InnerText = "I"
+                MElement = MPresc.AppendChild(FichierXML.CreateElement("originePrescription"))
+                MElement.InnerText = "I"
 
             Case 3
-                MMarge_Omega = MPresc.AppendChild(FichierXML.CreateElement("originePrescription"))
-                MMarge_Omega.InnerText = "A"
+                MElement = MPresc.AppendChild(FichierXML.CreateElement("originePrescription"))
+                MElement.InnerText = "A"
 
         End Select
 
@@ -1120,8 +1120,8 @@ Partial Module Sv_Facturation
                 ' gets sent.
                 If IsDate(tmp_DateMaternite) Then
                     tmp_Date = Convert.ToDateTime(tmp_DateMaternite)
-                    MMarge_Omega = MAT.AppendChild(FichierXML.CreateElement("dateMaternite"))
-                    MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+                    MElement = MAT.AppendChild(FichierXML.CreateElement("dateMaternite"))
+                    MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
                 End If
             Case 41
                 AT = MFacture.AppendChild(FichierXML.CreateElement("accidentTravail"))
@@ -1129,67 +1129,67 @@ Partial Module Sv_Facturation
                 If tmp_OrigineAT = "" Then
                     tmp_OrigineAT = tmp_CodeCcamc
                 End If
-                MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("orgaAT"))
+                MElement = AT.AppendChild(FichierXML.CreateElement("orgaAT"))
 
-                MMarge_Omega.InnerText = tmp_OrigineAT
+                MElement.InnerText = tmp_OrigineAT
                 If Year(tmp_DateAT) > 1 Then
                     tmp_Date = Convert.ToDateTime(tmp_DateAT)
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("dateAT"))
-                    MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+                    MElement = AT.AppendChild(FichierXML.CreateElement("dateAT"))
+                    MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
                 End If
                 If tmp_NumAT > "" Then
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("numAT"))
-                    MMarge_Omega.InnerText = tmp_NumAT
+                    MElement = AT.AppendChild(FichierXML.CreateElement("numAT"))
+                    MElement.InnerText = tmp_NumAT
                 End If
                 ' Both flags in this block are always written, as "1" or "0".
                 If tmp_FactureAT = True Then
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("topPresentationFAT"))
-                    MMarge_Omega.InnerText = "1"
+                    MElement = AT.AppendChild(FichierXML.CreateElement("topPresentationFAT"))
+                    MElement.InnerText = "1"
                 Else
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("topPresentationFAT"))
-                    MMarge_Omega.InnerText = "0"
+                    MElement = AT.AppendChild(FichierXML.CreateElement("topPresentationFAT"))
+                    MElement.InnerText = "0"
                 End If
                 If tmp_AMC_RO_conserve_DRE = True Then
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("topPresenceOrgaATSupportHorsCV"))
-                    MMarge_Omega.InnerText = "1"
+                    MElement = AT.AppendChild(FichierXML.CreateElement("topPresenceOrgaATSupportHorsCV"))
+                    MElement.InnerText = "1"
                 Else
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("topPresenceOrgaATSupportHorsCV"))
-                    MMarge_Omega.InnerText = "0"
+                    MElement = AT.AppendChild(FichierXML.CreateElement("topPresenceOrgaATSupportHorsCV"))
+                    MElement.InnerText = "0"
                 End If
 
                 If Rang_AT > 0 Then
-                    MMarge_Omega = AT.AppendChild(FichierXML.CreateElement("mtAPIAS"))
+                    MElement = AT.AppendChild(FichierXML.CreateElement("mtAPIAS"))
                     ' Rang_AT is converted to cents as for the other amounts: 12.34 gives 1234.
-                    MMarge_Omega.InnerText = CInt(Rang_AT * 100)
+                    MElement.InnerText = CInt(Rang_AT * 100)
                 End If
 
             Case 99
                 SMG = MFacture.AppendChild(FichierXML.CreateElement("SMG"))
-                MMarge_Omega = SMG.AppendChild(FichierXML.CreateElement("totalPEC"))
-                MMarge_Omega.InnerText = CInt(tmp_MontantPEC * 100)
+                MElement = SMG.AppendChild(FichierXML.CreateElement("totalPEC"))
+                MElement.InnerText = CInt(tmp_MontantPEC * 100)
             Case Else
                 MAL = MFacture.AppendChild(FichierXML.CreateElement("maladie"))
                 If tmp_AccidentDroitCommun = True Then
-                    MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("topAccidentDroitCommun"))
-                    MMarge_Omega.InnerText = "1"
+                    MElement = MAL.AppendChild(FichierXML.CreateElement("topAccidentDroitCommun"))
+                    MElement.InnerText = "1"
                     If Year(tmp_DateAT) > 1 Then
                         tmp_Date = Convert.ToDateTime(tmp_DateAT)
-                        MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("dateAccidentDroitCommun"))
-                        MMarge_Omega.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
+                        MElement = MAL.AppendChild(FichierXML.CreateElement("dateAccidentDroitCommun"))
+                        MElement.InnerText = Format(tmp_Date.Year, "0000") & Format(tmp_Date.Month, "00") & Format(tmp_Date.Day, "00")
                     End If
                 Else
-                    MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("topAccidentDroitCommun"))
-                    MMarge_Omega.InnerText = "0"
+                    MElement = MAL.AppendChild(FichierXML.CreateElement("topAccidentDroitCommun"))
+                    MElement.InnerText = "0"
                 End If
                 ' topAlsaceMoselle is only written in mode 5; other modes send no such element.
                 Select Case tmp_Facturation_ModeSecurise
                     Case 5
                         If tmp_AlsaceMoselle = True Then
-                            MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("topAlsaceMoselle"))
-                            MMarge_Omega.InnerText = "1"
+                            MElement = MAL.AppendChild(FichierXML.CreateElement("topAlsaceMoselle"))
+                            MElement.InnerText = "1"
                         Else
-                            MMarge_Omega = MAL.AppendChild(FichierXML.CreateElement("topAlsaceMoselle"))
-                            MMarge_Omega.InnerText = "0"
+                            MElement = MAL.AppendChild(FichierXML.CreateElement("topAlsaceMoselle"))
+                            MElement.InnerText = "0"
                         End If
 
                 End Select
@@ -1209,11 +1209,11 @@ Partial Module Sv_Facturation
 
             MPEC = MFacture.AppendChild(FichierXML.CreateElement("PEC"))
 
-            MMarge_Omega = MPEC.AppendChild(FichierXML.CreateElement("refPEC"))
-            MMarge_Omega.InnerText = tmp_PEC_prestation_OK
+            MElement = MPEC.AppendChild(FichierXML.CreateElement("refPEC"))
+            MElement.InnerText = tmp_PEC_prestation_OK
             If tmp_Prestation_honoho > 0 Then
-                MMarge_Omega = MPEC.AppendChild(FichierXML.CreateElement("montantPECAVentiler"))
-                MMarge_Omega.InnerText = CInt(tmp_Prestation_honoho * 100)
+                MElement = MPEC.AppendChild(FichierXML.CreateElement("montantPECAVentiler"))
+                MElement.InnerText = CInt(tmp_Prestation_honoho * 100)
             End If
 
         End If
@@ -1276,13 +1276,13 @@ Partial Module Sv_Facturation
 
             MPrest = MFacture.AppendChild(FichierXML.CreateElement("prestationFR"))
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("idPrestation"))
-            MMarge_Omega.InnerText = tmp_Rang
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("idPrestation"))
+            MElement.InnerText = tmp_Rang
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("originePresta"))
-            MMarge_Omega.InnerText = "PS"
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("originePresta"))
+            MElement.InnerText = "PS"
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("dateExec"))
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("dateExec"))
 
             ' A Date variable always passes IsDate, so for every act the start date is replaced by
             ' the dossier end date. An unset end date stays at 1 Jan 0001, and the year test below
@@ -1322,10 +1322,10 @@ Partial Module Sv_Facturation
                     DateDreRefAMC = Format(Now.Year, "0000") & Format(Now.Month, "00") & Format(Now.Day, "00")
             End Select
 
-            MMarge_Omega.InnerText = DateDreRefAMC
+            MElement.InnerText = DateDreRefAMC
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("topDomicile"))
-            MMarge_Omega.InnerText = "0"
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("topDomicile"))
+            MElement.InnerText = "0"
 
             ' Per-act data is only read from the database when the dossier counter found acts.
             ' Otherwise every act goes through the not-found path and uses values from the feed
@@ -1482,13 +1482,13 @@ Partial Module Sv_Facturation
                 tmp_Prestation_Numero_EP1 = tmp_Prestation_Numero_Executant.ToString()
             End If
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("codePresta"))
-            MMarge_Omega.InnerText = tmp_CodePresta
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("codePresta"))
+            MElement.InnerText = tmp_CodePresta
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("montantHonoraires"))
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("montantHonoraires"))
             ' The fee is montantNet in cents, taken from the feed line rather than from the
             ' database price.
-            MMarge_Omega.InnerText = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
+            MElement.InnerText = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
 
             If acte_Trouve Then
             Else
@@ -1498,15 +1498,15 @@ Partial Module Sv_Facturation
             End If
 
             If tmp_Prestation_qualitatif > "" Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("qualifDepense"))
-                MMarge_Omega.InnerText = tmp_Prestation_qualitatif
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("qualifDepense"))
+                MElement.InnerText = tmp_Prestation_qualitatif
             End If
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("coeff"))
-            MMarge_Omega.InnerText = tmp_Prestation_CoeffMultiplicateur
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("coeff"))
+            MElement.InnerText = tmp_Prestation_CoeffMultiplicateur
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("quantite"))
-            MMarge_Omega.InnerText = node.SelectSingleNode("nombreUnite").InnerText
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("quantite"))
+            MElement.InnerText = node.SelectSingleNode("nombreUnite").InnerText
 
             ' The AMO amount and unit price are capped at montantNet in cents. For example,
             ' montantNet "12.50" gives 1250, so a unit price of 1500 becomes 1250. Val only reads
@@ -1514,17 +1514,17 @@ Partial Module Sv_Facturation
             If CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100) < tmp_Prestation_montant_remb_amo Then tmp_Prestation_montant_remb_amo = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
             If CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100) < tmp_Prestation_cout_unitaire Then tmp_Prestation_cout_unitaire = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("prixUnit"))
-            MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("prixUnit"))
+            MElement.InnerText = tmp_Prestation_cout_unitaire
 
             ' tmp_Prestation_quantite holds the reimbursement rate (acte_Taux), not a quantity.
             ' Only rates up to 100 are written, and the AMO amount is written with them or not at
             ' all.
             If tmp_Prestation_quantite <= 100 Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("tauxRemboursementAMO"))
-                MMarge_Omega.InnerText = tmp_Prestation_quantite
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMO"))
-                MMarge_Omega.InnerText = tmp_Prestation_montant_remb_amo
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("tauxRemboursementAMO"))
+                MElement.InnerText = tmp_Prestation_quantite
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMO"))
+                MElement.InnerText = tmp_Prestation_montant_remb_amo
             End If
 
             ' MontantAMC is required on every Acte node; a missing node throws on InnerText.
@@ -1537,73 +1537,73 @@ Partial Module Sv_Facturation
             Select Case PrilaVo.Accueil.LFunction.Text
                 Case "STS"
                     If tmp_Prestation_montant_remb_amc > 0 Then
-                        MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
-                        MMarge_Omega.InnerText = tmp_Prestation_montant_remb_amc
+                        MElement = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
+                        MElement.InnerText = tmp_Prestation_montant_remb_amc
                     End If
                 Case Else
                     If tmp_Prestation_CodeFormuleAMC > "" Then
                         If tmp_Prestation_montant_remb_amc > 0 Then
-                            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
-                            MMarge_Omega.InnerText = tmp_Prestation_montant_remb_amc
+                            MElement = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
+                            MElement.InnerText = tmp_Prestation_montant_remb_amc
                         End If
                     Else
                         If tmp_Prestation_Absconse Then
-                            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
-                            MMarge_Omega.InnerText = tmp_Prestation_montant_remb_amc
+                            MElement = MPrest.AppendChild(FichierXML.CreateElement("montantRemboursementAMC"))
+                            MElement.InnerText = tmp_Prestation_montant_remb_amc
                         End If
                     End If
             End Select
 
             If tmp_Prestation_typepresta > "" Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("typePresta"))
-                MMarge_Omega.InnerText = tmp_Prestation_typepresta
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("typePresta"))
+                MElement.InnerText = tmp_Prestation_typepresta
             End If
 
             If tmp_Prestation_TypeNomenclature > "" Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("typeNomenclature"))
-                MMarge_Omega.InnerText = tmp_Prestation_TypeNomenclature
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("typeNomenclature"))
+                MElement.InnerText = tmp_Prestation_TypeNomenclature
             End If
 
             If tmp_Prestation_GroupeFonctionnelGeneral > "" Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("groupeFonctionnelGeneral"))
-                MMarge_Omega.InnerText = tmp_Prestation_GroupeFonctionnelGeneral
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("groupeFonctionnelGeneral"))
+                MElement.InnerText = tmp_Prestation_GroupeFonctionnelGeneral
             End If
 
             If tmp_Prestation_GroupeFonctionnelDetaille > "" Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("groupeFonctionnelDetaille"))
-                MMarge_Omega.InnerText = tmp_Prestation_GroupeFonctionnelDetaille
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("groupeFonctionnelDetaille"))
+                MElement.InnerText = tmp_Prestation_GroupeFonctionnelDetaille
             End If
 
             ' In degraded mode, codeJustifETM comes only from the ALD code: "4" when tmp_OD is
             ' positive, otherwise no element.
             If UCase(PrilaVo.Facturer.Cb_modeSecur.Text) = "DEGRADE" Then
                 If Val(tmp_OD) > 0 Then
-                    MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("codeJustifETM"))
-                    MMarge_Omega.InnerText = "4"
+                    MElement = MPrest.AppendChild(FichierXML.CreateElement("codeJustifETM"))
+                    MElement.InnerText = "4"
                 End If
             Else
                 If Val(tmp_justificatif_exo_ticket_moderateur) > 0 Then
-                    MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("codeJustifETM"))
-                    MMarge_Omega.InnerText = tmp_justificatif_exo_ticket_moderateur
+                    MElement = MPrest.AppendChild(FichierXML.CreateElement("codeJustifETM"))
+                    MElement.InnerText = tmp_justificatif_exo_ticket_moderateur
                 End If
             End If
 
             If Not tmp_prestation_accordEP = 99 Then
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("accordEP"))
-                MMarge_Omega.InnerText = tmp_prestation_accordEP
-                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("dateDemandeEP"))
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("accordEP"))
+                MElement.InnerText = tmp_prestation_accordEP
+                MElement = MPrest.AppendChild(FichierXML.CreateElement("dateDemandeEP"))
                 ' The request date is formatted from acte_DateDemandeEP as returned for this act.
                 ' An unset date gives "00010101".
                 tmp_DateDemandeEPAlpha = Format(acte_DateDemandeEP.Year, "0000") & Format(acte_DateDemandeEP.Month, "00") & Format(acte_DateDemandeEP.Day, "00")
-                MMarge_Omega.InnerText = tmp_DateDemandeEPAlpha
+                MElement.InnerText = tmp_DateDemandeEPAlpha
                 If acte_IdentEP > "" Then
-                    MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("identEP"))
-                    MMarge_Omega.InnerText = acte_IdentEP
+                    MElement = MPrest.AppendChild(FichierXML.CreateElement("identEP"))
+                    MElement.InnerText = acte_IdentEP
                 End If
             End If
 
-            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("topPreventionCommuneAMOAMC"))
-            MMarge_Omega.InnerText = "0"
+            MElement = MPrest.AppendChild(FichierXML.CreateElement("topPreventionCommuneAMOAMC"))
+            MElement.InnerText = "0"
 
             ' Plafond
             tmp_Plafond_Libelle = ""
@@ -1619,11 +1619,11 @@ Partial Module Sv_Facturation
                     If System.DateTime.Compare(DateFacture, Date_Jour) < 0 Then
                         Resultat = Db_Database.search_nomenclature(CodeLPP, 2, tmp_Plafond_Libelle, tmp_Prix_refus_facture)
 
-                        MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
+                        MElement = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
                         If tmp_Prix_refus_facture > 0 Then
-                            MMarge_Omega.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
+                            MElement.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
                         Else
-                            MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+                            MElement.InnerText = tmp_Prestation_cout_unitaire
                         End If
                     Else
                         Resultat = Db_Database.search_nomenclature_RAC0(CodeLPP, _
@@ -1635,12 +1635,12 @@ Partial Module Sv_Facturation
                                                              DateFacture)
 
                         If tmp_Mode_Calcul_prix_refus_facture = "A" Then
-                            MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
+                            MElement = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
 
                             If tmp_Prix_refus_facture > 0 Then
-                                MMarge_Omega.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
+                                MElement.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
                             Else
-                                MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+                                MElement.InnerText = tmp_Prestation_cout_unitaire
                             End If
                         Else
 
@@ -1656,11 +1656,11 @@ Partial Module Sv_Facturation
                             If System.DateTime.Compare(DateFacture, Date_Jour) < 0 Then
                                 Resultat = Db_Database.search_nomenclature(CodeLPP, 2, tmp_Plafond_Libelle, tmp_Prix_refus_facture)
 
-                                MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
+                                MElement = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
                                 If tmp_Prix_refus_facture > 0 Then
-                                    MMarge_Omega.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
+                                    MElement.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
                                 Else
-                                    MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+                                    MElement.InnerText = tmp_Prestation_cout_unitaire
                                 End If
                             Else
                                 Resultat = Db_Database.search_nomenclature_RAC0(CodeLPP, _
@@ -1672,12 +1672,12 @@ Partial Module Sv_Facturation
                                                                      DateFacture)
 
                                 If tmp_Mode_Calcul_prix_refus_facture = "A" Then
-                                    MMarge_Omega = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
+                                    MElement = MPrest.AppendChild(FichierXML.CreateElement("plafondCMU"))
 
                                     If tmp_Prix_refus_facture > 0 Then
-                                        MMarge_Omega.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
+                                        MElement.InnerText = CInt(CDbl(Tools.nz(tmp_Prix_refus_facture, 0)) * 100)
                                     Else
-                                        MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+                                        MElement.InnerText = tmp_Prestation_cout_unitaire
                                     End If
                                 Else
 
@@ -1700,29 +1700,29 @@ Partial Module Sv_Facturation
 
                 MExec = MPrest.AppendChild(FichierXML.CreateElement("executant"))
 
-                MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("numIdentFactExec"))
-                MMarge_Omega.InnerText = tmp_Prescription_numero_identification
+                MElement = MExec.AppendChild(FichierXML.CreateElement("numIdentFactExec"))
+                MElement.InnerText = tmp_Prescription_numero_identification
 
-                MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("codeConvExec"))
-                MMarge_Omega.InnerText = tmp_Prescription_conventionnement
+                MElement = MExec.AppendChild(FichierXML.CreateElement("codeConvExec"))
+                MElement.InnerText = tmp_Prescription_conventionnement
 
-                MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("specExec"))
-                MMarge_Omega.InnerText = tmp_Prescription_code_specialite
+                MElement = MExec.AppendChild(FichierXML.CreateElement("specExec"))
+                MElement.InnerText = tmp_Prescription_code_specialite
 
-                MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("zoneTarifExec"))
-                MMarge_Omega.InnerText = tmp_Prescription_zone_tarif
+                MElement = MExec.AppendChild(FichierXML.CreateElement("zoneTarifExec"))
+                MElement.InnerText = tmp_Prescription_zone_tarif
 
-                MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("condExerciceExec"))
-                MMarge_Omega.InnerText = tmp_Prescription_type_identification
+                MElement = MExec.AppendChild(FichierXML.CreateElement("condExerciceExec"))
+                MElement.InnerText = tmp_Prescription_type_identification
 
                 If tmp_Prescription_Rpps > "" Then
-                    MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("RPPSExec"))
-                    MMarge_Omega.InnerText = tmp_Prescription_Rpps
+                    MElement = MExec.AppendChild(FichierXML.CreateElement("RPPSExec"))
+                    MElement.InnerText = tmp_Prescription_Rpps
                 End If
 
                 If tmp_Prescription_Num_Finess_juridique > "" Then
-                    MMarge_Omega = MExec.AppendChild(FichierXML.CreateElement("numIdentStructExec"))
-                    MMarge_Omega.InnerText = tmp_Prescription_Num_Finess_juridique
+                    MElement = MExec.AppendChild(FichierXML.CreateElement("numIdentStructExec"))
+                    MElement.InnerText = tmp_Prescription_Num_Finess_juridique
                 End If
 
             End If
@@ -1731,11 +1731,11 @@ Partial Module Sv_Facturation
             If CodeLPP > "" Then
                 MLPP = MPrest.AppendChild(FichierXML.CreateElement("LPP"))
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("codeLPP"))
-                MMarge_Omega.InnerText = CodeLPP
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("codeLPP"))
+                MElement.InnerText = CodeLPP
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("typePrestaLPP"))
-                MMarge_Omega.InnerText = tmp_PresuffixeMatDebutDroit
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("typePrestaLPP"))
+                MElement.InnerText = tmp_PresuffixeMatDebutDroit
 
                 ' Type "L" carries the act's own LPP start and end dates. Every other type,
                 ' including the "A" set for acts not found, gets only a start date equal to the
@@ -1743,17 +1743,17 @@ Partial Module Sv_Facturation
                 Select Case tmp_PresuffixeMatDebutDroit
                     Case "L"
 
-                        MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("dateDebut"))
-                        MMarge_Omega.InnerText = Format(tmp_Prestation_LPP_DateDebut.Year, "0000") & Format(tmp_Prestation_LPP_DateDebut.Month, "00") & Format(tmp_Prestation_LPP_DateDebut.Day, "00")
+                        MElement = MLPP.AppendChild(FichierXML.CreateElement("dateDebut"))
+                        MElement.InnerText = Format(tmp_Prestation_LPP_DateDebut.Year, "0000") & Format(tmp_Prestation_LPP_DateDebut.Month, "00") & Format(tmp_Prestation_LPP_DateDebut.Day, "00")
 
-                        MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("dateFin"))
-                        MMarge_Omega.InnerText = Format(tmp_Prestation_LPP_DateFin.Year, "0000") & Format(tmp_Prestation_LPP_DateFin.Month, "00") & Format(tmp_Prestation_LPP_DateFin.Day, "00")
+                        MElement = MLPP.AppendChild(FichierXML.CreateElement("dateFin"))
+                        MElement.InnerText = Format(tmp_Prestation_LPP_DateFin.Year, "0000") & Format(tmp_Prestation_LPP_DateFin.Month, "00") & Format(tmp_Prestation_LPP_DateFin.Day, "00")
 
                     Case Else
 
                         ' La date de debut doit toujours être delivrée
-                        MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("dateDebut"))
-                        MMarge_Omega.InnerText = DateDreRefAMC
+                        MElement = MLPP.AppendChild(FichierXML.CreateElement("dateDebut"))
+                        MElement.InnerText = DateDreRefAMC
 
                 End Select
 
@@ -1761,16 +1761,16 @@ Partial Module Sv_Facturation
                 ' prixUnitairePublicLPP written just below.
                 If CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100) < tmp_Prestation_cout_unitaire Then tmp_Prestation_cout_unitaire = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("tarifLPP"))
-                MMarge_Omega.InnerText = tmp_Prestation_cout_unitaire
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("tarifLPP"))
+                MElement.InnerText = tmp_Prestation_cout_unitaire
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("nbUnites"))
-                MMarge_Omega.InnerText = node.SelectSingleNode("nombreUnite").InnerText
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("nbUnites"))
+                MElement.InnerText = node.SelectSingleNode("nombreUnite").InnerText
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("prixUnitairePublicLPP"))
-                MMarge_Omega.InnerText = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("prixUnitairePublicLPP"))
+                MElement.InnerText = CInt(Val(node.SelectSingleNode("montantNet").InnerText) * 100)
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("mtTotalLPP"))
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("mtTotalLPP"))
 
                 ' mtTotalLPP is the smaller of unit price times units and net times units. For
                 ' example, unit 1250, net 1500 and 3 units give 3750 against 4500, so 3750 is
@@ -1781,10 +1781,10 @@ Partial Module Sv_Facturation
                 If tmp_Prestation_totalNet < tmp_Prestation_montant_tp Then
                     tmp_Prestation_montant_tp = tmp_Prestation_totalNet
                 End If
-                MMarge_Omega.InnerText = tmp_Prestation_montant_tp
+                MElement.InnerText = tmp_Prestation_montant_tp
 
-                MMarge_Omega = MLPP.AppendChild(FichierXML.CreateElement("mtTotalTTC"))
-                MMarge_Omega.InnerText = tmp_Prestation_totalNet
+                MElement = MLPP.AppendChild(FichierXML.CreateElement("mtTotalTTC"))
+                MElement.InnerText = tmp_Prestation_totalNet
 
             End If
 
@@ -1797,18 +1797,18 @@ Partial Module Sv_Facturation
                     If tmp_Prestation_CodeFormuleAMC > "" Then
                         MFormule = MPrest.AppendChild(FichierXML.CreateElement("formulePrestaAMC"))
 
-                        MMarge_Omega = MFormule.AppendChild(FichierXML.CreateElement("idFormuleAMC"))
-                        MMarge_Omega.InnerText = tmp_Prestation_CodeFormuleAMC
+                        MElement = MFormule.AppendChild(FichierXML.CreateElement("idFormuleAMC"))
+                        MElement.InnerText = tmp_Prestation_CodeFormuleAMC
 
                         Select Case tmp_IdParamFormuleAMC
                             Case Is > 0
                                 MParam = MFormule.AppendChild(FichierXML.CreateElement("paramFormuleAMC"))
 
-                                MMarge_Omega = MParam.AppendChild(FichierXML.CreateElement("idParam"))
-                                MMarge_Omega.InnerText = tmp_IdParamFormuleAMC
+                                MElement = MParam.AppendChild(FichierXML.CreateElement("idParam"))
+                                MElement.InnerText = tmp_IdParamFormuleAMC
 
-                                MMarge_Omega = MParam.AppendChild(FichierXML.CreateElement("valeur"))
-                                MMarge_Omega.InnerText = tmp_prestation_type_transport_qtedistanceparam
+                                MElement = MParam.AppendChild(FichierXML.CreateElement("valeur"))
+                                MElement.InnerText = tmp_prestation_type_transport_qtedistanceparam
 
                         End Select
 
