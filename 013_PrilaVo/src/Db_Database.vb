@@ -514,8 +514,6 @@ Module Db_Database
         Dim Support_AT, Sql As String
         Dim Lien As Long
         Dim Cmd As System.Data.OleDb.OleDbCommand
-        Dim resultt
-        Dim zz As String
         Dim SqlParams As New List(Of Object)
 
         Support_AT = ""
@@ -524,7 +522,6 @@ Module Db_Database
 
         Sv_Database.Connection.ConnectionString = "provider=Microsoft.ACE.OLEDB.12.0 ; data source = " & Accueil.ZtWrkDb.Text & ";"
 
-        zz = ""
         Sql = ""
         Dim A_datNow As DateTime
         Dim Date_Ref As String

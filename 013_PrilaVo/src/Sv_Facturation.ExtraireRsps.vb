@@ -37,7 +37,6 @@ Partial Module Sv_Facturation
 
         Dim racines = xmlDoc.DocumentElement.SelectNodes("/HTTPResponse")
 
-        Dim deuxBest As String = Format(Now, "HHMMss")
 
         Dim libCode As String, libLibelle As String, commentaire As String
         Dim dateDebutPeriode As String, dateFinPeriode As String, dateNaissOuvrantDroits As String

@@ -393,7 +393,7 @@ Module Sv_Referentiel
 
     Public Function R_ws_creerParamPS(ByRef codeRetour, ByRef libRetour, ByRef idSession)
         Dim nodedate As XmlNode : Dim RetnodeList As XmlNodeList = Nothing
-        Dim doc As New XmlDocument : Dim code As String = "" : Dim JourTimNodenodeList As XmlNodeList = Nothing
+        Dim doc As New XmlDocument : Dim code As String = ""
         Dim idx0, idx1, idx As Integer : Dim reponse As String = "" : Dim Val_R2 As String = "" : Dim openErr As Boolean
         Dim fichier_R2 As String = "" : Dim rep As Boolean
         Dim no_ident_fact As String = ""
@@ -591,7 +591,7 @@ Module Sv_Referentiel
 
     Public Function R_ws_creerOrganisme(ByRef codeRetour, ByRef libRetour, ByRef idSession)
         Dim nodedate As XmlNode : Dim RetnodeList As XmlNodeList = Nothing
-        Dim doc As New XmlDocument : Dim code As String = "" : Dim JourTimNodenodeList As XmlNodeList = Nothing
+        Dim doc As New XmlDocument : Dim code As String = ""
         Dim idx0, idx1, idx As Integer : Dim reponse As String = "" : Dim Val_R2 As String = "" : Dim openErr As Boolean
         Dim fichier_R2 As String = "" : Dim rep As Boolean
 
@@ -705,7 +705,7 @@ Module Sv_Referentiel
     Public Function r_ws_supprimerParamPS(ByRef codeRetour, ByRef libRetour, ByRef idSession)
 
         Dim nodedate As XmlNode : Dim RetnodeList As XmlNodeList = Nothing
-        Dim doc As New XmlDocument : Dim code As String = "" : Dim JourTimNodenodeList As XmlNodeList = Nothing
+        Dim doc As New XmlDocument : Dim code As String = ""
         Dim idx0, idx1, idx As Integer : Dim reponse As String = "" : Dim Val_R2 As String = "" : Dim openErr As Boolean
         Dim fichier_R2 As String = "" : Dim rep As Boolean
         Dim no_ident_fact As String = ""
@@ -1155,7 +1155,7 @@ Module Sv_Referentiel
     Public Function r_Get_Date_Lecteur(ByRef codeRetour, ByRef libRetour, ByRef idSession)
 
         Dim nodedate As XmlNode : Dim RetnodeList As XmlNodeList = Nothing
-        Dim doc As New XmlDocument : Dim Dt_DateLecteur As DateTime : Dim Dt_TimeLecteur As DateTime : Dim code As String = "" : Dim JourTimNodenodeList As XmlNodeList = Nothing
+        Dim doc As New XmlDocument : Dim Dt_DateLecteur As DateTime : Dim Dt_TimeLecteur As DateTime : Dim code As String = ""
         Dim idx0, idx1, idx As Integer : Dim reponse As String = "" : Dim Val_R2 As String = "" : Dim openErr As Boolean
         Dim fichier_R2 As String = "" : Dim rep As Boolean
         Dim str_Dt_DateLecteur As String = ""
@@ -1289,7 +1289,7 @@ Module Sv_Referentiel
     Public Function R_Update_DateLecteur(ByRef codeRetour, ByRef libRetour, ByRef idSession)
 
         Dim nodedate As XmlNode : Dim RetnodeList As XmlNodeList = Nothing
-        Dim doc As New XmlDocument : Dim Dt_DateLecteur As DateTime : Dim Dt_TimeLecteur As DateTime : Dim code As String = "" : Dim JourTimNodenodeList As XmlNodeList = Nothing
+        Dim doc As New XmlDocument : Dim Dt_DateLecteur As DateTime : Dim Dt_TimeLecteur As DateTime : Dim code As String = ""
         Dim idx0, idx1, idx As Integer : Dim reponse As String = "" : Dim Val_R2 As String = "" : Dim openErr As Boolean
         Dim fichier_R2 As String = "" : Dim rep As Boolean
         Dim str_Dt_DateLecteur As String = ""

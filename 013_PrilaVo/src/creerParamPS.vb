@@ -22,13 +22,13 @@ Public Class creerParamPS
         '*******************************************
 
         ' Code Spécialité
-        Dim dodo1 As New DataTable
-        dodo1.Columns.Add("C1")
-        dodo1.Columns.Add("C2")
-        dodo1.Columns.Add("C3")
-        dodo1.Rows.Add("64", "", "Fournisseurs Optique médicale : Titre II, chapitre 2 de la LPP")
-        dodo1.Rows.Add("65", "", "Fournisseurs Audioprothèses : Titre II, chapitre 3 de la LPP")
-        Cb_Specialite.DataSource = dodo1
+        Dim tbSpecialite As New DataTable
+        tbSpecialite.Columns.Add("C1")
+        tbSpecialite.Columns.Add("C2")
+        tbSpecialite.Columns.Add("C3")
+        tbSpecialite.Rows.Add("64", "", "Fournisseurs Optique médicale : Titre II, chapitre 2 de la LPP")
+        tbSpecialite.Rows.Add("65", "", "Fournisseurs Audioprothèses : Titre II, chapitre 3 de la LPP")
+        Cb_Specialite.DataSource = tbSpecialite
         Cb_Specialite.ValueMember = "C1"
         Cb_Specialite.DisplayMember = "C3"
         ' DropDown style lets the user type a value that is not in the table. ValueMember holds
@@ -101,7 +101,6 @@ Public Class creerParamPS
         g_emetteur()
     End Sub
     Sub g_emetteur()
-        Dim fff As String = ""
         If Lb_ListSituations.SelectedItems.Count > 0 Then
             ' MultiSelect is off, so at most one row matches. The fields end up holding that row's
             ' values.
