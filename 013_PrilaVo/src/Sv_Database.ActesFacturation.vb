@@ -35,12 +35,7 @@ Partial Module Sv_Database
         Cmd.Parameters.AddWithValue("@TypeDossier", typDossier)
         Cmd.Parameters.AddWithValue("@Id_Dossier", idDossier)
         Connection.Open()
-        Try
-            objReader = Cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        objReader = ExecuteReaderOrClose(Cmd)
         ' These defaults hold when no row matches. The other outputs keep whatever values the
         ' caller passed in.
         forceActe_F = False

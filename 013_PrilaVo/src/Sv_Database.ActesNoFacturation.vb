@@ -37,12 +37,7 @@ Partial Module Sv_Database
 
         Dim objfield As XmlNode
         Dim objvoLigne As XmlNode
-        Try
-            myReader1 = myCommand.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        myReader1 = ExecuteReaderOrClose(myCommand)
         Do While myReader1.Read()
             Try
                 InfosActe_ID = nzdbnull(myReader1("InfosActe_ID"), "0")
@@ -220,12 +215,7 @@ Partial Module Sv_Database
         myCommand.CommandText = Mysql_AllInterv ' Appel de notre chaine SQL
         Dim myReader As OleDbDataReader  'Variable utiliser pour stocker les données retourner par une requete SQL
         Connection.Open()
-        Try
-            myReader = myCommand.ExecuteReader
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        myReader = ExecuteReaderOrClose(myCommand)
         Do While myReader.Read()
             Try
                 ' A null column gives False.
@@ -293,12 +283,7 @@ Partial Module Sv_Database
         myCommand.CommandText = Mysql_AllInterv ' Appel de notre chaine SQL
         Dim myReader As OleDbDataReader  'Variable utiliser pour stocker les données retourner par une requete SQL
         Connection.Open()
-        Try
-            myReader = myCommand.ExecuteReader
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        myReader = ExecuteReaderOrClose(myCommand)
         Dim Caisse_Gest_At = ""
         Dim Caisse_Gest_At_D = ""
         Dim Caisse_Gest_At_U = ""

@@ -101,14 +101,8 @@ Partial Module Sv_Database
         command.CommandText = SQL
 
         ' Errors while opening or running the query close the connection and reach the caller.
-        Dim dataset_cmd As OleDbDataReader = Nothing
-        Try
-            Connection.Open()
-            dataset_cmd = command.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        Dim dataset_cmd As OleDbDataReader = ExecuteReaderOrClose(command)
 
         ' Only the first matching row is used. The function returns inside the loop.
         Do While dataset_cmd.Read

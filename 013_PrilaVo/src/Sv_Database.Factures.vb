@@ -159,13 +159,7 @@ Partial Module Sv_Database
 
         cmd1.CommandText = sql
         Connection.Open()
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd1.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd1)
         ' Every branch returns on the first row, so only the first matching invoice is used.
         While reader.Read
             Try
@@ -206,13 +200,7 @@ Partial Module Sv_Database
         cmd.CommandText = sql
         Connection.Open()
 
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         While reader.Read
             Try
                 IdFacture = Tools.nzdbnull(reader.Item("Info_Facture_ID"), 0)
@@ -352,13 +340,7 @@ Partial Module Sv_Database
         cmd.CommandText = SQL
         Connection.Open()
 
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         While reader.Read
             Try
 

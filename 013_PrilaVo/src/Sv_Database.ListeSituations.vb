@@ -111,12 +111,7 @@ Partial Module Sv_Database
         cmd.CommandText = sql
         Connection.Open()
 
-        Try
-            dr = cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        dr = ExecuteReaderOrClose(cmd)
 
         wInfoCps_NUM_IDN = ""
         wInfoCps_CLE_IDN = ""
@@ -236,12 +231,7 @@ Partial Module Sv_Database
         cmd = Connection.CreateCommand
         cmd.CommandText = sql
         Connection.Open()
-        Try
-            dr = cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        dr = ExecuteReaderOrClose(cmd)
 
         While dr.Read
             ' topGestionSeparee and refusAMO have no null fallback. A null there lands in the

@@ -223,13 +223,8 @@ Partial Module Sv_Database
         cmd_exe.CommandText = cmd
         cmd_exe.Parameters.AddWithValue("@p1", Convert.ToString(ref_pj))
 
-        Try
-            Sv_Database.Connection.Open()
-            cmd_dtr = cmd_exe.ExecuteReader
-        Catch
-            Sv_Database.Connection.Close()
-            Throw
-        End Try
+        Sv_Database.Connection.Open()
+        cmd_dtr = ExecuteReaderOrClose(cmd_exe)
 
         ' The body always exits after the first row, so with several matches only the first one
         ' read is used; without ORDER BY that order is not fixed.
@@ -286,13 +281,8 @@ Partial Module Sv_Database
         cmd_exe.Parameters.AddWithValue("@p1", Convert.ToString(refLot))
         cmd_exe.Parameters.AddWithValue("@p2", Convert.ToString(dateLot))
 
-        Try
-            Sv_Database.Connection.Open()
-            cmd_dtr = cmd_exe.ExecuteReader
-        Catch
-            Sv_Database.Connection.Close()
-            Throw
-        End Try
+        Sv_Database.Connection.Open()
+        cmd_dtr = ExecuteReaderOrClose(cmd_exe)
 
         While cmd_dtr.Read()
 
@@ -467,13 +457,8 @@ Partial Module Sv_Database
         cmd_exe.Parameters.AddWithValue("@p2", Convert.ToString(codeCaisse))
         cmd_exe.Parameters.AddWithValue("@p3", Convert.ToString(codeCentre))
 
-        Try
-            Sv_Database.Connection.Open()
-            cmd_dtr = cmd_exe.ExecuteReader
-        Catch
-            Sv_Database.Connection.Close()
-            Throw
-        End Try
+        Sv_Database.Connection.Open()
+        cmd_dtr = ExecuteReaderOrClose(cmd_exe)
 
         While cmd_dtr.Read()
             Try

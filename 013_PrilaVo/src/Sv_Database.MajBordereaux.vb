@@ -178,13 +178,8 @@ Partial Module Sv_Database
         cmd.Parameters.Add("?", OleDbType.Double).Value = totalAutre
         ' If Open or ExecuteReader fails, the connection is closed and the exception still reaches
         ' the caller.
-        Try
-            Connection.Open()
-            dt1 = cmd.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        dt1 = ExecuteReaderOrClose(cmd)
         ' Only the first matching row is used. Any further matches are ignored.
         While dt1.Read
             Try

@@ -29,12 +29,7 @@ Partial Module Sv_Database
         ' caller.
         Connection.Open()
         Dim reader_Search_P_AMO As OleDbDataReader
-        Try
-            reader_Search_P_AMO = cmd_Search_P_AMO.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        reader_Search_P_AMO = ExecuteReaderOrClose(cmd_Search_P_AMO)
         ' A Byte, so a stored count above 255 throws on assignment and is caught as False.
         Dim NBR_DRt As Byte = 0
 
@@ -146,12 +141,7 @@ Partial Module Sv_Database
         cmd_Search_P_AMC.Parameters.AddWithValue("@IdAssure", IdAssure)
         Connection.Open()
         Dim reader_Search_P_AMC As OleDbDataReader
-        Try
-            reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        reader_Search_P_AMC = ExecuteReaderOrClose(cmd_Search_P_AMC)
 
         Dim NBR_DRt As Byte = 0
         Dim Info_CV_MUT_NUM As String = ""
@@ -264,12 +254,7 @@ Partial Module Sv_Database
         cmd_Search_P_AMC.Parameters.AddWithValue("@IdAssure", IdAssure)
         Connection.Open()
         Dim reader_Search_P_AMC As OleDbDataReader
-        Try
-            reader_Search_P_AMC = cmd_Search_P_AMC.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        reader_Search_P_AMC = ExecuteReaderOrClose(cmd_Search_P_AMC)
 
         Dim Info_CV_MUT_NUM As String = ""
         Dim NumAMC As String = ""

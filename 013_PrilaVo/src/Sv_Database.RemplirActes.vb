@@ -17,12 +17,7 @@ Partial Module Sv_Database
         ' parameter.
         Cmd.Parameters.AddWithValue("TypeDossier", Accueil.Zt_Option7.Text)
         Connection.Open()
-        Try
-            Reader = Cmd.ExecuteReader
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Reader = ExecuteReaderOrClose(Cmd)
         ' Only the first matching row is used: every path inside the loop returns, so any further
         ' rows for the same file, line and type are ignored.
         While Reader.Read

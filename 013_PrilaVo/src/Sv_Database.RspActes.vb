@@ -131,14 +131,8 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = sql
         cmd.Parameters.AddWithValue("@refDette", "" & refDette)
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            Connection.Open()
-            reader = cmd.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         While reader.Read()
             Try
                 IdFacture = nzdbnull(reader("Id_InfosFact"), 0)
@@ -172,14 +166,8 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = sql
         cmd.Parameters.AddWithValue("@idfacture", SqlNumber(idfacture))
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            Connection.Open()
-            reader = cmd.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         While reader.Read()
             Try
 
@@ -240,14 +228,8 @@ Partial Module Sv_Database
         cmd.Parameters.AddWithValue("@id_Rsp", SqlNumber(id_Rsp))
         cmd.Parameters.AddWithValue("@code", "" & code)
         cmd.Parameters.AddWithValue("@montantPaiement", SqlNumber(montantPaiement))
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            Connection.Open()
-            reader = cmd.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         While reader.Read()
             Try
                 id_Paiement = nzdbnull(reader("ID"), 0)

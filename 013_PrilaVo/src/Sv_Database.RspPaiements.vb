@@ -260,13 +260,8 @@ Partial Module Sv_Database
 
         command = Connection.CreateCommand()
         command.CommandText = stringSQL
-        Try
-            Connection.Open()
-            Reader = command.ExecuteReader()
-        Catch
-            Connection.Close()
-            Throw
-        End Try
+        Connection.Open()
+        Reader = ExecuteReaderOrClose(command)
         ' Only the first matching row is read. With duplicate number and date, the first row the
         ' query returns wins.
         Do While Reader.Read

@@ -14,6 +14,19 @@ Partial Module Sv_Database
     Public ConnectionTer As New OleDbConnection
     Public ConnectionFour As New OleDbConnection
 
+    ''' <summary>
+    ''' Runs the command on the shared Connection, already open. When the query fails, Connection is
+    ''' closed before the error goes on, so the next function can set its ConnectionString.
+    ''' </summary>
+    Function ExecuteReaderOrClose(ByVal cmd As OleDbCommand) As OleDbDataReader
+        Try
+            Return cmd.ExecuteReader()
+        Catch
+            Connection.Close()
+            Throw
+        End Try
+    End Function
+
 
     Public Function Delete_flireCPS_Empreinte()
 
@@ -185,13 +198,7 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = req
         Connection.Open()
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         Do While reader.Read()
             Try
                 Connection.Close()
@@ -225,13 +232,7 @@ Partial Module Sv_Database
         Dim cmd As OleDbCommand = Connection.CreateCommand()
         cmd.CommandText = req
         Connection.Open()
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         Do While reader.Read()
             Try
                 ' A null dateUpdate or ID fails the cast and goes to the Catch, which returns
@@ -279,13 +280,7 @@ Partial Module Sv_Database
         cmd.Parameters.AddWithValue("@Id_Dossier", Accueil.Zt_Option1.Text)
         cmd.Parameters.AddWithValue("@TypeDossier", Accueil.Zt_Option2.Text)
         Connection.Open()
-        Dim reader As OleDbDataReader = Nothing
-        Try
-            reader = cmd.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        Dim reader As OleDbDataReader = ExecuteReaderOrClose(cmd)
         Do While reader.Read()
 
             Try
