@@ -338,31 +338,32 @@ Partial Module Sv_Facturation
             webpageStream.Close()
 
 
-            Dim webpageResponse As WebResponse = WS_request.GetResponse()
-            webpageStream = webpageResponse.GetResponseStream()
+            Using webpageResponse As WebResponse = WS_request.GetResponse()
+                webpageStream = webpageResponse.GetResponseStream()
 
-            Dim WS_response As StreamReader = New StreamReader(webpageStream)
-            Dim returnValue As String = WS_response.ReadToEnd
-
-
-            If CType(webpageResponse, HttpWebResponse).StatusCode = HttpStatusCode.OK Then
-                Accueil.ZtCode.Text = "0"
-                Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
-            Else
-                Accueil.ZtCode.Text = CType(webpageResponse, HttpWebResponse).StatusCode
-                Accueil.ZtLibelle.Text = "Problème d'Appel du Web Service lireCPS"
-            End If
-            Accueil.ZtDescription.Text = returnValue
-
-            Dim Sw1 As New System.IO.StreamWriter(Application.StartupPath & "\Ws_response_extraireLots.xml")
-            Sw1.WriteLine(returnValue)
-            Sw1.Close()
+                Dim WS_response As StreamReader = New StreamReader(webpageStream)
+                Dim returnValue As String = WS_response.ReadToEnd
 
 
+                If CType(webpageResponse, HttpWebResponse).StatusCode = HttpStatusCode.OK Then
+                    Accueil.ZtCode.Text = "0"
+                    Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
+                Else
+                    Accueil.ZtCode.Text = CType(webpageResponse, HttpWebResponse).StatusCode
+                    Accueil.ZtLibelle.Text = "Problème d'Appel du Web Service lireCPS"
+                End If
+                Accueil.ZtDescription.Text = returnValue
 
-            WS_response.Close()
-            webpageStream.Close()
-            webpageResponse.Close()
+                Dim Sw1 As New System.IO.StreamWriter(Application.StartupPath & "\Ws_response_extraireLots.xml")
+                Sw1.WriteLine(returnValue)
+                Sw1.Close()
+
+
+
+                WS_response.Close()
+                webpageStream.Close()
+                webpageResponse.Close()
+            End Using
 
             Dim resultat As Boolean
             resultat = Archivage_Request_Response("RSP", "extraireLots", Application.StartupPath & "\Ws_response_extraireLots.xml")
