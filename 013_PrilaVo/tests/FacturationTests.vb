@@ -157,27 +157,33 @@ Public Class FacturationTests
         End Using
     End Sub
 
+    ' Record 12 (beneficiary, rights, prescription by DR HOUSE, one forced act of the dossier) after a card read, with
+    ' or without its prescriber in Prescripteurs; returns the options of its invoice request.
+    Private Shared Function PrepareRecord12(shop As Shop, withPrescriber As Boolean) As XElement()
+        Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
+        VitaleCard.Cv().Save(Path.Combine(shop.Cards, "cv.xml"))
+        shop.StartAreaFse()
+        shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil ([N°], Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation, Mutuelle) VALUES (12, 'DURAND', 'JEAN', '1800175123456', '1980-01-15 00:00:00', '1', '017510001', '0');" &
+                       "INSERT INTO T_Lunettes ([N°], Prescripteur, [Date Ordonnance], [Facture Editée le], [NUMERO FACTURE], PXTOTALTTC, CPAMTP, MutuelleTP, TiersPayant) VALUES (12, 'DR HOUSE', '2024-02-01 00:00:00', '2024-03-05 00:00:00', 'F000000042', 150, 7.22, 0, -1);")
+        shop.Exec(shop.Donnees, "INSERT INTO T_NumFacture (NumeroFacture) VALUES (41);" &
+                  "INSERT INTO Paramètres (nu, RaisonSociale, [PlafondSécu], ModeAvance) VALUES (1, 'OPTIQUE MARTIN', 3864, -1);" &
+                  If(withPrescriber, "INSERT INTO Prescripteurs ([N°], Prescripteur, Genre, [Numéro], Numero_RPPS, codeSpecialite) VALUES (1, 'DR HOUSE', 3, '751234567', '10001112223', '15');", "") &
+                  "INSERT INTO Sesam_Vitale (Type_Dossier, Lien, modeSecur, natureAssurance, dateDebutDroitAMO, dateFinDroitAMO, pieceJustifAMO, pieceJustifAMC) VALUES ('O', 12, '1', '10', '2024-01-01 00:00:00', '2024-12-31 00:00:00', '4', '0');")
+        shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage) VALUES (12, 1, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1);")
+        Call <OptimumClassicII><donneesActe><Acte><refLiaison>1</refLiaison><codeActe>VRT</codeActe><codeLPP>2203240</codeLPP><qualificatifDepense></qualificatifDepense>
+                                                   <montantNet>150</montantNet><MontantAMC>0</MontantAMC><nombreUnite>1</nombreUnite></Acte></donneesActe>
+                 <donneesTP><numeroMutuelle></numeroMutuelle><TPtotalAMC>0</TPtotalAMC></donneesTP></OptimumClassicII>.Save(Path.Combine(shop.Dir, "LORRONIX_facturer.XML"))
+        shop.Run("lireCV", Situation.Concat({New XElement("option1", "20240305")}).ToArray())
+        shop.Run("MettreAJourIdEtc", Situation.Concat({New XElement("option1", "12")}).ToArray())
+        Return Situation.Concat({New XElement("option1", "12"), New XElement("option2", "O"), New XElement("option3", "1"), New XElement("option5", "1"), New XElement("modeSecur", "1")}).ToArray()
+    End Function
+
     ' The record 12 (beneficiary, rights, prescription, one forced act of the dossier) after a card read:
     ' Simuler only answers the priced invoice; Facturer posts it with the next number and stores it against the act.
     <Fact>
     Public Sub FacturerPostsTheInvoiceAndStoresItsTotals()
         Using shop As New Shop()
-            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
-            VitaleCard.Cv().Save(Path.Combine(shop.Cards, "cv.xml"))
-            shop.StartAreaFse()
-            shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil ([N°], Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation, Mutuelle) VALUES (12, 'DURAND', 'JEAN', '1800175123456', '1980-01-15 00:00:00', '1', '017510001', '0');" &
-                           "INSERT INTO T_Lunettes ([N°], Prescripteur, [Date Ordonnance], [Facture Editée le], [NUMERO FACTURE], PXTOTALTTC, CPAMTP, MutuelleTP, TiersPayant) VALUES (12, 'DR HOUSE', '2024-02-01 00:00:00', '2024-03-05 00:00:00', 'F000000042', 150, 7.22, 0, -1);")
-            shop.Exec(shop.Donnees, "INSERT INTO T_NumFacture (NumeroFacture) VALUES (41);" &
-                      "INSERT INTO Paramètres (nu, RaisonSociale, [PlafondSécu], ModeAvance) VALUES (1, 'OPTIQUE MARTIN', 3864, -1);" &
-                      "INSERT INTO Prescripteurs ([N°], Prescripteur, Genre, [Numéro], Numero_RPPS, codeSpecialite) VALUES (1, 'DR HOUSE', 3, '751234567', '10001112223', '15');" &
-                      "INSERT INTO Sesam_Vitale (Type_Dossier, Lien, modeSecur, natureAssurance, dateDebutDroitAMO, dateFinDroitAMO, pieceJustifAMO, pieceJustifAMC) VALUES ('O', 12, '1', '10', '2024-01-01 00:00:00', '2024-12-31 00:00:00', '4', '0');")
-            shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage) VALUES (12, 1, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1);")
-            Call <OptimumClassicII><donneesActe><Acte><refLiaison>1</refLiaison><codeActe>VRT</codeActe><codeLPP>2203240</codeLPP><qualificatifDepense></qualificatifDepense>
-                                                       <montantNet>150</montantNet><MontantAMC>0</MontantAMC><nombreUnite>1</nombreUnite></Acte></donneesActe>
-                     <donneesTP><numeroMutuelle></numeroMutuelle><TPtotalAMC>0</TPtotalAMC></donneesTP></OptimumClassicII>.Save(Path.Combine(shop.Dir, "LORRONIX_facturer.XML"))
-            shop.Run("lireCV", Situation.Concat({New XElement("option1", "20240305")}).ToArray())
-            shop.Run("MettreAJourIdEtc", Situation.Concat({New XElement("option1", "12")}).ToArray())
-            Dim opts = Situation.Concat({New XElement("option1", "12"), New XElement("option2", "O"), New XElement("option3", "1"), New XElement("option5", "1"), New XElement("modeSecur", "1")}).ToArray()
+            Dim opts = PrepareRecord12(shop, True)
 
             shop.Run("Simuler", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
             Assert.Contains(shop.Calls(), Function(c) c.StartsWith("facturer?") AndAlso c.Contains("&topSimulation=1"))
@@ -377,21 +383,7 @@ Public Class FacturationTests
     <Fact>
     Public Sub FacturerRefusedTakesNoInvoiceNumber()
         Using shop As New Shop()
-            Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
-            VitaleCard.Cv().Save(Path.Combine(shop.Cards, "cv.xml"))
-            shop.StartAreaFse()
-            shop.Exec(shop.Temporaire, "INSERT INTO T_Etat_Civil ([N°], Nom, [Prénom], [Sécurité sociale], [Date Naissance], RangNaissance, Affiliation, Mutuelle) VALUES (12, 'DURAND', 'JEAN', '1800175123456', '1980-01-15 00:00:00', '1', '017510001', '0');" &
-                           "INSERT INTO T_Lunettes ([N°], Prescripteur, [Date Ordonnance], [Facture Editée le], [NUMERO FACTURE], PXTOTALTTC, CPAMTP, MutuelleTP, TiersPayant) VALUES (12, 'DR HOUSE', '2024-02-01 00:00:00', '2024-03-05 00:00:00', 'F000000042', 150, 7.22, 0, -1);")
-            shop.Exec(shop.Donnees, "INSERT INTO T_NumFacture (NumeroFacture) VALUES (41);" &
-                      "INSERT INTO Paramètres (nu, RaisonSociale, [PlafondSécu], ModeAvance) VALUES (1, 'OPTIQUE MARTIN', 3864, -1);" &
-                      "INSERT INTO Sesam_Vitale (Type_Dossier, Lien, modeSecur, natureAssurance, dateDebutDroitAMO, dateFinDroitAMO, pieceJustifAMO, pieceJustifAMC) VALUES ('O', 12, '1', '10', '2024-01-01 00:00:00', '2024-12-31 00:00:00', '4', '0');")
-            shop.Exec(shop.Sv, "INSERT INTO T_InfosActes (Id_Dossier, nuLigne, TypeDossier, CodeLPP, CodeActe, TypePrestation, BaseRo, PartRo, TauxExo, Coefficient, Forcage) VALUES (12, 1, 'O', '2203240', 'VRT', 'VRT', 12.04, 7.22, 60, 1, -1);")
-            Call <OptimumClassicII><donneesActe><Acte><refLiaison>1</refLiaison><codeActe>VRT</codeActe><codeLPP>2203240</codeLPP><qualificatifDepense></qualificatifDepense>
-                                                       <montantNet>150</montantNet><MontantAMC>0</MontantAMC><nombreUnite>1</nombreUnite></Acte></donneesActe>
-                     <donneesTP><numeroMutuelle></numeroMutuelle><TPtotalAMC>0</TPtotalAMC></donneesTP></OptimumClassicII>.Save(Path.Combine(shop.Dir, "LORRONIX_facturer.XML"))
-            shop.Run("lireCV", Situation.Concat({New XElement("option1", "20240305")}).ToArray())
-            shop.Run("MettreAJourIdEtc", Situation.Concat({New XElement("option1", "12")}).ToArray())
-            Dim opts = Situation.Concat({New XElement("option1", "12"), New XElement("option2", "O"), New XElement("option3", "1"), New XElement("option5", "1"), New XElement("modeSecur", "1")}).ToArray()
+            Dim opts = PrepareRecord12(shop, False)
             shop.Run("Facturer", opts, Sub(p)
                                            Shop.Window("^Facturer$", 984, 517, "click 51 487")
                                            Shop.Window("^Prescripteur$", 200, 80, "key Return")
