@@ -332,15 +332,10 @@ Partial Module Sv_Database
         OleDbCommande.CommandText = sql
 
         'Connexion
-        Try
-            Connection.Open()
+        Connection.Open()
 
-            'Lancer l'execution de la requete SELECT
-            OleDbLecteur = OleDbCommande.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        'Lancer l'execution de la requete SELECT
+        OleDbLecteur = ExecuteReaderOrClose(OleDbCommande)
 
 
         'lire les resultats de la requete
@@ -403,15 +398,10 @@ Partial Module Sv_Database
 
 
         'Connexion
-        Try
-            Connection.Open()
+        Connection.Open()
 
-            'Lancer l'execution de la requete SELECT
-            OleDbLecteur = OleDbCommande.ExecuteReader()
-        Catch ex As Exception
-            Connection.Close()
-            Throw
-        End Try
+        'Lancer l'execution de la requete SELECT
+        OleDbLecteur = ExecuteReaderOrClose(OleDbCommande)
 
         'lire les resultats de la requete
         If OleDbLecteur.Read() Then
