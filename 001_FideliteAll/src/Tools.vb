@@ -138,8 +138,6 @@ Module Tools
             Using stream As Stream = request.GetRequestStream()
 
                 stream.Write(bFile, 0, bFile.Length)
-                stream.Close()
-                stream.Dispose()
             End Using
             Return True
 
