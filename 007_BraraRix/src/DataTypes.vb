@@ -1140,12 +1140,12 @@ Public Class engraving
     '<xsd:element name="engraving-position-right" type="engravingPositionType"
     'form="unqualified" minOccurs="0" maxOccurs="unbounded"/>
     <XmlElementAttribute("engraving-position-right", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)> _
-    Public engravingpositionright As engravingPositionType
+    Public engravingpositionright() As engravingPositionType
 
     '<xsd:element name="engraving-position-left" type="engravingPositionType"
     'form="unqualified" minOccurs="0" maxOccurs="unbounded"/>
     <XmlElementAttribute("engraving-position-left", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)> _
-    Public engravingpositionleft As engravingPositionType
+    Public engravingpositionleft() As engravingPositionType
 
     '<xsd:attribute name="type" type="engravingType" use="required"/>
     <XmlAttributeAttribute()> _
