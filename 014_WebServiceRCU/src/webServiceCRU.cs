@@ -322,8 +322,8 @@ namespace WebServiceRCU
             xmlDocument.WriteStartElement("WebServiceRCU");
 
             xmlDocument.WriteStartElement("resultat");
-            xmlDocument.WriteElementString("libelleErreur", erreur.codeErreur);
-            xmlDocument.WriteElementString("codeErreur", erreur.libelleErreur);
+            xmlDocument.WriteElementString("libelleErreur", erreur.libelleErreur);
+            xmlDocument.WriteElementString("codeErreur", erreur.codeErreur);
             xmlDocument.WriteElementString("wsDEL", wsDEL.ToString());
             xmlDocument.WriteElementString("wsINS", wsINS.ToString());
             xmlDocument.WriteElementString("wsUPD", wsUPD.ToString());

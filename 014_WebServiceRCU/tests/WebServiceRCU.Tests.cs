@@ -66,8 +66,7 @@ namespace WebServiceRCU.Tests
                 .Save(Path.Combine(dir, "LORRONIX_Api_CRMALL.xml"));
         }
 
-        // Runs WebServiceRCU.exe under Mono and reads the result file back as (code, label); the file
-        // holds the code in libelleErreur and the label in codeErreur.
+        // Runs WebServiceRCU.exe under Mono and reads the result file back as (code, label).
         Tuple<string, string> Run()
         {
             var psi = new ProcessStartInfo("mono", "WebServiceRCU.exe") { WorkingDirectory = dir, UseShellExecute = false };
@@ -75,7 +74,7 @@ namespace WebServiceRCU.Tests
             using (Process p = Process.Start(psi))
                 Assert.True(p.WaitForExit(60000), "WebServiceRCU.exe did not end");
             XElement result = XElement.Load(Path.Combine(dir, "LORRONIX_R_Api_CRMALL.xml"));
-            return Tuple.Create((string)result.Descendants("libelleErreur").Single(), (string)result.Descendants("codeErreur").Single());
+            return Tuple.Create((string)result.Descendants("codeErreur").Single(), (string)result.Descendants("libelleErreur").Single());
         }
 
         [Fact]
