@@ -160,41 +160,26 @@ Partial Module Sv_Database
                     End If
                 End If
 
-                Pièce_Justif_AMC = Replace(Pièce_Justif_AMC, "'", "''")
-                Num_AMC = Replace(Num_AMC, "'", "''")
-                Num_MUT_FINESS = Replace(Num_MUT_FINESS, "'", "''")
-                Edi = Replace(Edi, "'", "''")
-                typeConv = Replace(typeConv, "'", "''")
-                critere3 = Replace(critere3, "'", "''")
-                T_Attestation_AMC = Replace(T_Attestation_AMC, "'", "''")
-                AMC_Adhérent = Replace(AMC_Adhérent, "'", "''")
-                STS_pour_MAJ = Replace(STS_pour_MAJ, "'", "''")
-                Code_Rout_pour_MAJ = Replace(Code_Rout_pour_MAJ, "'", "''")
-                idhote = Replace(idhote, "'", "''")
-                Domaine = Replace(Domaine, "'", "''")
-                Dtdb = Replace(Dtdb, "'", "''")
-                Dtfn = Replace(Dtfn, "'", "''")
-
-                Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = '" & Pièce_Justif_AMC & "', " &
+                Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = ?, " &
                     "T_AttestationAMC.topGestionSeparee = " & Topmutnum & ", " &
                     "T_AttestationAMC.typeAttestationParticuliere = '" & typeAttestationParticuliere & "', " &
-                    "T_AttestationAMC.numAMC = '" & Num_AMC & "', " &
-                    "T_AttestationAMC.mutnum = '" & Num_MUT_FINESS & "',  " &
-                    "T_AttestationAMC.numEDI = '" & Edi & "', " &
-                    "T_AttestationAMC.typeConv = '" & typeConv & "', " &
-                    "T_AttestationAMC.critSecondaire = '" & critere3 & "', " &
-                    "T_AttestationAMC.garanties = '" & T_Attestation_AMC & "', " &
-                    "T_AttestationAMC.numAdherent = '" & AMC_Adhérent & "', " &
+                    "T_AttestationAMC.numAMC = ?, " &
+                    "T_AttestationAMC.mutnum = ?,  " &
+                    "T_AttestationAMC.numEDI = ?, " &
+                    "T_AttestationAMC.typeConv = ?, " &
+                    "T_AttestationAMC.critSecondaire = ?, " &
+                    "T_AttestationAMC.garanties = ?, " &
+                    "T_AttestationAMC.numAdherent = ?, " &
                     "T_AttestationAMC.idAssure = '', " &
                     "T_AttestationAMC.typeContrat = 0, " &
                     "T_AttestationAMC.refusAMO = 0, " &
                     "T_AttestationAMC.indicTrait = " & indicTrait & ", " &
-                    "T_AttestationAMC.aiguillageSTS = '" & STS_pour_MAJ & "', " &
-                    "T_AttestationAMC.codeRoutage = '" & Code_Rout_pour_MAJ & "', " &
-                    "T_AttestationAMC.idHote = '" & idhote & "', " &
-                    "T_AttestationAMC.domaine = '" & Domaine & "', " &
-                    "T_AttestationAMC.dateDebut = '" & Dtdb & "', " &
-                    "T_AttestationAMC.dateFin = '" & Dtfn & "', " &
+                    "T_AttestationAMC.aiguillageSTS = ?, " &
+                    "T_AttestationAMC.codeRoutage = ?, " &
+                    "T_AttestationAMC.idHote = ?, " &
+                    "T_AttestationAMC.domaine = ?, " &
+                    "T_AttestationAMC.dateDebut = ?, " &
+                    "T_AttestationAMC.dateFin = ?, " &
                     "T_AttestationAMC.idConvention = '',  " &
                     "T_AttestationAMC.dateUpdate = Date() "
 
@@ -204,26 +189,26 @@ Partial Module Sv_Database
                 posIndicTraitVide = InStr(Update_Query, "T_AttestationAMC.indicTrait = ,")
                 If posIndicTraitVide > 0 Then
                     indicTrait = 0
-                    Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = '" & Pièce_Justif_AMC & "', " &
+                    Update_Query = "UPDATE T_AttestationAMC SET T_AttestationAMC.pieceJustifAMC = ?, " &
                     "T_AttestationAMC.topGestionSeparee = " & Topmutnum & ", " &
                     "T_AttestationAMC.typeAttestationParticuliere = '" & typeAttestationParticuliere & "', " &
-                    "T_AttestationAMC.numAMC = '" & Num_AMC & "', " &
-                    "T_AttestationAMC.mutnum = '" & Num_MUT_FINESS & "',  " &
-                    "T_AttestationAMC.numEDI = '" & Edi & "', " &
-                    "T_AttestationAMC.typeConv = '" & typeConv & "', " &
-                    "T_AttestationAMC.critSecondaire = '" & critere3 & "', " &
-                    "T_AttestationAMC.garanties = '" & T_Attestation_AMC & "', " &
-                    "T_AttestationAMC.numAdherent = '" & AMC_Adhérent & "', " &
+                    "T_AttestationAMC.numAMC = ?, " &
+                    "T_AttestationAMC.mutnum = ?,  " &
+                    "T_AttestationAMC.numEDI = ?, " &
+                    "T_AttestationAMC.typeConv = ?, " &
+                    "T_AttestationAMC.critSecondaire = ?, " &
+                    "T_AttestationAMC.garanties = ?, " &
+                    "T_AttestationAMC.numAdherent = ?, " &
                     "T_AttestationAMC.idAssure = '', " &
                     "T_AttestationAMC.typeContrat = 0, " &
                     "T_AttestationAMC.refusAMO = 0, " &
                     "T_AttestationAMC.indicTrait = " & indicTrait & ", " &
-                    "T_AttestationAMC.aiguillageSTS = '" & STS_pour_MAJ & "', " &
-                    "T_AttestationAMC.codeRoutage = '" & Code_Rout_pour_MAJ & "', " &
-                    "T_AttestationAMC.idHote = '" & idhote & "', " &
-                    "T_AttestationAMC.domaine = '" & Domaine & "', " &
-                    "T_AttestationAMC.dateDebut = '" & Dtdb & "', " &
-                    "T_AttestationAMC.dateFin = '" & Dtfn & "', " &
+                    "T_AttestationAMC.aiguillageSTS = ?, " &
+                    "T_AttestationAMC.codeRoutage = ?, " &
+                    "T_AttestationAMC.idHote = ?, " &
+                    "T_AttestationAMC.domaine = ?, " &
+                    "T_AttestationAMC.dateDebut = ?, " &
+                    "T_AttestationAMC.dateFin = ?, " &
                     "T_AttestationAMC.idConvention = '',  " &
                     "T_AttestationAMC.dateUpdate = Date() "
 
@@ -235,6 +220,10 @@ Partial Module Sv_Database
                 Dim reader1 As OleDb.OleDbDataReader
                 cnt = Connection.CreateCommand()
                 cnt.CommandText = Update_Query
+                ' The text values go as parameters, in the order of the ? in both forms of the query.
+                For Each Valeur As String In {Pièce_Justif_AMC, Num_AMC, Num_MUT_FINESS, Edi, typeConv, critere3, T_Attestation_AMC, AMC_Adhérent, STS_pour_MAJ, Code_Rout_pour_MAJ, idhote, Domaine, Dtdb, Dtfn}
+                    cnt.Parameters.AddWithValue("?", Valeur)
+                Next
                 Connection.Open()
                 Try
                     reader1 = cnt.ExecuteReader()
@@ -425,35 +414,24 @@ Partial Module Sv_Database
         If indicTrait = "" Then
             indicTrait = "0"
         End If
-        Pièce_Justif_AMC = Replace(Pièce_Justif_AMC, "'", "''")
-        Num_AMC = Replace(Num_AMC, "'", "''")
-        Num_MUT_FINESS = Replace(Num_MUT_FINESS, "'", "''")
-        Edi = Replace(Edi, "'", "''")
-        typeConv = Replace(typeConv, "'", "''")
-        critere3 = Replace(critere3, "'", "''")
-        T_Attestation_AMC = Replace(T_Attestation_AMC, "'", "''")
-        AMC_Adhérent = Replace(AMC_Adhérent, "'", "''")
-        STS_pour_MAJ = Replace(STS_pour_MAJ, "'", "''")
-        Code_Rout_pour_MAJ = Replace(Code_Rout_pour_MAJ, "'", "''")
-        idhote = Replace(idhote, "'", "''")
-        Domaine = Replace(Domaine, "'", "''")
-        Dtdb = Replace(Dtdb, "'", "''")
-        Dtfn = Replace(Dtfn, "'", "''")
 
         Query = "INSERT INTO T_AttestationAMC ( ETC_ID_FK, pieceJustifAMC, topGestionSeparee, typeAttestationParticuliere, numAMC, mutnum, " &
                 "numEDI, typeConv, critSecondaire, garanties, numAdherent, idAssure, typeContrat, refusAMO, indicTrait, aiguillageSTS, codeRoutage, " &
                 "idHote, domaine, dateDebut, dateFin, idConvention, DateUpdate ) " &
-                "SELECT " & (Val(Accueil.Zt_Option1.Text)) & " AS ETC_ID_FK, '" & Pièce_Justif_AMC & "' AS pieceJustifAMC, " & Topmutnum & " AS topGestionSeparee, " &
-                "'" & typeAttestationParticuliere & "' AS typeAttestationParticuliere, '" & Num_AMC & "' AS numAMC, '" & Num_MUT_FINESS & "' AS mutnum, " &
-                "'" & Edi & "' AS numEDI, '" & typeConv & "' AS typeConv, '" & critere3 & "' AS critSecondaire, '" & T_Attestation_AMC & "' AS garanties, " &
-                "'" & AMC_Adhérent & "' AS numAdherent, '' AS idAssure, " & credit & " AS typeContrat, 0 AS refusAMO, " & indicTrait & " AS indicTrait, '" & STS_pour_MAJ & "' AS aiguillageSTS, " &
-                "'" & Code_Rout_pour_MAJ & "' AS codeRoutage, '" & idhote & "' AS idHote, '" & Domaine & "' AS domaine, '" & Dtdb & "' AS dateDebut, " &
-                "'" & Dtfn & "' AS dateFin, '' AS idConvention, Date() as DateUpdate;"
+                "SELECT " & (Val(Accueil.Zt_Option1.Text)) & " AS ETC_ID_FK, ? AS pieceJustifAMC, " & Topmutnum & " AS topGestionSeparee, " &
+                "'" & typeAttestationParticuliere & "' AS typeAttestationParticuliere, ? AS numAMC, ? AS mutnum, " &
+                "? AS numEDI, ? AS typeConv, ? AS critSecondaire, ? AS garanties, " &
+                "? AS numAdherent, '' AS idAssure, " & credit & " AS typeContrat, 0 AS refusAMO, " & indicTrait & " AS indicTrait, ? AS aiguillageSTS, " &
+                "? AS codeRoutage, ? AS idHote, ? AS domaine, ? AS dateDebut, " &
+                "? AS dateFin, '' AS idConvention, Date() as DateUpdate;"
         Tools.logs_prilavo("Insert_Infos_AMC_Manuelle - " & Query)
 
         Connection.ConnectionString = "provider=Microsoft.ACE.OLEDB.12.0 ; data source = " & Accueil.ZtSvDb.Text & ";"
         cnt = Connection.CreateCommand()
         cnt.CommandText = Query
+        For Each Valeur As String In {Pièce_Justif_AMC, Num_AMC, Num_MUT_FINESS, Edi, typeConv, critere3, T_Attestation_AMC, AMC_Adhérent, STS_pour_MAJ, Code_Rout_pour_MAJ, idhote, Domaine, Dtdb, Dtfn}
+            cnt.Parameters.AddWithValue("?", Valeur)
+        Next
         Try
             Connection.Open()
             Dim reader1 As OleDb.OleDbDataReader

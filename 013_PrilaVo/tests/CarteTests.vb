@@ -12,19 +12,20 @@ Public Class CarteTests
     End Function
 
     ' The record's contract (option2) leads to its mutual; an ACS A mutual number gives an ACS A attestation
-    ' with separate management, the number going to numAMC.
+    ' with separate management, the number going to numAMC. Its convention's criterion holds an apostrophe.
     <Fact>
     Public Sub AttestationAmcUpdateAndInsertWriteTheAttestation()
         Using shop As New Shop()
             shop.Exec(shop.Donnees, "INSERT INTO [Contrat Mutuelles] ([N°], Lien, Contrat_Cmu) VALUES (3, 10, 0);" &
-                      "INSERT INTO [Fichier des Mutuelles] (Compteur, [N°Mutuelle], [Nom Mutuelle], Num_Edi_Fac) VALUES (10, '11111119', 'MUTUELLE ACS', 'EDI9');")
+                      "INSERT INTO [Fichier des Mutuelles] (Compteur, [N°Mutuelle], [Nom Mutuelle], Num_Edi_Fac, Id_Convention) VALUES (10, '11111119', 'MUTUELLE ACS', 'EDI9', 1);" &
+                      "INSERT INTO Liste_Conventions (Id_Convention, Code_Convention, Critere_Secondaire) VALUES (1, 'RC', 'D''ENTREPRISE');")
             shop.Exec(shop.Sv, "INSERT INTO T_AttestationAMC (ETC_ID_FK, pieceJustifAMC, numAMC, mutnum, topGestionSeparee, refusAMO, dateUpdate) VALUES (7, '0', '', '99999997', 0, 0, '2020-01-01 00:00:00');")
             shop.Run("AttestationAMCUpdate", Opts("option1", "7", "option2", "3", "option4", "1"))
-            Assert.Equal("1|ACS_A|11111119||" & Date.Today.Year & "0101|True", String.Join("|", From c In {"pieceJustifAMC", "typeAttestationParticuliere", "numAMC", "mutnum", "dateDebut", "topGestionSeparee"} Select shop.Scalar(shop.Sv, "SELECT " & c & " FROM T_AttestationAMC WHERE ETC_ID_FK = 7")))
+            Assert.Equal("1|ACS_A|11111119||" & Date.Today.Year & "0101|True|D'ENTREPRISE", String.Join("|", From c In {"pieceJustifAMC", "typeAttestationParticuliere", "numAMC", "mutnum", "dateDebut", "topGestionSeparee", "critSecondaire"} Select shop.Scalar(shop.Sv, "SELECT " & c & " FROM T_AttestationAMC WHERE ETC_ID_FK = 7")))
             shop.Run("AttestationAMCInsert", Opts("option1", "8", "option2", "3"))
             shop.Run("AttestationAMCInsert", Opts("option1", "8", "option2", "3"))
             Assert.Equal(1L, shop.Scalar(shop.Sv, "SELECT COUNT(*) FROM T_AttestationAMC WHERE ETC_ID_FK = 8"))
-            Assert.Equal("2", shop.Scalar(shop.Sv, "SELECT pieceJustifAMC FROM T_AttestationAMC WHERE ETC_ID_FK = 8"))
+            Assert.Equal("2|D'ENTREPRISE", shop.Scalar(shop.Sv, "SELECT pieceJustifAMC || '|' || critSecondaire FROM T_AttestationAMC WHERE ETC_ID_FK = 8"))
         End Using
     End Sub
 
