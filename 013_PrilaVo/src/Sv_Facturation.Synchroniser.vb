@@ -251,13 +251,11 @@ Partial Module Sv_Facturation
         Dim myHeaders0 As WebHeaderCollection = request.Headers 'header
         myHeaders0.Add("Pragma", "no-cache")
 
-        ' This is outside the Try, so a connection failure here goes straight to the caller.
-        dataStream = request.GetRequestStream()
-        dataStream.Write(byteArray, 0, byteArray.Length)
-        dataStream.Close()
-
         Dim response As WebResponse = Nothing
         Try
+            dataStream = request.GetRequestStream()
+            dataStream.Write(byteArray, 0, byteArray.Length)
+            dataStream.Close()
             ' HttpWebRequest raises WebException for error status codes, and that goes to the
             ' Catch. The else branch therefore only sees other non-error codes.
             response = request.GetResponse()
@@ -414,13 +412,11 @@ Partial Module Sv_Facturation
         Dim myHeaders0 As WebHeaderCollection = request.Headers 'header
         myHeaders0.Add("Pragma", "no-cache")
 
-        ' This is outside the Try, so a connection failure here goes straight to the caller.
-        dataStream = request.GetRequestStream()
-        dataStream.Write(byteArray, 0, byteArray.Length)
-        dataStream.Close()
-
         Dim response As WebResponse = Nothing
         Try
+            dataStream = request.GetRequestStream()
+            dataStream.Write(byteArray, 0, byteArray.Length)
+            dataStream.Close()
             response = request.GetResponse()
 
             dataStream = response.GetResponseStream()

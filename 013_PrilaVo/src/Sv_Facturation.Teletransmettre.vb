@@ -46,13 +46,11 @@ Partial Module Sv_Facturation
         HTTPRequest.ContentLength = data.Length
         headers = HTTPRequest.Headers
         headers.Add("Pragma", "no-cache")
-        ' Opening the request stream and writing to it happen outside the Try, so a connection
-        ' failure here goes up to the caller instead of setting code 100.
-        Dim requestStream As Stream = HTTPRequest.GetRequestStream()
-
-        requestStream.Write(data, 0, data.Length)
-        requestStream.Close()
         Try
+            Dim requestStream As Stream = HTTPRequest.GetRequestStream()
+
+            requestStream.Write(data, 0, data.Length)
+            requestStream.Close()
             ' GetResponse throws a WebException for HTTP error statuses, so those land in the
             ' Catch rather than in the Else below.
             response = HTTPRequest.GetResponse()
@@ -193,11 +191,11 @@ Partial Module Sv_Facturation
         HTTPRequest.ContentLength = data.Length
         headers = HTTPRequest.Headers
         headers.Add("Pragma", "no-cache")
-        Dim requestStream As Stream = HTTPRequest.GetRequestStream()
-
-        requestStream.Write(data, 0, data.Length)
-        requestStream.Close()
         Try
+            Dim requestStream As Stream = HTTPRequest.GetRequestStream()
+
+            requestStream.Write(data, 0, data.Length)
+            requestStream.Close()
             response = HTTPRequest.GetResponse()
             responseStream = response.GetResponseStream()
             sr = New StreamReader(responseStream)

@@ -41,10 +41,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -294,10 +294,9 @@ Module Sv_Referentiel
             Dim R_Session As String = ""
 
             R_InitSession(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
-            ws_creerParamPS()
-
-
-            R_ws_creerParamPS(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
+            If ws_creerParamPS() = True Then
+                R_ws_creerParamPS(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
+            End If
 
         End If
         Return Nothing
@@ -340,10 +339,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -499,10 +498,9 @@ Module Sv_Referentiel
             Dim R_Session As String = ""
 
             R_InitSession(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
-            ws_creerOrganisme()
-
-
-            R_ws_creerOrganisme(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
+            If ws_creerOrganisme() = True Then
+                R_ws_creerOrganisme(CP_ATTRIBUTAIRE, CP_CODE_UTILISATION, R_Session)
+            End If
 
         End If
         Return Nothing
@@ -548,10 +546,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -663,10 +661,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -1114,10 +1112,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -1248,10 +1246,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -1502,10 +1500,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)
@@ -1694,10 +1692,10 @@ Module Sv_Referentiel
         requete.ContentLength = buffer.Length
         WebHead = requete.Headers
         WebHead.Add("Pragma", "no-cache")
-        stream = requete.GetRequestStream()
-        stream.Write(buffer, 0, buffer.Length)
-        stream.Close()
         Try
+            stream = requete.GetRequestStream()
+            stream.Write(buffer, 0, buffer.Length)
+            stream.Close()
             WebResp = requete.GetResponse()
             stream = WebResp.GetResponseStream()
             srReceive = New StreamReader(stream)

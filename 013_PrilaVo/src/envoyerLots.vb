@@ -58,10 +58,9 @@ Public Class envoyerLots
         Dim str_prefixeIdLot As String = ""
         Dim str_CodeRetour As String = ""
         '
-        Call ws_Emettre_Lots()
         ' The steps unlock one after the other: lots, then files, then transmission. On failure
         ' the buttons stay as they were so the same step can be retried.
-        If R_ws_Emettre_Lots(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+        If ws_Emettre_Lots() = True AndAlso R_ws_Emettre_Lots(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
             Bt_MettreEnLots.Enabled = False
             Bt_MettreEnFichiers.Enabled = True
         Else
@@ -74,8 +73,7 @@ Public Class envoyerLots
         Dim str_prefixeIdLot As String = ""
         Dim str_CodeRetour As String = ""
         '
-        Call ws_Emettre_Fichiers()
-        If R_ws_Emettre_Fichiers(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+        If ws_Emettre_Fichiers() = True AndAlso R_ws_Emettre_Fichiers(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
             Bt_MettreEnFichiers.Enabled = False
             Bt_Teletranmettre.Enabled = True
         Else
@@ -96,8 +94,7 @@ Public Class envoyerLots
         '
         ' Si vidage de la Bal exclusivement (bln_VidageBal = True ou case cochée) pas de miseenotes de factures
         If bln_VidageBal OrElse Cb_VidageBAL.Checked Then
-            Call ws_Teletransmettre()
-            If R_ws_Teletransmettre(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+            If ws_Teletransmettre() = True AndAlso R_ws_Teletransmettre(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
                 Bt_Teletranmettre.Enabled = False
                 Accueil.ZtCode.Text = "0"
                 Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
@@ -108,13 +105,10 @@ Public Class envoyerLots
             Exit Sub
         End If
         '
-        Call ws_Emettre_Lots()
-        If R_ws_Emettre_Lots(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
-            Call ws_Emettre_Fichiers()
-            If R_ws_Emettre_Fichiers(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+        If ws_Emettre_Lots() = True AndAlso R_ws_Emettre_Lots(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+            If ws_Emettre_Fichiers() = True AndAlso R_ws_Emettre_Fichiers(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
                 '
-                Call ws_Teletransmettre()
-                If R_ws_Teletransmettre(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
+                If ws_Teletransmettre() = True AndAlso R_ws_Teletransmettre(str_prefixeLot, str_prefixeIdLot, str_CodeRetour) = True Then
                     Bt_Teletranmettre.Enabled = False
                     Accueil.ZtCode.Text = "0"
                     Accueil.ZtLibelle.Text = "La Fonction s'est déroulée avec Succès"
