@@ -493,11 +493,11 @@ Public Class ModifierActe
         End If
 
         Try
-            dbl_partRo = Val(nz(Me.Tb_PartRO.Text, 0))
-            If Val(nz(Me.Tb_BaseRO.Text, 0)) > 0 Then
+            dbl_partRo = Val(Replace(nz(Me.Tb_PartRO.Text, 0), ",", "."))
+            If Val(Replace(nz(Me.Tb_BaseRO.Text, 0), ",", ".")) > 0 Then
                 ' The rate is Part RO divided by Base RO. For example, a part of 14 on a base of
                 ' 20 gives 0.7, shown as 70.
-                dbl_tauxEx = (dbl_partRo / Val(nz(Me.Tb_BaseRO.Text, 0)))
+                dbl_tauxEx = (dbl_partRo / Val(Replace(nz(Me.Tb_BaseRO.Text, 0), ",", ".")))
             Else
                 ' An empty, zero or negative base counts as full cover, giving a rate of 100.
                 dbl_tauxEx = 1
@@ -528,8 +528,8 @@ Public Class ModifierActe
         Dim dbl_tauxEx As Double
 
         Try
-            dbl_baseRo = Val(nz(Me.Tb_BaseRO.Text, 0))
-            dbl_tauxEx = Val(nz(Me.Tb_TauxExoneration.Text, 0))
+            dbl_baseRo = Val(Replace(nz(Me.Tb_BaseRO.Text, 0), ",", "."))
+            dbl_tauxEx = Val(Replace(nz(Me.Tb_TauxExoneration.Text, 0), ",", "."))
 
 
             Tb_PartRO.Enabled = False

@@ -28,10 +28,10 @@ Partial Module Sv_Database
                 ModifierActe.Tb_CodeLPP.Text = nzdbnull(Reader.Item("CodeLPP"), "")
                 ModifierActe.Cb_TypePrestation.Text = nzdbnull(Reader.Item("TypePrestation"), "")
                 ModifierActe.Tb_TauxExoneration.Text = nzdbnull(Reader.Item("TauxExo"), 0)
-                ModifierActe.Tb_BaseRO.Text = Val(nzdbnull(Reader.Item("BaseRo"), 0))
-                ModifierActe.Tb_PartRO.Text = Val(nzdbnull(Reader.Item("PartRo"), 0))
+                ModifierActe.Tb_BaseRO.Text = Val(Replace(nzdbnull(Reader.Item("BaseRo"), 0), ",", "."))
+                ModifierActe.Tb_PartRO.Text = Val(Replace(nzdbnull(Reader.Item("PartRo"), 0), ",", "."))
                 ' An empty coefficient is shown as 100.
-                ModifierActe.Tb_Coefficient.Text = Val(nzdbnull(Reader.Item("Coefficient"), 100))
+                ModifierActe.Tb_Coefficient.Text = Val(Replace(nzdbnull(Reader.Item("Coefficient"), 100), ",", "."))
                 ModifierActe.Cb_QualificatifDepense.SelectedValue = nzdbnull(Reader.Item("QualificatifDepense"), "")
                 ModifierActe.Cb_CodeJustification.SelectedValue = nzdbnull(Reader.Item("JustificationExoneration"), "")
                 ModifierActe.Chb_Forcage.Checked = nzdbnull(Reader.Item("Forcage"), 0)

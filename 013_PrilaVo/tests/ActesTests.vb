@@ -35,6 +35,9 @@ Public Class ActesTests
             shop.Run("modifieActe", opts, Sub(p) Shop.Window("^Modifier un Acte$", 613, 428, "click 62 406"))
             Assert.Equal(2L, shop.Scalar(shop.Sv, "SELECT COUNT(*) FROM T_InfosActes"))
             Assert.Equal("2203240|12.04|7.22|EP7", shop.Scalar(shop.Sv, "SELECT CodeLPP || '|' || BaseRo || '|' || PartRo || '|' || identEP FROM T_InfosActes WHERE nuLigne = 2"))
+            ' On a French machine the boxes show 12,04 and 7,22, and the cents are kept.
+            shop.Run("modifieActe", opts, Sub(p) Shop.Window("^Modifier un Acte$", 613, 428, "click 62 406"), "fr_FR.UTF-8")
+            Assert.Equal("12.04|7.22", shop.Scalar(shop.Sv, "SELECT BaseRo || '|' || PartRo FROM T_InfosActes WHERE nuLigne = 2"))
             shop.Run("modifieActe", opts, Sub(p) Shop.Window("^Modifier un Acte$", 613, 428, "click 272 406"))
             Assert.Equal("3", CStr(shop.Scalar(shop.Sv, "SELECT group_concat(nuLigne) FROM T_InfosActes")))
         End Using

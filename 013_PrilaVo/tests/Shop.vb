@@ -59,7 +59,7 @@ Public Class Shop
 
     ''' <summary>Writes LORRONIX_Request.XML, runs the exe under Mono and returns LORRONIX_Response.xml.
     ''' While it runs, <paramref name="driver"/> (if any) is called once with the exe's process.</summary>
-    Public Function Run(appelant As String, Optional options As XElement() = Nothing, Optional driver As Action(Of Process) = Nothing) As XElement
+    Public Function Run(appelant As String, Optional options As XElement() = Nothing, Optional driver As Action(Of Process) = Nothing, Optional lang As String = "en_GB.UTF-8") As XElement
         Dim request As New XElement("OptimumClassicII",
             New XElement("version", "1"), New XElement("appelant", appelant),
             New XElement("database", New XElement("donnees", Donnees), New XElement("sv", Sv), New XElement("temporaire", Temporaire)),
@@ -74,7 +74,7 @@ Public Class Shop
         Dim psi As New ProcessStartInfo("mono", "PrilaVo.exe") With {.WorkingDirectory = Dir, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' Day-first dates and a decimal point, as the README starts it (LC_ALL would win over LANG).
-        psi.EnvironmentVariables("LANG") = "en_GB.UTF-8"
+        psi.EnvironmentVariables("LANG") = lang
         psi.EnvironmentVariables.Remove("LC_ALL")
         psi.EnvironmentVariables("REPORTVIEWER_OUTPUT") = Path.Combine(Dir, "report.txt")
         Dim output As New Text.StringBuilder()
