@@ -1060,6 +1060,7 @@ Module Db_Database
     ''' <summary>
     ''' Hands out the next invoice number. It reads the counter into nuFacture and writes nuFacture
     ''' + 1, returned in new_numero. If the read fails, new_numero is 0 and nothing is written.
+    ''' It returns False when no row was written.
     ''' </summary>
     Public Function Insert_Numero_Facture(ByRef nuFacture, ByRef new_numero)
         Dim Sql, Support_Txt As String
@@ -1085,7 +1086,7 @@ Module Db_Database
             Dim LPPReader As OleDbDataReader = Cmd.ExecuteReader()
             LPPReader.Close()
             Connection.Close()
-            Insert_Numero_Facture = True
+            Insert_Numero_Facture = (LPPReader.RecordsAffected > 0)
         Catch ex As Exception
             Connection.Close()
             Insert_Numero_Facture = False
@@ -1739,8 +1740,9 @@ Module Db_Database
             LPPReader.Close()
             Connection.Close()
             Update_Bordereau_AMC = True
-        Catch ex As DBConcurrencyException
-            transaction.Rollback()
+        Catch ex As Exception
+            If transaction IsNot Nothing Then transaction.Rollback()
+            Connection.Close()
             Update_Bordereau_AMC = False
         End Try
     End Function
@@ -1848,8 +1850,9 @@ Module Db_Database
             LPPReader.Close()
             Connection.Close()
             Update_Bordereau_AMO = True
-        Catch ex As DBConcurrencyException
-            transaction.Rollback()
+        Catch ex As Exception
+            If transaction IsNot Nothing Then transaction.Rollback()
+            Connection.Close()
             Update_Bordereau_AMO = False
         End Try
     End Function

@@ -723,8 +723,8 @@ Public Class Facturer
     End Function
 
     ''' <summary>
-    ''' Only proof code 4 queries the stored AMC period; every other code shows the complementary
-    ''' rights as open. CByte throws on a non-numeric code such as "A". The ByRef argument is never
+    ''' Only proof code 4 queries the stored AMC period; every other code, "A" or an empty code
+    ''' among them, shows the complementary rights as open. The ByRef argument is never
     ''' changed. It always returns Nothing.
     ''' </summary>
     Private Function Controle_Droits_AMC(ByVal modeSecurNa As Object, ByVal numMutuelle As Object, ByRef pieceJustifAMC As Object) As Object
@@ -737,7 +737,7 @@ Public Class Facturer
         If Val(numMutuelle) = 0 Then
             L_InfosDroits_AMC.Text = ""
         End If
-        Select Case CByte(pieceJustifAMC)
+        Select Case Val(pieceJustifAMC)
             Case 4
                 'Patient en Vitale - Caisse en Ligne
                 idAni_AMC = ""

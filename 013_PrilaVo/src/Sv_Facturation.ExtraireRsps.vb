@@ -14,11 +14,11 @@ Partial Module Sv_Facturation
         Dim idAdherent, libelleRejet, libVirement1, libVirement2, lienArchiv As String
         Dim montantDemandeAMC, montantDemandeAMO As Double
         Dim montantRemboursementAMC, montantRemboursementAMO, montant_compl As Single
-        Dim nomBenef, nomFicRSP, normeRSP, numDestinataireAMC, norme, numDestRegl, numEmetFic, numFacture As String
+        Dim nomBenef, nomFicRSP, normeRSP, numDestinataireAMC, numDestFic, numDestRegl, numEmetFic, numFacture As String
         Dim numMandat, numOC, numSecu, opReglementAMC, premierRejet, prenomBenef As String
         Dim rangNaiss As Byte
         Dim refLot, risque As String
-        Dim topDiffere, rangAutrePaiement, topPremRejet, topRSPDRE As Byte
+        Dim topDiffere, topPaiement, topPremRejet, topRSPDRE As Byte
         Dim totalAMC, totalAMO, totalAutrePaiement As Double
         Dim totalAutrePaiementRSP As String
         Dim totalMFI, totalPaiement As Double
@@ -107,11 +107,11 @@ Partial Module Sv_Facturation
         ' montantVirementMFI, which are not set here.
         racines = xmlDoc.DocumentElement.SelectNodes("/HTTPResponse/extractRSPs/fichierRSP/RSP")
         typeEmetFic = "" : numFacture = "" : normeRSP = "" : dateComptable = "" : dateLot = "" : nomFicRSP = "" : typeRetour = ""
-        numEmetFic = "" : norme = "" : typeDestFic = "" : dateFicRSP = "" : numMandat = "" : numDestRegl = ""
+        numEmetFic = "" : numDestFic = "" : typeDestFic = "" : dateFicRSP = "" : numMandat = "" : numDestRegl = ""
         refLot = "" : numSecu = "" : dateNaissBenef = "" : nomBenef = "" : prenomBenef = "" : risque = "" : numOC = ""
         lienArchiv = "" : libVirement1 = "" : libVirement2 = "" : opReglementAMC = "" : traitementPartAMC = ""
         totalPaiement = 0 : totalAMO = 0 : totalAMC = 0 : totalMFI = 0 : totalAutrePaiement = 0 : premierRejet = ""
-        rangAutrePaiement = 0 : topPremRejet = 0 : topDiffere = 0
+        topPaiement = 0 : topPremRejet = 0 : topDiffere = 0
         montantDemandeAMO = 0 : priseEnChargeAMO = "" : montantRemboursementAMO = 0
         montantDemandeAMC = 0 : priseEnChargeAMC = "" : montantRemboursementAMC = 0
         dateSaisieFacture = "" : int_ID_RSPPAIEMENTS = 0 : dateExec = "" : libPrestaRejets = "" : totalAutrePaiementRSP = ""
@@ -135,9 +135,9 @@ Partial Module Sv_Facturation
             End Try
 
             Try
-                norme = racine.SelectSingleNode("../typeEmetFic").InnerText
+                numDestFic = racine.SelectSingleNode("../numDestFic").InnerText
             Catch ex As Exception
-                norme = ""
+                numDestFic = ""
             End Try
 
             Try
@@ -350,9 +350,9 @@ Partial Module Sv_Facturation
             End Try
 
             Try
-                rangAutrePaiement = Val(racine.SelectSingleNode("totalAutrePaiement").InnerText)
+                topPaiement = Val(racine.SelectSingleNode("topPaiement").InnerText)
             Catch ex As Exception
-                rangAutrePaiement = 0
+                topPaiement = 0
             End Try
 
             Try
@@ -388,7 +388,7 @@ Partial Module Sv_Facturation
             ' The slip amount updates also run only when the RSP is first recorded.
             If Not rspPaiementTrouve Then
                 ' Insert les informations de Paiement
-                Search_Succes = Insert_Infos_rspPaiements(dateHeureGeneration, typeEmetFic, numEmetFic, typeDestFic, norme, nomFicRSP, dateFicRSP, normeRSP, numMandat, numDestRegl, topRSPDRE, dateComptable, refLot, dateLot, numFacture, dateSaisieFacture, numSecu, dateNaissBenef, rangNaiss, nomBenef, prenomBenef, typeRetour, risque, numOC, lienArchiv, libVirement1, libVirement2, opReglementAMC, traitementPartAMC, totalPaiement, totalAMO, totalAMC, totalMFI, totalAutrePaiement, premierRejet, rangAutrePaiement, topPremRejet, topDiffere, int_ID_FACTURE)
+                Search_Succes = Insert_Infos_rspPaiements(dateHeureGeneration, typeEmetFic, numEmetFic, typeDestFic, numDestFic, nomFicRSP, dateFicRSP, normeRSP, numMandat, numDestRegl, topRSPDRE, dateComptable, refLot, dateLot, numFacture, dateSaisieFacture, numSecu, dateNaissBenef, rangNaiss, nomBenef, prenomBenef, typeRetour, risque, numOC, lienArchiv, libVirement1, libVirement2, opReglementAMC, traitementPartAMC, totalPaiement, totalAMO, totalAMC, totalMFI, totalAutrePaiement, premierRejet, topPaiement, topPremRejet, topDiffere, int_ID_FACTURE)
                 ' This second lookup fetches int_ID_RSPPAIEMENTS for the row just inserted. Every
                 ' child row below (acts, MFI, other payments, rejections, comments) is keyed on
                 ' it. It runs only if the insert reported success.

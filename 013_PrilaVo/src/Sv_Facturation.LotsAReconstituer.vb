@@ -234,8 +234,8 @@ Partial Module Sv_Facturation
         'modeSecur must be set to the following value.
         '"SESAM_VITALE"" : TALNEVEX ou SESAM Vitale (si facture TALNEVEX dégradée, MODE doit être = à "TALNEVEX")
         '"DEGRADE"       : Cas dégradés
-        Select Case (Accueil.Zt_Option2.Text)
-            ' Exact, case-sensitive match. Any other text selects DEGRADE.
+        Select Case (Accueil.zt_modeSecur.Text)
+            ' Exact, case-sensitive match on the request's modeSecur. Any other text selects DEGRADE.
             Case "Sesam-Vitale"
                 modeSecur = "SESAM_VITALE"
             Case Else

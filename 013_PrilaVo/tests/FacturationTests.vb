@@ -53,9 +53,10 @@ Public Class FacturationTests
     <Fact>
     Public Sub CreerDreAnnulationGivesTheServiceCodes()
         Using shop = ShopWithService()
-            Dim response = shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "42"), New XElement("option2", "20240305")}).ToArray(),
+            Dim response = shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "42"), New XElement("option2", "20240305"), New XElement("modeSecur", "Sesam-Vitale")}).ToArray(),
                                     Sub(p) Shop.Window("^Annulation DRE$", 300, 80, "key Return"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("creerDREAnnulation?") AndAlso c.Contains("&dateFacture=20240305&modeSecur=SESAM_VITALE&"))
             Assert.Equal("-30", Shop.Field(shop.Run("creerDREAnnulation", Situation.Concat({New XElement("option1", "99"), New XElement("option2", "20240305")}).ToArray()), "codeErreur"))
         End Using
     End Sub
@@ -145,8 +146,8 @@ Public Class FacturationTests
     Public Sub ExtraireRspsKeepsThePaidAmountsOfAnAcceptedReturn()
         Using shop = ShopWithService()
             Call <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
-                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0002</nomFic><dateFic>190324</dateFic><norme>580</norme>
-                         <RSP><dateComptable>190324</dateComptable><numFacture>000000042</numFacture><dateFacture>050324</dateFacture><typeRetour>02</typeRetour>
+                     <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><typeDestFic>PS</typeDestFic><numDestFic>123456789</numDestFic><nomFic>RSP0002</nomFic><dateFic>190324</dateFic><norme>580</norme>
+                         <RSP><dateComptable>190324</dateComptable><numFacture>000000042</numFacture><dateFacture>050324</dateFacture><typeRetour>02</typeRetour><topPaiement>1</topPaiement>
                              <partAMO><traitement>A</traitement><montantPaiement>1500</montantPaiement></partAMO>
                              <partAMC><traitement>A</traitement><montantPaiement>700</montantPaiement></partAMC></RSP>
                      </fichierRSP>
@@ -154,6 +155,7 @@ Public Class FacturationTests
             shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC, MontantPayeAMO, MontantPayeAMC, traitementAMC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350, 10, 5, 'R');")
             shop.Run("extraireRsps", Situation)
             Assert.Equal("E|10.0|5.0|R", shop.Scalar(shop.Sv, "SELECT Statut || '|' || MontantPayeAMO || '|' || MontantPayeAMC || '|' || traitementAMC FROM T_InfosFacture"))
+            Assert.Equal("123456789|1", shop.Scalar(shop.Sv, "SELECT numDestFic || '|' || (topPaiement <> 0) FROM T_rspPaiements"))
         End Using
     End Sub
 
@@ -184,6 +186,8 @@ Public Class FacturationTests
     Public Sub FacturerPostsTheInvoiceAndStoresItsTotals()
         Using shop As New Shop()
             Dim opts = PrepareRecord12(shop, True)
+            ' The AMC rights were read on ADR (proof code A): the form still opens.
+            shop.Exec(shop.Sv, "UPDATE T_AttestationAMC SET pieceJustifAMC = 'A';")
 
             shop.Run("Simuler", opts, Sub(p) Shop.Window("^Facturer$", 984, 517, "click 51 487"))
             Assert.Contains(shop.Calls(), Function(c) c.StartsWith("facturer?") AndAlso c.Contains("&topSimulation=1"))
@@ -340,13 +344,15 @@ Public Class FacturationTests
 
 
     ' The same payment returns extracted twice, a norme 580 one paying 20.00 on invoice 42 and a norme 576 one whose
-    ' act pays 10.00 on invoice 43: each slip is paid once.
+    ' act pays 10.00 on invoice 43: each slip is paid once. A norme 576 return on invoice 44 that neither pays nor
+    ' rejects comes first and changes nothing.
     <Fact>
     Public Sub ExtraireRspsTwicePaysEachSlipOnce()
         Using shop As New Shop()
             Cards.Cps().Save(Path.Combine(shop.Cards, "cps.xml"))
             Call <extractFactures><facture><numFacture>000000042</numFacture><dateFacture>20240305</dateFacture></facture>
-                     <facture><numFacture>000000043</numFacture><dateFacture>20240305</dateFacture></facture></extractFactures>.Save(Path.Combine(shop.Cards, "factures.xml"))
+                     <facture><numFacture>000000043</numFacture><dateFacture>20240305</dateFacture></facture>
+                     <facture><numFacture>000000044</numFacture><dateFacture>20240305</dateFacture></facture></extractFactures>.Save(Path.Combine(shop.Cards, "factures.xml"))
             shop.StartAreaFse()
             Call <extractRSPs><dateHeureGeneration>20240320100000</dateHeureGeneration>
                      <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0001</nomFic><dateFic>190324</dateFic><norme>580</norme>
@@ -354,15 +360,17 @@ Public Class FacturationTests
                              <totalAutrePaiement>0</totalAutrePaiement><partAMO><traitement>P</traitement><montantPaiement>2000</montantPaiement></partAMO></RSP>
                      </fichierRSP>
                      <fichierRSP><typeEmetFic>AMO</typeEmetFic><numEmetFic>017510001</numEmetFic><nomFic>RSP0002</nomFic><dateFic>190324</dateFic><norme>576</norme>
+                         <RSP><dateComptable>190324</dateComptable><dateLot>060324</dateLot><numFacture>000000044</numFacture><dateFacture>050324</dateFacture><typeRetour>02</typeRetour>
+                             <totalAutrePaiement>0</totalAutrePaiement><acte><dateExec>050324</dateExec><codePresta>PAD</codePresta><montantRemboursementAMO>500</montantRemboursementAMO></acte></RSP>
                          <RSP><dateComptable>190324</dateComptable><dateLot>060324</dateLot><numFacture>000000043</numFacture><dateFacture>050324</dateFacture><typeRetour>RP</typeRetour>
                              <totalAutrePaiement>0</totalAutrePaiement><acte><dateExec>050324</dateExec><codePresta>PAD</codePresta><montantRemboursementAMO>1000</montantRemboursementAMO></acte></RSP>
                      </fichierRSP>
                  </extractRSPs>.Save(Path.Combine(shop.Cards, "rsps.xml"))
-            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350), ('43', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350);")
-            shop.Exec(shop.Donnees, "INSERT INTO [Bordereau Mutuelle] (NumFacture, TotalCPAM, TotalTmoCPAM, TotalMutuelle, Paiement_RO, Paiement_RC) VALUES ('42', 60, 0, 0, 0, 0), ('43', 60, 0, 0, 0, 0);")
+            shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350), ('43', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350), ('44', '2024-03-05 00:00:00', 'Sesam-Vitale', 60, 350);")
+            shop.Exec(shop.Donnees, "INSERT INTO [Bordereau Mutuelle] (NumFacture, TotalCPAM, TotalTmoCPAM, TotalMutuelle, Paiement_RO, Paiement_RC) VALUES ('42', 60, 0, 0, 0, 0), ('43', 60, 0, 0, 0, 0), ('44', 60, 0, 0, 0, 0);")
             shop.Run("extraireRsps", Situation)
             shop.Run("extraireRsps", Situation)
-            Assert.Equal("42:20.0|43:10.0", shop.Scalar(shop.Donnees, "SELECT group_concat(NumFacture || ':' || Paiement_RO, '|') FROM (SELECT * FROM [Bordereau Mutuelle] ORDER BY NumFacture)"))
+            Assert.Equal("42:20.0|43:10.0|44:0.0", shop.Scalar(shop.Donnees, "SELECT group_concat(NumFacture || ':' || Paiement_RO, '|') FROM (SELECT * FROM [Bordereau Mutuelle] ORDER BY NumFacture)"))
         End Using
     End Sub
 

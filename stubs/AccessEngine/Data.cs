@@ -182,6 +182,8 @@ namespace AccessEngine
         {
             if (connection == null || connection.Inner == null)
                 throw new InvalidOperationException("ExecuteReader requires an open and available Connection. The connection's current state is closed.");
+            if (string.IsNullOrWhiteSpace(CommandText))
+                throw new InvalidOperationException("Command text was not set for the command object.");
             int placeholders;
             var cmd = new SqliteCommand(Sql.Translate(CommandText, out placeholders), connection.Inner);
             if (transaction != null) cmd.Transaction = transaction.Inner;
