@@ -100,9 +100,10 @@ namespace WebServiceRCU
                     foreach (var h in paramDictionary)
                     {
                         // Pairs are joined with '&', so j_username and j_password give
-                        // "j_username=u&j_password=p". Values are inserted as they are.
+                        // "j_username=u&j_password=p". Values are escaped, so an '&' or '+' in
+                        // them reaches the server as typed.
                         postData = postData + (postData == "" ? "" : "&");
-                        postData = postData + h.Key + "=" + h.Value;
+                        postData = postData + h.Key + "=" + Uri.EscapeDataString(h.Value);
                     }
                     break;
                 case "application/json":
@@ -282,6 +283,7 @@ namespace WebServiceRCU
             var requete = MakeRequest(methode, requestParam,"application/json", dataDictionary);
             HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
+            LireCompteurs(webstream);
 
             // A positive error count sets code 100, which stops Load from reporting success.
             if (wsERR > 0)
@@ -306,12 +308,28 @@ namespace WebServiceRCU
             var requete = MakeRequest(methode, requestParam, contentType, db.GetAllIndiv());
             HttpWebResponse webresp = (HttpWebResponse)requete.GetResponse();
             Stream webstream = webresp.GetResponseStream();
+            LireCompteurs(webstream);
             if (wsERR>0)
             {
                 erreur.codeErreur = "100";
                 erreur.libelleErreur = "Retour d'erreur du WebService";
             }
             webresp.Close();
+        }
+        /// <summary>
+        /// Reads the service's gzip JSON reply to an upload and adds its counts to those of the
+        /// earlier uploads of this run.
+        /// </summary>
+        private void LireCompteurs(Stream webstream)
+        {
+            Stream stream1 = new GZipStream(webstream, CompressionMode.Decompress);
+            var rep = Newtonsoft.Json.Linq.JObject.Parse(new StreamReader(stream1, Encoding.UTF8).ReadToEnd());
+            wsDEL += (int?)rep["wsDEL"] ?? 0;
+            wsINS += (int?)rep["wsINS"] ?? 0;
+            wsUPD += (int?)rep["wsUPD"] ?? 0;
+            wsRES += (int?)rep["wsRES"] ?? 0;
+            wsERR += (int?)rep["wsERR"] ?? 0;
+            stream1.Close();
         }
         private void generateXMLResponse() 
         {

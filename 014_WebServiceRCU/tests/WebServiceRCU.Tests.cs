@@ -40,14 +40,14 @@ namespace WebServiceRCU.Tests
                 "INSERT INTO ACH (CODEINDIV, NUMACH, TYPEACH, LIBELLE, QUANTITE, MONTANTTTC) VALUES ('C1', 'F100', 'VTE', 'Monture', 1, 120.5); " +
                 "INSERT INTO LETTRAGE (CODEINDIV, NUMACH, TYPEACH, LIBELLE, MONTANTTTC) VALUES ('C1', 'F100', 'REG', 'Reglement CB', 120.5);");
 
-            // The RCU service stand-in, started with the credentials it accepts.
+            // The RCU service stand-in, started with the credentials it accepts; the password holds form characters.
             var listener = new TcpListener(IPAddress.Loopback, 0);
             listener.Start();
             int port = ((IPEndPoint)listener.LocalEndpoint).Port;
             listener.Stop();
             host = "http://127.0.0.1:" + port;
             Directory.CreateDirectory(Path.Combine(dir, "service"));
-            rcu = Process.Start(new ProcessStartInfo("mono", "\"" + Path.Combine(Root, "..", "stubs", "RcuService", Output, "RcuService.exe") + "\" " + port + " magasin secret")
+            rcu = Process.Start(new ProcessStartInfo("mono", "\"" + Path.Combine(Root, "..", "stubs", "RcuService", Output, "RcuService.exe") + "\" " + port + " magasin \"se+cr&t\"")
             { WorkingDirectory = Path.Combine(dir, "service"), UseShellExecute = false, RedirectStandardOutput = true });
             Assert.Equal("listening", rcu.StandardOutput.ReadLine());
         }
@@ -80,9 +80,12 @@ namespace WebServiceRCU.Tests
         [Fact]
         public void PushFilesSendsCustomersThenPurchasesAndLettrage()
         {
-            Request(Path.Combine(dir, "CRMAll.mdb"), "secret");
+            Request(Path.Combine(dir, "CRMAll.mdb"), "se+cr&t");
 
             Assert.Equal(Tuple.Create("0", "Opération Réussie"), Run());
+            // The service's counts of both uploads reach the result file.
+            XElement result = XElement.Load(Path.Combine(dir, "LORRONIX_R_Api_CRMALL.xml"));
+            Assert.Equal("4|0|4|0", string.Join("|", new[] { "wsINS", "wsUPD", "wsRES", "wsERR" }.Select(n => (string)result.Descendants(n).Single())));
             JArray indiv = JArray.Parse(File.ReadAllText(Path.Combine(dir, "service", "INDIV.json")));
             Assert.Equal(new[] { "Dupont", "Durand" }, indiv.Select(r => (string)r["NOM"]));
             Assert.Equal(JTokenType.Null, indiv[1]["EMAIL"].Type);
@@ -116,7 +119,7 @@ namespace WebServiceRCU.Tests
         [Fact]
         public void MissingDatabaseGives102()
         {
-            Request(Path.Combine(dir, "Absent.mdb"), "secret");
+            Request(Path.Combine(dir, "Absent.mdb"), "se+cr&t");
 
             Assert.Equal(Tuple.Create("102", "Erreur base de données"), Run());
         }
