@@ -564,14 +564,14 @@ Module Db_Database
             Sql &= ", Sesam_Vitale.codeSrvAMOBenefCarte  = ? "
             SqlParams.Add("" & codeSrvAMOBenef)
             ' A few fixed numMut and numAmc values replace codeSrvAMOBenef with a set code. This
-            ' happens after the received value was queued for codeSrvAMOBenefCarte.
+            ' happens after the received value was queued for codeSrvAMOBenefCarte, which keeps it.
             Select Case numMut
                 Case "99999997"
                     If Val(codeSrvAMOBenef) <> 1 Then
                         codeSrvAMOBenef = "01"
                     End If
                 Case "88888888"
-                    If Val(codeSrvAMOBenef) <> 2 Or Val(codeSrvAMOBenef) <> 3 Then
+                    If Val(codeSrvAMOBenef) <> 2 And Val(codeSrvAMOBenef) <> 3 Then
                         codeSrvAMOBenef = "02"
                     End If
             End Select
@@ -599,8 +599,6 @@ Module Db_Database
                 ' today.
                 If Val(Info_CV_DAMC_DEB) <= Val(Date_Ref) And Val(Info_CV_DAMC_FIN) >= Val(Date_Ref) Then
                     Sql &= ", Sesam_Vitale.codeSrvAMOBenef = ? "
-                    SqlParams.Add("" & codeSrvAMOBenef)
-                    Sql &= ", Sesam_Vitale.codeSrvAMOBenefCarte  = ? "
                     SqlParams.Add("" & codeSrvAMOBenef)
                 End If
             End If

@@ -24,10 +24,9 @@ Partial Module Sv_Facturation
         pj = ""
         No_Facture = Accueil.Zt_noFacturation.Text
         zoneMsg = envoyerLots.Tb_ZoneMsg.Text
-        ' Every value is joined into the query string as is; only the text of ZT_XML is
-        ' URL-encoded (in ws_AjouterPJ). An "&", "#" or space typed in Tb_ZoneMsg therefore
-        ' changes the parameters the service receives.
-        reqData = "http://" & Accueil.ZtUrl.Text & "/areafse/mettreEnFichier?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & numroIdentFact & "&zoneMsg=" & zoneMsg
+        ' The message typed in Tb_ZoneMsg is URL-encoded, so an "&", "#" or space in it reaches
+        ' the service as typed.
+        reqData = "http://" & Accueil.ZtUrl.Text & "/areafse/mettreEnFichier?idSession=" & Accueil.ZT_IDSession.Text & "&numIdentFact=" & numroIdentFact & "&zoneMsg=" & HttpUtility.UrlEncode(zoneMsg)
         Dim str As Object = "ws_Emettre_Fichiers - " & reqData
         logs_prilavo(str)
 

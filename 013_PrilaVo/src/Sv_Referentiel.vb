@@ -1580,6 +1580,7 @@ Module Sv_Referentiel
         bDataTable = New DataTable()
         bDataTable.Columns.Add("C1")
         bDataTable.Columns.Add("C2")
+        Facturer.Cb_Exonerations.DataSource = Nothing
         Facturer.Cb_Exonerations.Items.Clear()
         nodeList = doc.DocumentElement.SelectNodes("/HTTPResponse/listeLibellesTaux/libelleTaux")
         For Each node In nodeList

@@ -60,7 +60,8 @@ Public Class CarteTests
     End Sub
 
     ' With the card read (option4 = 4) for record 12, its AMO service code reaches the dossier's Sesam_Vitale row.
-    ' An ACS B complementary number (22222228) gives code 13 while the AMC attestation's period covers today.
+    ' An ACS B complementary number (22222228) gives code 13 while the AMC attestation's period covers today; the card's
+    ' own code stays in codeSrvAMOBenefCarte.
     <Fact>
     Public Sub UpdateNatureAssuranceStoresTheCardService()
         Using shop As New Shop()
@@ -77,7 +78,7 @@ Public Class CarteTests
                       "UPDATE T_AttestationAMC SET dateDebut = '20250101', dateFin = '20291231' WHERE ETC_ID_FK = 12;")
             shop.Exec(shop.Donnees, "UPDATE Sesam_Vitale SET codeSrvAMOBenef = '99';")
             shop.Run("UpdateNatureAssurance", Opts("option1", "12", "option2", "O", "option3", "12", "option4", "4"))
-            Assert.Equal("13|13", shop.Scalar(shop.Donnees, "SELECT codeSrvAMOBenef || '|' || codeSrvAMOBenefCarte FROM Sesam_Vitale WHERE Lien = 12"))
+            Assert.Equal("13|00", shop.Scalar(shop.Donnees, "SELECT codeSrvAMOBenef || '|' || codeSrvAMOBenefCarte FROM Sesam_Vitale WHERE Lien = 12"))
         End Using
     End Sub
 

@@ -218,10 +218,13 @@ Public Class FacturationTests
                       "INSERT INTO [Saisie des Clients] ([N°], Nom, Prénom) VALUES (31, 'DURAND', 'JEAN');" &
                       "INSERT INTO [Fiche Technique Optique] (Lien, [N°], [NUMERO FACTURE], [Facture Editée le]) VALUES (31, 501, 42, '2024-03-05 00:00:00');")
             shop.Exec(shop.Sv, "INSERT INTO T_InfosFacture (Info_Facture_NUMFAC, Info_Facture_dteCreate, Info_Facture_TYPECERTIF, Info_Facture_CODREG, Info_Facture_CODCAI, Info_Facture_CODCEN, Info_Facture_TPAMO, Info_Facture_TOTALFAC) VALUES ('42', '2024-03-05 00:00:00', 'Sesam-Vitale', '01', '751', '0001', 60, 350);")
+            shop.Exec(shop.Sv, "UPDATE T_InfoParam SET zoneMsg = 'Lot 3 & retours #2';")
             Dim steps = Function() String.Join("|", shop.Calls().Select(Function(c) c.Split("?"c)(0)).Where(Function(o) o.StartsWith("mettre") OrElse o = "teletransmettre"))
             Dim response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 170"))
             Assert.Equal("0", Shop.Field(response, "codeErreur"))
             Assert.Equal("mettreEnLot|mettreEnFichier|teletransmettre", steps())
+            ' The message reaches the service whole.
+            Assert.Contains(shop.Calls(), Function(c) c.StartsWith("mettreEnFichier?") AndAlso c.EndsWith("&zoneMsg=Lot+3+%26+retours+%232"))
             shop.Exec(shop.Donnees, "UPDATE Paramètres SET ModeAvance = -1;")
             File.Delete(Path.Combine(shop.Cards, "requests.log"))
             response = shop.Run("emettreLots", Situation, Sub(p) Shop.Window("^Emission des Factures$", 899, 426, "click 794 81", "click 794 125", "click 794 170"))
