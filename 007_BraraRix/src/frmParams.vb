@@ -64,8 +64,8 @@ Public Class frmParams
         For Each leParam As Parametre In tbParamsList
             '  Add node
             newNode = tvParams.Nodes.Add(leParam.Nom)
-            ' The tag holds a copy of the value as it was at load time. The value box is filled
-            ' from this tag when a node is selected.
+            ' The tag holds a copy of the value, kept up to date by txtValeurNode_Validating. The
+            ' value box is filled from this tag when a node is selected.
             newNode.Tag = leParam.Valeur
             ' Mettre l'image appropriée
             Select Case leParam.Concerne
@@ -443,6 +443,8 @@ Public Class frmParams
         ' ArgumentException.
         lParam = [Enum].Parse(GetType(Parametre.eParam), leNode.Text)
         Parametre.f_setParam(lParam, txtValeurNode.Text.Trim)
+        ' The tag follows, so the node shows the saved value when it is chosen again.
+        leNode.Tag = txtValeurNode.Text.Trim
     End Sub
 
     Private Sub txtObnovikURL_TextChanged(sender As Object, e As EventArgs) Handles txtObnovikURL.TextChanged

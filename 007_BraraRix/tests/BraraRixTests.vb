@@ -391,6 +391,16 @@ Public Class BraraRixTests
         Assert.Equal(acep, Param("acepDirectory"))
     End Sub
 
+    ''' <summary>frmParams, Spécial tab: a value typed for a node, another node chosen, then the first again and left with
+    ''' Tab: the typed value stays saved.</summary>
+    <Fact>
+    Public Sub Config_TreeValueChosenAgainAfterAnotherNode_StaysSaved()
+        WriteParams()
+        WithConfigDialog(Sub() Xdo("Gestion des param", "c() { xdotool mousemove $((X+$1)) $((Y+$2)) click 1; sleep 0.7; }; " &
+            "c 281 11; c 60 63; c 457 63; xdotool key End shift+Home; xdotool type demande.xml; c 60 79; c 60 63; c 457 63; xdotool key Tab; sleep 1"))
+        Assert.Equal("demande.xml", Param("logonFileRequest"))
+    End Sub
+
     ''' <summary>
     ''' Starts the code-conversion SOAP stand-in on a free port with the code table below, points the program's
     ''' client endpoint (BraraRix.exe.config) at it and makes the lens catalogue with VD1's included colour TG85.
