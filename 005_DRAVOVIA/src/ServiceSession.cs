@@ -679,11 +679,15 @@ internal sealed class ServiceSession
                     }
                     break;
                 case IpcPageKind.ORDER:
-                    // With an empty order id, the loop exits before anything is sent, so no "open
-                    // order" command reaches the service and b stays !busy.
+                    // With an empty order id, "open order" is sent and waits for "operate", as the
+                    // other screens do.
                     if (oOrder.Trim().Length.Equals(0))
                     {
                         oSignal = oSignal + "order";
+                        if (client.Send(oSignal))
+                        {
+                            b = WaitMessage("operate", new TimeSpan(0, 1, 0));
+                        }
                         break;
                     }
                     oSignal = oSignal + "order orderid " + oOrder.Trim();

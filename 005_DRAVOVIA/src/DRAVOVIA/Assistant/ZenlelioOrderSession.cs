@@ -149,6 +149,9 @@ namespace DRAVOVIA.Assistant
         private string BuildOrderText(bool brief)
         {
             var text = string.Empty;
+            // A text that failed to parse, or held no lens, left no stored optic: the text is then
+            // empty, as for a failure in the block below.
+            if (opticOrder == null) return text;
             var pair = (Pair) opticOrder.items[0].Item1;
             Log.TraceEntry(ResourceStrings.DataOmaGetOmaString());
             // The first line carries the whole serialised order, encoded with the server name and
